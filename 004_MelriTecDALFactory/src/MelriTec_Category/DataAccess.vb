@@ -1,0 +1,29 @@
+Imports System.Reflection
+Imports System.Configuration
+Imports MelriTec.IDAL
+
+Namespace MelriTec_Category
+    Public NotInheritable Class DataAccess
+        Private Shared ReadOnly path As String = ConfigurationManager.AppSettings("DAL")
+        Public Shared Function CreateObject(path As String, CacheKey As String) As Object
+            Dim objType As Object = DataCache.GetCache(CacheKey)
+            If objType Is Nothing Then
+                Try
+                    ' The cache key is also the full type name, so the class must sit in a
+                    ' namespace named like the assembly.
+                    objType = Assembly.Load(path).CreateInstance(CacheKey)
+                    DataCache.SetCache(CacheKey, objType)
+                Catch
+                End Try
+            End If
+            Return objType
+        End Function
+        Public Shared Function CreateMelriTec_Category() As IMelriTec_Category
+            ' With DAL set to "ShopDAL", this gives "ShopDAL.MelriTec_Category".
+            Dim ClassNamespace As String = path + ".MelriTec_Category"
+            Dim objType As Object = CreateObject(path, ClassNamespace)
+            ' Any load failure leaves Nothing, which passes through this cast unchanged.
+            Return DirectCast(objType, IMelriTec_Category)
+        End Function
+    End Class
+End Namespace

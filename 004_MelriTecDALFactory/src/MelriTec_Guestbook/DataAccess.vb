@@ -1,0 +1,30 @@
+Imports System.Reflection
+Imports System.Configuration
+Imports MelriTec.IDAL
+
+Namespace MelriTec_Guestbook
+	Public NotInheritable Class DataAccess
+		Private Shared ReadOnly path As String = ConfigurationManager.AppSettings("DAL")
+		Public Shared Function CreateObject(path As String, CacheKey As String) As Object
+			Dim objType As Object = DataCache.GetCache(CacheKey)
+			If objType Is Nothing Then
+				Try
+					' Any exception is swallowed, and objType stays Nothing so the caller receives
+					' Nothing.
+					objType = Assembly.Load(path).CreateInstance(CacheKey)
+					DataCache.SetCache(CacheKey, objType)
+				Catch
+				End Try
+			End If
+            Return objType
+		End Function
+		''' <summary>
+		''' Returns one instance shared through the web cache, and Nothing when loading fails.
+		''' </summary>
+		Public Shared Function CreateMelriTec_Guestbook() As IMelriTec_Guestbook
+			Dim ClassNamespace As String = path + ".MelriTec_Guestbook"
+			Dim objType As Object = CreateObject(path, ClassNamespace)
+			Return DirectCast(objType, IMelriTec_Guestbook)
+		End Function
+	End Class
+End Namespace

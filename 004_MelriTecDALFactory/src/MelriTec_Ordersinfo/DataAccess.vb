@@ -1,0 +1,29 @@
+Imports System.Reflection
+Imports System.Configuration
+Imports MelriTec.IDAL
+
+Namespace MelriTec_Ordersinfo
+	Public NotInheritable Class DataAccess
+		Private Shared ReadOnly path As String = ConfigurationManager.AppSettings("DAL")
+		Public Shared Function CreateObject(path As String, CacheKey As String) As Object
+			Dim objType As Object = DataCache.GetCache(CacheKey)
+			If objType Is Nothing Then
+				Try
+					' Any failure here is caught, so a load problem shows up only as a Nothing
+					' result.
+					objType = Assembly.Load(path).CreateInstance(CacheKey)
+					DataCache.SetCache(CacheKey, objType)
+                Catch
+				End Try
+			End If
+            Return objType
+		End Function
+		Public Shared Function CreateMelriTec_Ordersinfo() As IMelriTec_Ordersinfo
+			Dim ClassNamespace As String = path + ".MelriTec_Ordersinfo"
+			Dim objType As Object = CreateObject(path, ClassNamespace)
+			' A loaded object that does not implement IMelriTec_Ordersinfo throws
+			' InvalidCastException here.
+			Return DirectCast(objType, IMelriTec_Ordersinfo)
+		End Function
+	End Class
+End Namespace

@@ -1,0 +1,27 @@
+Imports System.Reflection
+Imports System.Configuration
+Imports MelriTec.IDAL
+
+Namespace MelriTec_Product
+	Public NotInheritable Class DataAccess
+		Private Shared ReadOnly path As String = ConfigurationManager.AppSettings("DAL")
+		Public Shared Function CreateObject(path As String, CacheKey As String) As Object
+			Dim objType As Object = DataCache.GetCache(CacheKey)
+			If objType Is Nothing Then
+				Try
+					' The cache key and the type name are the same string.
+					objType = Assembly.Load(path).CreateInstance(CacheKey)
+					DataCache.SetCache(CacheKey, objType)
+                Catch
+				End Try
+			End If
+            Return objType
+		End Function
+		Public Shared Function CreateMelriTec_Product() As IMelriTec_Product
+			' With DAL set to "ShopDAL", this loads "ShopDAL.MelriTec_Product".
+			Dim ClassNamespace As String = path + ".MelriTec_Product"
+			Dim objType As Object = CreateObject(path, ClassNamespace)
+			Return DirectCast(objType, IMelriTec_Product)
+		End Function
+	End Class
+End Namespace

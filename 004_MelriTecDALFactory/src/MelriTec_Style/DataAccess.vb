@@ -1,0 +1,28 @@
+Imports System.Reflection
+Imports System.Configuration
+Imports MelriTec.IDAL
+
+Namespace MelriTec_Style
+	Public NotInheritable Class DataAccess
+		Private Shared ReadOnly path As String = ConfigurationManager.AppSettings("DAL")
+		Public Shared Function CreateObject(path As String, CacheKey As String) As Object
+			Dim objType As Object = DataCache.GetCache(CacheKey)
+			If objType Is Nothing Then
+				Try
+					' After eviction from the web cache, a new instance is created on the next
+					' call.
+					objType = Assembly.Load(path).CreateInstance(CacheKey)
+					DataCache.SetCache(CacheKey, objType)
+                Catch
+				End Try
+			End If
+            Return objType
+		End Function
+		Public Shared Function CreateMelriTec_Style() As IMelriTec_Style
+			Dim ClassNamespace As String = path + ".MelriTec_Style"
+			' A load failure leaves Nothing, and the cast keeps it as Nothing.
+			Dim objType As Object = CreateObject(path, ClassNamespace)
+			Return DirectCast(objType, IMelriTec_Style)
+		End Function
+	End Class
+End Namespace

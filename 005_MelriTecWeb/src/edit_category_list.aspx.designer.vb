@@ -1,0 +1,39 @@
+Partial Public Class Aspx_1_Window_Edit_Category_List
+
+    '''<summary>
+    '''Header1 控件。
+    '''</summary>
+    '''<remarks>
+    '''自动生成的字段。
+    '''若要进行修改，请将字段声明从设计器文件移到代码隐藏文件。
+    '''</remarks>
+    Protected WithEvents Header1 As Aspx._1.PublicAscx.PublicAscx_Header
+
+    '''<summary>
+    '''txt_title 控件。
+    '''</summary>
+    '''<remarks>
+    '''自动生成的字段。
+    '''若要进行修改，请将字段声明从设计器文件移到代码隐藏文件。
+    '''</remarks>
+    Protected WithEvents txt_title As Global.System.Web.UI.HtmlControls.HtmlInputText
+
+    '''<summary>
+    '''txt_message 控件。
+    '''</summary>
+    '''<remarks>
+    '''自动生成的字段。
+    '''若要进行修改，请将字段声明从设计器文件移到代码隐藏文件。
+    '''</remarks>
+    Protected WithEvents txt_message As Global.FredCK.FCKeditorV2.FCKeditor
+
+    '''<summary>
+    '''myForm 控件。
+    '''</summary>
+    '''<remarks>
+    '''自动生成的字段。
+    '''若要进行修改，请将字段声明从设计器文件移到代码隐藏文件。
+    '''</remarks>
+    Protected WithEvents myForm As Global.System.Web.UI.HtmlControls.HtmlForm
+
+End Class

@@ -1,0 +1,301 @@
+namespace MelriTec.Model
+{
+	/// <summary>
+	/// MelriTec_Product 的摘要说明。
+	/// </summary>
+	public class MelriTec_Product
+	{		
+		/// <summary>
+		/// Product record; Cid and Sty are strings here but ints in View_Product, so mapping
+		/// between the two needs a conversion.
+		/// </summary>
+		private int _id;
+		private string _field2_value;
+		private string _field3;
+		private string _field3_value;
+		private string _content;
+		private string _prono;
+		/// <summary>
+		/// hits and buys are plain counters; nothing here increments them or guards against
+		/// overflow, which is left to callers.
+		/// </summary>
+		private int _hits;
+		private int _buys;
+		private int _sort;
+		private string _htmlurl;
+		private string _sty;
+		private string _cid;
+		private string _name;
+		/// <summary>
+		/// price and zprice are ints, so no fractional amount can be stored; nothing here enforces
+		/// any relation between them.
+		/// </summary>
+		private int _price;
+		private int _zprice;
+		/// <summary>
+		/// Field1 to Field3 come in name and value pairs, and each half is set on its own.
+		/// </summary>
+		private string _field1;
+		private string _field1_value;
+		private string _field2;
+		private string _url;
+		private int _display;
+		private string _brand;
+		
+		public MelriTec_Product(){
+		}
+
+		public int id 
+		{
+			get 
+			{
+				return _id;
+			}
+			set 
+			{
+				_id = value;
+			}
+		}
+
+		public string Field2_value 
+		{
+			get 
+			{
+				return _field2_value;
+			}
+			set 
+			{
+				_field2_value = value;
+			}
+		}
+
+		public string Field3 
+		{
+			get 
+			{
+				return _field3;
+			}
+			set 
+			{
+				_field3 = value;
+			}
+		}
+
+		public string Field3_value 
+		{
+			get 
+			{
+				return _field3_value;
+			}
+			set 
+			{
+				_field3_value = value;
+			}
+		}
+
+		public string Content 
+		{
+			get 
+			{
+				return _content;
+			}
+			set 
+			{
+				_content = value;
+			}
+		}
+
+		public string ProNo 
+		{
+			get 
+			{
+				return _prono;
+			}
+			set 
+			{
+				_prono = value;
+			}
+		}
+
+		public int hits 
+		{
+			get 
+			{
+				return _hits;
+			}
+			set 
+			{
+				_hits = value;
+			}
+		}
+
+		public int buys 
+		{
+			get 
+			{
+				return _buys;
+			}
+			set 
+			{
+				_buys = value;
+			}
+		}
+
+		public int sort 
+		{
+			get 
+			{
+				return _sort;
+			}
+			set 
+			{
+				_sort = value;
+			}
+		}
+
+		public string htmlurl 
+		{
+			get 
+			{
+				return _htmlurl;
+			}
+			set 
+			{
+				_htmlurl = value;
+			}
+		}
+
+		public string Sty 
+		{
+			get 
+			{
+				return _sty;
+			}
+			set 
+			{
+				_sty = value;
+			}
+		}
+
+		public string Cid 
+		{
+			get 
+			{
+				return _cid;
+			}
+			set 
+			{
+				_cid = value;
+			}
+		}
+
+		public string name 
+		{
+			get 
+			{
+				return _name;
+			}
+			set 
+			{
+				_name = value;
+			}
+		}
+
+		public int price 
+		{
+			get 
+			{
+				return _price;
+			}
+			set 
+			{
+				_price = value;
+			}
+		}
+
+		public int zprice 
+		{
+			get 
+			{
+				return _zprice;
+			}
+			set 
+			{
+				_zprice = value;
+			}
+		}
+
+		public string Field1 
+		{
+			get 
+			{
+				return _field1;
+			}
+			set 
+			{
+				_field1 = value;
+			}
+		}
+
+		public string Field1_value 
+		{
+			get 
+			{
+				return _field1_value;
+			}
+			set 
+			{
+				_field1_value = value;
+			}
+		}
+
+		public string Field2 
+		{
+			get 
+			{
+				return _field2;
+			}
+			set 
+			{
+				_field2 = value;
+			}
+		}
+
+		public string Url 
+		{
+			get 
+			{
+				return _url;
+			}
+			set 
+			{
+				_url = value;
+			}
+		}
+
+		public int Display 
+		{
+			get 
+			{
+				return _display;
+			}
+			set 
+			{
+				_display = value;
+			}
+		}
+
+		public string Brand 
+		{
+			get 
+			{
+				return _brand;
+			}
+			set 
+			{
+				_brand = value;
+			}
+		}
+
+	}
+}

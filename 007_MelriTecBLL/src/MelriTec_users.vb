@@ -1,0 +1,98 @@
+Imports MelriTec.Common
+Imports MelriTec.Model
+
+Public Class MelriTec_users
+
+#Region "构造函数"
+	''' <summary>
+	''' The data-access object is created once per instance and stays fixed for that instance's
+	''' lifetime.
+	''' </summary>
+	Private ReadOnly dal As MelriTec.IDAL.IMelriTec_users = DALFactory.MelriTec_users.DataAccess.CreateMelriTec_users()
+
+#End Region
+
+#Region "  成员方法"
+			''' <summary>
+	''' 是否存在该记录
+	''' </summary>
+	Public Function Exists(ByVal id As Integer) As Boolean
+
+			 Return dal.Exists(id)
+	End Function
+
+
+	''' <summary>
+		'增加一条数据
+	''' </summary>
+	Public Sub Add(ByVal model As MelriTec.Model.MelriTec_users)
+	   dal.Add(model)
+	End Sub
+
+	''' <summary>
+		'更新一条数据
+	''' </summary>
+	Public Sub Update(ByVal model As MelriTec.Model.MelriTec_users)
+	  dal.Update(model)
+	End Sub
+
+	''' <summary>
+		'删除一条数据
+	''' </summary>
+	Public Sub Delete(ByVal id As Integer)
+	 dal.Delete(id)
+	End Sub
+
+	''' <summary>
+			'得到一个对象实体
+	''' </summary>
+	Public Function GetModel(ByVal id As Integer) As MelriTec.Model.MelriTec_users
+			Return dal.GetModel(id)
+	End Function
+
+
+	''' <summary>
+	''' 得到一个对象实体，带缓存
+	''' </summary>
+	Public Function GetModelByCache(ByVal id As Integer) As MelriTec.Model.MelriTec_users
+		' The type prefix keeps a user and a product with the same id from sharing one cache
+		' entry.
+		Dim CacheKey As String = "MelriTec_usersModel-" & id
+		Dim objModel As Object = DataCache.GetCache(CacheKey)
+	If (objModel Is Nothing) Then
+			' Any failure in the lookup or the caching is swallowed, so the caller gets
+			' Nothing just as if the record did not exist.
+			Try
+				objModel = dal.GetModel(id)
+				' Only non-null results are cached, so a missing id goes back to the data
+				' layer on every call.
+				If Not(objModel Is Nothing) Then
+					Dim ModelCache As Integer = ConfigHelper.GetConfigInt("ModelCache")
+					' Expiry is counted from the moment of insertion: with ModelCache set to
+					' 10, the entry expires ten minutes after it is cached.
+					DataCache.SetCache(CacheKey, objModel , DateTime.Now.AddMinutes(ModelCache), TimeSpan.Zero)
+				End If
+			Catch
+			End Try
+	End If
+	Return CType(objModel, MelriTec.Model.MelriTec_users)
+	End Function
+
+
+	''' <summary>
+			''' 获得数据列表
+	''' </summary>
+	Public Function GetList(ByVal strWhere as string) as DataSet
+			Return dal.GetList(strWhere)
+	End Function 
+
+	''' <summary>
+			''' 分页获取数据列表
+	''' </summary>
+	Public Function GetList(ByVal PageSize As Integer, ByVal PageIndex As Integer, ByVal strOrder As String, ByVal strWhere As String) As DataSet
+		Return dal.GetList(PageSize, PageIndex, strOrder, strWhere)
+	End Function
+
+#End Region
+
+ End Class

@@ -1,0 +1,4 @@
+Partial Class Aspx_1_Get_Orders
+    Inherits System.Web.UI.Page
+
+End Class
