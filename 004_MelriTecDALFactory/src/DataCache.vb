@@ -17,4 +17,9 @@ Public Class DataCache
 		' Replaces any entry under the same key; no expiry is set, so it stays until evicted.
 		objCache.Insert(CacheKey, objObject)
 	End Sub
+
+	Public Shared Sub SetCache(CacheKey As String, objObject As Object, absoluteExpiration As DateTime, slidingExpiration As TimeSpan)
+		Dim objCache As Cache = System.Web.HttpRuntime.Cache
+		objCache.Insert(CacheKey, objObject, Nothing, absoluteExpiration, slidingExpiration)
+	End Sub
 End Class

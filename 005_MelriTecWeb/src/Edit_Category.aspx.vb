@@ -2,7 +2,7 @@ Imports System.Text
 Imports MelriTec.Common
 Imports MelriTec.BLL
 Imports System.Data
-Class Aspx_1_Window_Edit_Category
+Public Class Aspx_1_Window_Edit_Category
     Inherits System.Web.UI.Page
 
     Protected WithEvents Header1 As PublicAscx_Header

@@ -7,7 +7,7 @@ Partial Public Class Aspx_1_Window_Edit_Category_List
     '''自动生成的字段。
     '''若要进行修改，请将字段声明从设计器文件移到代码隐藏文件。
     '''</remarks>
-    Protected WithEvents Header1 As Aspx._1.PublicAscx.PublicAscx_Header
+    Protected WithEvents Header1 As PublicAscx_Header
 
     '''<summary>
     '''txt_title 控件。

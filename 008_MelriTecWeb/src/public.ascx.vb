@@ -2,7 +2,7 @@
 ''' Sidebar cart control: it renders the visitor's open order items with a running total, lists the
 ''' payment methods, and exposes prefill fields for the order form.
 ''' </summary>
-Class Aspx_1_PublicAscx_Orders
+Public Class Aspx_1_PublicAscx_Orders
     Inherits System.Web.UI.UserControl
     Protected WithEvents Lit_Main As System.Web.UI.WebControls.Literal
     Protected WithEvents Lit_Sumprice As System.Web.UI.WebControls.Literal

@@ -7,7 +7,7 @@ Partial Public Class Aspx_1_Get_Orders_New
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents Header1 As Global.PublicAscx_Header
+    Protected WithEvents Header1 As PublicAscx_Header
     
     '''<summary>
     '''Menu1 control.
@@ -52,7 +52,7 @@ Partial Public Class Aspx_1_Get_Orders_New
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents PageEnd1 As Global.PublicAscx_pageend
+    Protected WithEvents PageEnd1 As PublicAscx_pageend
     
     '''<summary>
     '''Footer1 control.
@@ -61,7 +61,7 @@ Partial Public Class Aspx_1_Get_Orders_New
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents Footer1 As Global.PublicAscx_Footer
+    Protected WithEvents Footer1 As PublicAscx_Footer
     
     '''<summary>
     '''form1 control.

@@ -11,7 +11,7 @@ Partial Public Class Aspx_1_Get_template
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents Header1 As Global.PublicAscx_Header
+    Protected WithEvents Header1 As PublicAscx_Header
 
     '''<summary>
     '''Menu1 control.
@@ -20,7 +20,7 @@ Partial Public Class Aspx_1_Get_template
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents Menu1 As Global.Aspx_1_PublicAscx_Menu
+    Protected WithEvents Menu1 As Aspx_1_PublicAscx_Menu
 
     '''<summary>
     '''Lit_img control.
@@ -56,7 +56,7 @@ Partial Public Class Aspx_1_Get_template
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents Footer1 As Global.PublicAscx_Footer
+    Protected WithEvents Footer1 As PublicAscx_Footer
 
     '''<summary>
     '''form1 control.

@@ -11,7 +11,7 @@ Partial Public Class Aspx_1_Other
     '''自动生成的字段。
     '''若要进行修改，请将字段声明从设计器文件移到代码隐藏文件。
     '''</remarks>
-    Protected WithEvents Header1 As Global.PublicAscx_Header
+    Protected WithEvents Header1 As PublicAscx_Header
 
     '''<summary>
     '''Lit_Tree 控件。
@@ -47,7 +47,7 @@ Partial Public Class Aspx_1_Other
     '''自动生成的字段。
     '''若要进行修改，请将字段声明从设计器文件移到代码隐藏文件。
     '''</remarks>
-    Protected WithEvents Footer1 As Global.PublicAscx_Footer
+    Protected WithEvents Footer1 As PublicAscx_Footer
 
     '''<summary>
     '''form1 控件。

@@ -1,0 +1,70 @@
+Imports MelriTec.Common
+Imports MelriTec.Model
+
+Public Class MelriTec_Img
+
+#Region "构造函数"
+	Private ReadOnly dal As MelriTec.IDAL.IMelriTec_Img = DALFactory.MelriTec_Img.DataAccess.CreateMelriTec_Img()
+
+#End Region
+
+#Region "  成员方法"
+	''' <summary>
+	''' 是否存在该记录
+	''' </summary>
+	Public Function Exists(ByVal id As Integer) As Boolean
+		Return dal.Exists(id)
+	End Function
+
+	''' <summary>
+	''' 增加一条数据
+	''' </summary>
+	Public Sub Add(ByVal model As MelriTec.Model.MelriTec_Img)
+		dal.Add(model)
+	End Sub
+
+	''' <summary>
+	''' 更新一条数据
+	''' </summary>
+	Public Sub Update(ByVal model As MelriTec.Model.MelriTec_Img)
+		dal.Update(model)
+	End Sub
+
+	''' <summary>
+	''' 删除一条数据
+	''' </summary>
+	Public Sub Delete(ByVal id As Integer)
+		dal.Delete(id)
+	End Sub
+
+	''' <summary>
+	''' 得到一个对象实体
+	''' </summary>
+	Public Function GetModel(ByVal id As Integer) As MelriTec.Model.MelriTec_Img
+		Return dal.GetModel(id)
+	End Function
+
+	''' <summary>
+	''' 按条件得到一个对象实体
+	''' </summary>
+	Public Function GetModel(ByVal str As String) As MelriTec.Model.MelriTec_Img
+		Return dal.GetModel(str)
+	End Function
+
+	''' <summary>
+	''' 获得数据列表
+	''' </summary>
+	Public Function GetList(ByVal strWhere As String) As DataSet
+		Return dal.GetList(strWhere)
+	End Function
+
+	''' <summary>
+	''' 分页获取数据列表
+	''' </summary>
+	Public Function GetList(ByVal PageSize As Integer, ByVal PageIndex As Integer, ByVal strOrder As String, ByVal strWhere As String) As DataSet
+		Return dal.GetList(PageSize, PageIndex, strOrder, strWhere)
+	End Function
+
+#End Region
+
+End Class
