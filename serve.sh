@@ -8,8 +8,6 @@ PORT=${PORT:-8080}
 WEB=$(realpath "${WEB:-web}")
 if [ -z "${SKIP_BUILD:-}" ]; then
 	dotnet build MelriTec.slnx -nologo -v q
-	[ -f node_modules/jquery/dist/jquery.min.js ] || npm install --no-save --silent jquery@1.12.4
-	cp node_modules/jquery/dist/jquery.min.js web/js/jquery.min.js
 fi
 [ -f "$WEB/App_Data/MelriTec.db" ] || sqlite3 "$WEB/App_Data/MelriTec.db" < "$WEB/App_Data/MelriTec.sql"
 RUN=$(mktemp -d)
