@@ -31,9 +31,7 @@ Public Class Aspx_1_Window_Edit_Notice
         Dim imgurl As String = ""
         If Bll_Style.Exists(id) Then
             Model_Style = Bll_Style.GetModel(id)
-            ' Only the notice body is escaped and has CR turned into "<br />". The title is put in
-            ' as stored.
-            txt_notice.Value = Model_Style.Notice.ToString.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbCr, "<br />")
+            txt_notice.Value = Model_Style.Notice.ToString
             txt_title.Value = Model_Style.Title_Notice.ToString
         End If
   End Sub

@@ -32,9 +32,7 @@ Public Class Aspx_1_Window_Edit_Tips
         If Bll_Style.Exists(id) Then
             Model_Style = Bll_Style.GetModel(id)
             txt_tips.Value = Model_Style.Tips.ToString
-            ' Only the title is escaped and has CR turned into "<br />". The tips body goes into
-            ' the textarea as stored.
-            txt_title.Value = Model_Style.Title_Tips.ToString.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbCr, "<br />")
+            txt_title.Value = Model_Style.Title_Tips.ToString
         End If
 
        End Sub

@@ -13,3 +13,16 @@ function user_login(url) {
 		if (r == '1') location.reload(); else alert('用户名或密码错误!');
 	});
 }
+
+// Shop appearance and settings
+// 保存窗口的表单：成功时刷新打开窗口的页面
+function save_style(url, data) {
+	$.post(url, data, function (r) {
+		if (r == '1') {
+			alert('保存成功!');
+			if (window.opener) window.opener.location.reload();
+		} else alert('保存失败!');
+	});
+}
+function edit_notice(url) { save_style(url, { title: $('#txt_title').val(), notice: $('#txt_notice').val() }); }
+function edit_tips(url) { save_style(url, { title: $('#txt_title').val(), tips: $('#txt_tips').val() }); }
