@@ -26,3 +26,34 @@ function save_style(url, data) {
 }
 function edit_notice(url) { save_style(url, { title: $('#txt_title').val(), notice: $('#txt_notice').val() }); }
 function edit_tips(url) { save_style(url, { title: $('#txt_title').val(), tips: $('#txt_tips').val() }); }
+
+// Back office: information pages, messages, orders, payment methods, members
+// 后台操作：POST 到处理程序，返回 "1" 时执行 done
+function back_post(url, data, done) {
+	$.post(url, data, function (r) {
+		if (r == '1') done(); else alert('操作失败!');
+	});
+}
+function add_other(url) { back_post(url, { title: $('#txt_other').val() }, function () { location.reload(); }); }
+function up_other(url, id) { back_post(url, { id: id }, function () { location.reload(); }); }
+function down_other(url, id) { up_other(url, id); }
+function sort_other_son(url, id, dir) { up_other(url, id); }
+function del_other(id) { up_other('/ashx/del_other.ashx', id); }
+function edit_other(id, title) { back_post('/ashx/edit_other.ashx', { id: id, title: title }, function () { alert('修改成功!'); }); }
+function edit_other_title(url, id) {
+	back_post(url, { id: id, title: $('#txt_title').val(), content: $('#txt_content').val() }, function () {
+		alert('保存成功!');
+		if (window.opener) window.opener.location.reload();
+		window.close();
+	});
+}
+// 列表中的一行 tr_id 随操作去掉
+function back_row(url, id) { back_post(url, { id: id }, function () { $('#tr_' + id + ',#tr_re_' + id).remove(); }); }
+function message_del(id) { back_row('/ashx/message_del.ashx', id); }
+function orders_back(id) { back_row('/ashx/orders_back.ashx', id); }
+function del_orders(id) { back_row('/ashx/del_orders.ashx', id); }
+function orders_del(id) { back_row('/ashx/orders_del.ashx', id); }
+function pay_del(id) { back_row('/ashx/pay_del.ashx', id); }
+function users_del(id) { back_row('/ashx/users_del.ashx', id); }
+function pwd(id) { back_post('/ashx/pwd.ashx', { id: id }, function () { alert('密码已重置为123456!'); }); }
+function change_admin(uid, val) { back_post('/ashx/change_admin.ashx', { id: uid, adminid: val }, function () { alert('修改成功!'); }); }

@@ -1,0 +1,52 @@
+Imports System.Web
+Imports System.Web.SessionState
+
+''' <summary>
+''' 信息页面上移：POST id，与前一页对调位置并把 sort 依次重排，返回 "1"；没有该页时返回 "0"
+''' </summary>
+Public Class Ashx_Up_Other
+	Implements IHttpHandler, IRequiresSessionState
+
+	''' <summary>
+	''' 移动的方向：-1 上移，1 下移
+	''' </summary>
+	Protected Overridable Function Offset() As Integer
+		Return -1
+	End Function
+
+	Public Sub ProcessRequest(ByVal context As HttpContext) Implements IHttpHandler.ProcessRequest
+		Call New PubLib().IsAdmin()
+		Dim id As Integer = MelriTec.Common.GSRequest.GetInt("id", 0)
+		Dim Bll_Other As New MelriTec.BLL.MelriTec_Other()
+		' 与信息页面列表同样的顺序
+		Dim ids As New List(Of Integer)
+		For Each row As System.Data.DataRow In Bll_Other.GetList(" 1=1 order by sort,id desc").Tables(0).Rows
+			ids.Add(CInt(row("id")))
+		Next
+		Dim i As Integer = ids.IndexOf(id)
+		If i < 0 Then
+			context.Response.Write("0")
+			Return
+		End If
+		Dim j As Integer = i + Offset()
+		If j >= 0 AndAlso j < ids.Count Then
+			ids(i) = ids(j)
+			ids(j) = id
+		End If
+		For k As Integer = 0 To ids.Count - 1
+			Dim Model_Other As MelriTec.Model.MelriTec_Other = Bll_Other.GetModel(ids(k))
+			If Model_Other.sort <> k Then
+				Model_Other.sort = k
+				Bll_Other.Update(Model_Other)
+			End If
+		Next
+		context.Response.Write("1")
+	End Sub
+
+	Public ReadOnly Property IsReusable() As Boolean Implements IHttpHandler.IsReusable
+		Get
+			Return False
+		End Get
+	End Property
+
+End Class
