@@ -48,4 +48,27 @@ Public Class BackOfficeTests
 		Assert.DoesNotContain("Get_Other.aspx?id=" & a & """", admin.Get("Get_Other.aspx"))
 	End Sub
 
+	<Fact>
+	Public Sub MessagesAreRepliedAndDeleted()
+		Dim admin As Browser = site.SignedIn("admin", "admin123")
+		Dim title As String = Unique("Q")
+		site.Exec("insert into MelriTec_Product(name,ProNo,Sty,Cid) values('" & title & "','P-1',0,'')")
+		Dim proid As Integer = Id("select id from MelriTec_Product where name='" & title & "'")
+		site.Exec("insert into MelriTec_Guestbook(Cid,proid,uid,nickname,title,Content,dateandtime,Ip,Re_Content) values(''," & proid & ",-1,'Ann','" & title & "','Is it red?','2026-01-02 10:00:00','127.0.0.1','')")
+		Dim mid As Integer = Id("select id from MelriTec_Guestbook where title='" & title & "'")
+		Assert.Contains("<font color='red'>未回复</font>", admin.Get("Get_Message.aspx"))
+
+		' 回复中的撇号只存一个
+		Dim reply As String = admin.Postback("Get_Message_Add.aspx?id=" & mid, "Txt_Re_Content", "Yes, it's red", "Button1", "回复")
+		Assert.Contains("回复成功", reply)
+		Assert.Equal("Yes, it's red", site.Scalar("select Re_Content from MelriTec_Guestbook where id=" & mid))
+		Dim page As String = admin.Get("Get_Message.aspx")
+		Assert.Contains("回复：Yes, it's red", page)
+		Assert.Contains("Get_Message_Add.aspx?id=" & mid, page)
+
+		Assert.Equal("1", admin.Post("ashx/message_del.ashx", "id", mid.ToString()))
+		Assert.Equal(0, Id("select count(*) from MelriTec_Guestbook where id=" & mid))
+		Assert.DoesNotContain("tr_" & mid & "'", admin.Get("Get_Message.aspx"))
+	End Sub
+
 End Class

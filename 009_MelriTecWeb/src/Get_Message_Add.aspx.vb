@@ -62,7 +62,7 @@ Partial Class Aspx_1_Get_Message_Add
         If Bll_Message.Exists(_Id) = True Then
 
             Model_Message = Bll_Message.GetModel(_Id)
-            Model_Message.Re_Content = Txt_Re_Content.Text.Replace("'", "''")
+            Model_Message.Re_Content = Txt_Re_Content.Text
             Bll_Message.Update(Model_Message)
         End If
         Response.Write("<script>alert('回复成功！');history.go(-1);</script>")
