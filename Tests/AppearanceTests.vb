@@ -55,4 +55,59 @@ Public Class AppearanceTests
 		Assert.Equal(site.BaseUrl, visitor.LastUrl)
 	End Sub
 
+	<Fact>
+	Public Sub BrandWindowAddsChangesAndDeletesTheHomePageBrands()
+		Dim admin As Browser = site.SignedIn("admin", "admin123")
+		Dim title As String = "品牌" & Guid.NewGuid().ToString("N").Substring(0, 6)
+		Assert.Equal("1", admin.Post("ashx/edit_brand.ashx", "title", title))
+		Assert.Equal(title, site.Scalar("select Title_brannd from MelriTec_Style where id=1"))
+		Dim link As String = "http://" & Guid.NewGuid().ToString("N") & ".example/"
+		Assert.Equal("1", AdminUpload("ashx/edit_brand_img.ashx", Gif, "id", "0", "url", link))
+		Dim id As Long = site.Scalar("select id from MelriTec_Product where Sty=2 and Url='" & link & "'")
+		Dim imgurl As String = site.Scalar("select imgurl from MelriTec_Img where sty=2 and proid=" & id)
+		Assert.Equal(Gif, File.ReadAllBytes(Path.Combine(site.Root, imgurl.TrimStart("/"c))))
+		Assert.Contains("<a href=""" & link & """><img src=""/." & imgurl & """", site.NewBrowser().Get("Default.aspx"))
+		Dim win As String = admin.Get("window/edit_brand.aspx")
+		Assert.Contains("value=""" & title & """", win)
+		Assert.Contains("ajaxFileUpload(" & id & ")", win)
+		' 只改链接：图片不变
+		Assert.Equal("1", AdminUpload("ashx/edit_brand_img.ashx", Nothing, "id", id.ToString(), "url", link & "new"))
+		Dim home As String = site.NewBrowser().Get("Default.aspx")
+		Assert.Contains("<a href=""" & link & "new""><img src=""/." & imgurl & """", home)
+		Assert.Contains(title, home)
+		Assert.Equal("1", admin.Post("ashx/del_brand.ashx", "id", id.ToString()))
+		Assert.Equal(0L, site.Scalar("select count(*) from MelriTec_Img where proid=" & id))
+		Assert.DoesNotContain(link, site.NewBrowser().Get("Default.aspx"))
+	End Sub
+
+	<Fact>
+	Public Sub BrandsNeedALogoAndOnlyBrandsAreChangedOrDeleted()
+		Assert.Equal("0", AdminUpload("ashx/edit_brand_img.ashx", Nothing, "id", "0", "url", "http://nologo.example/"))
+		Assert.Equal(0L, site.Scalar("select count(*) from MelriTec_Product where Url='http://nologo.example/'"))
+		Dim name As String = "产品" & Guid.NewGuid().ToString("N")
+		site.Exec("insert into MelriTec_Product (name, Sty) values ('" & name & "', 0)")
+		Dim id As String = site.Scalar("select id from MelriTec_Product where name='" & name & "'").ToString()
+		Dim admin As Browser = site.SignedIn("admin", "admin123")
+		Assert.Equal("0", admin.Post("ashx/del_brand.ashx", "id", id))
+		Assert.Equal("0", AdminUpload("ashx/edit_brand_img.ashx", Gif, "id", id, "url", "http://x.example/"))
+		Assert.Equal(1L, site.Scalar("select count(*) from MelriTec_Product where id=" & id & " and Url is null"))
+	End Sub
+
+	''' <summary>1×1 的 GIF 图片</summary>
+	Private Shared ReadOnly Gif As Byte() = Convert.FromBase64String("R0lGODlhAQABAIAAAAAAAP///yH5BAEAAAAALAAAAAABAAEAAAICRAEAOw==")
+
+	''' <summary>以管理员身份上传（如窗口中 FormData 的 ajax）：pairs 为表单字段，bytes 为 fileToUpload 的内容</summary>
+	Private Function AdminUpload(ByVal url As String, ByVal bytes As Byte(), ByVal ParamArray pairs As String()) As String
+		Using client As New HttpClient(New HttpClientHandler() With {.CookieContainer = New CookieContainer()}) With {.BaseAddress = New Uri(site.BaseUrl)}
+			Dim login As New Dictionary(Of String, String) From {{"userName", "admin"}, {"userPwd", "admin123"}}
+			Assert.Equal("1", client.PostAsync("ashx/login.ashx", New FormUrlEncodedContent(login)).Result.Content.ReadAsStringAsync().Result)
+			Dim form As New MultipartFormDataContent()
+			For i As Integer = 0 To pairs.Length - 2 Step 2
+				form.Add(New StringContent(pairs(i + 1)), pairs(i))
+			Next
+			If bytes IsNot Nothing Then form.Add(New ByteArrayContent(bytes), "fileToUpload", "up.gif")
+			Return client.PostAsync(url, form).Result.Content.ReadAsStringAsync().Result
+		End Using
+	End Function
+
 End Class

@@ -26,6 +26,31 @@ function save_style(url, data) {
 }
 function edit_notice(url) { save_style(url, { title: $('#txt_title').val(), notice: $('#txt_notice').val() }); }
 function edit_tips(url) { save_style(url, { title: $('#txt_title').val(), tips: $('#txt_tips').val() }); }
+function edit_brand(url) { save_style(url, { title: $('#txt_title').val() }); }
+// 品牌窗口：上传品牌 Logo 并保存链接（id 为 0 时新增品牌）
+function ajaxFileUpload(id) {
+	var data = new FormData();
+	data.append('id', id);
+	data.append('url', $('#txt_url_' + id).val());
+	if ($('#fileToUpload_' + id)[0].files.length > 0) data.append('fileToUpload', $('#fileToUpload_' + id)[0].files[0]);
+	$.ajax({ url: '/ashx/edit_brand_img.ashx', type: 'POST', data: data, processData: false, contentType: false, success: function (r) {
+		if (r == '1') {
+			if (window.opener) window.opener.location.reload();
+			location.reload();
+		} else alert('保存失败!');
+	} });
+	return false;
+}
+// 品牌窗口：删除品牌
+function del(id) {
+	if (!confirm('确实要删除此品牌吗？')) return;
+	$.post('/ashx/del_brand.ashx', { id: id }, function (r) {
+		if (r == '1') {
+			$('#div_' + id).remove();
+			if (window.opener) window.opener.location.reload();
+		} else alert('删除失败!');
+	});
+}
 
 // Back office: information pages, messages, orders, payment methods, members
 // 后台操作：POST 到处理程序，返回 "1" 时执行 done
