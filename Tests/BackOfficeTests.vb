@@ -71,4 +71,51 @@ Public Class BackOfficeTests
 		Assert.DoesNotContain("tr_" & mid & "'", admin.Get("Get_Message.aspx"))
 	End Sub
 
+	''' <summary>会员（密码存为小写 MD5）</summary>
+	Private Function NewMember(ByVal name As String, ByVal password As String) As Integer
+		Dim md5 As String = System.Web.Security.FormsAuthentication.HashPasswordForStoringInConfigFile(password, "MD5").ToLower()
+		site.Exec("insert into MelriTec_users(userName,userPwd,nickname,adminid,sex,email,styleid,bday,lastvisit,onlineTime,tel,address,zip) values('" & name & "','" & md5 & "','Nick" & name & "',10,'男','" & name & "@example.com',1,'1990-01-01 00:00:00','2026-01-01 00:00:00','2026-01-01 00:00:00','555','Road " & name & "','100000')")
+		Return Id("select id from MelriTec_users where userName='" & name & "'")
+	End Function
+
+	''' <summary>订单及一行商品，返回订单 id</summary>
+	Private Function NewOrder(ByVal orders As String, ByVal uid As Integer, Optional ByVal isPay As Integer = 0, Optional ByVal issend As Integer = 0, Optional ByVal deleted As Integer = 0) As Integer
+		site.Exec("insert into MelriTec_Orders(orders,uid,pay,sumprice,dateandtime,issend,isPay,Actualprice,Deleted,Message,name,tel,address,zip,Ip) values('" & orders & "'," & uid & ",'Bank',120.5,'2026-01-03 09:00:00'," & issend & "," & isPay & ",120.5," & deleted & ",'ring twice','Bob','123','Street 1','100000','127.0.0.1')")
+		Dim oid As Integer = Id("select id from MelriTec_Orders where orders='" & orders & "'")
+		site.Exec("insert into MelriTec_Ordersinfo(ordersid,proid,ProNo,proname,nums,price,IP,uid) values(" & oid & ",0,'W-1','Widget" & orders & "',2,60,'127.0.0.1'," & uid & ")")
+		Return oid
+	End Function
+
+	<Fact>
+	Public Sub OrdersAreViewedEditedVoidedRestoredAndDeleted()
+		Dim admin As Browser = site.SignedIn("admin", "admin123")
+		Dim uid As Integer = NewMember(Unique("m"), "secret1")
+		Dim sn As String = Unique("SN")
+		Dim oid As Integer = NewOrder(sn, uid)
+		Assert.Contains(sn, admin.Get("Get_Orders_New.aspx?sty=0"))
+		Dim info As String = admin.Get("window/Orders_info.aspx?id=" & oid)
+		Assert.Contains("ring twice", info)
+		Assert.Contains("Widget" & sn, info)
+
+		' 发货、实付与收货人经回发保存
+		Dim saved As String = admin.Postback("Get_Orders_Add.aspx?sty=0&id=" & oid, "Dro_IsSend", "1", "Txt_Actualprice", "99.5", "Txt_name", "Carol", "Button1", "保存")
+		Assert.Contains("Get_Orders_New.aspx?sty=0", saved)
+		Assert.Equal(1L, site.Scalar("select issend from MelriTec_Orders where id=" & oid))
+		Assert.Equal(99.5, CDbl(site.Scalar("select Actualprice from MelriTec_Orders where id=" & oid)))
+		Assert.Equal("Carol", site.Scalar("select name from MelriTec_Orders where id=" & oid))
+		Assert.DoesNotContain(sn, admin.Get("Get_Orders_New.aspx?sty=2"))
+		Assert.Contains("Carol", admin.Get("window/Orders_info.aspx?id=" & oid))
+
+		' 作废、还原、删除
+		Assert.Equal("1", admin.Post("ashx/orders_del.ashx", "id", oid.ToString()))
+		Assert.Equal(1L, site.Scalar("select Deleted from MelriTec_Orders where id=" & oid))
+		Assert.DoesNotContain(sn, admin.Get("Get_Orders_New.aspx?sty=4"))
+		Assert.Contains("orders_back(" & oid & ")", admin.Get("Get_Orders_New.aspx?sty=5"))
+		Assert.Equal("1", admin.Post("ashx/orders_back.ashx", "id", oid.ToString()))
+		Assert.Equal(0L, site.Scalar("select Deleted from MelriTec_Orders where id=" & oid))
+		Assert.Equal("1", admin.Post("ashx/del_orders.ashx", "id", oid.ToString()))
+		Assert.Equal(0, Id("select count(*) from MelriTec_Orders where id=" & oid))
+		Assert.Equal(0, Id("select count(*) from MelriTec_Ordersinfo where ordersid=" & oid))
+	End Sub
+
 End Class
