@@ -7,6 +7,7 @@
 <html>
 <uc1:Header ID="Header1" runat="server" />
 <body>
+<div class="wrap"><form action="<%= ShopPath %>Product_List.aspx" method="get">搜索 <input type="text" name="keys" size="20" /> <input type="submit" value="搜索" /></form></div>
 <form id="form1" runat="server">
 <div class="wrap">
 	<div class="top"><uc1:Login ID="Login1" runat="server" /><asp:Literal ID="Lit_Logo" runat="server" /></div>

@@ -29,8 +29,8 @@ Public Class Config
 			Model_Config = Nothing
 		End If
 		'如果用户已经登录就使用用户的风格，没有登录则根据默认风格
-		If Bll_User.Exists(_uid) Then
-			Model_User = Bll_User.GetModel(_uid)
+		If Bll_User.Exists(Uid) Then
+			Model_User = Bll_User.GetModel(Uid)
 			style_id = Model_User.styleid
 		End If
 		'获取风格数据
@@ -57,7 +57,7 @@ Public Class Config
 	'自定义属性缓存用户id
 	Public Property Uid() As Integer
 		Get
-			If System.Web.HttpContext.Current.Session("uid") <> Nothing Then
+			If System.Web.HttpContext.Current.Session IsNot Nothing AndAlso System.Web.HttpContext.Current.Session("uid") <> Nothing Then
 				_uid = System.Web.HttpContext.Current.Session("uid")
 			End If
 			Return _uid
@@ -89,8 +89,8 @@ Public Class Config
 			Model_Config = Nothing
 		End If
 		'如果用户已经登录就使用用户的风格，没有登录则根据默认风格
-		If Bll_User.Exists(_uid) Then
-			Model_User = Bll_User.GetModel(_uid)
+		If Bll_User.Exists(Uid) Then
+			Model_User = Bll_User.GetModel(Uid)
 			style_id = Model_User.styleid
 		End If
 		Return style_id

@@ -130,7 +130,7 @@ Partial Class Aspx_1_Product_List
     End Sub
 
     Private Function dispro(ByVal cid As Integer, ByVal trnums As Integer) As String
-        Dim Bll_Sort As New MelriTec.BLL.MelriTec_Sort
+        Dim Bll_Sort As New MelriTec.BLL.View_Product
         Dim strHtml As New System.Text.StringBuilder
         Dim i As Integer = 0
         Dim tdnum As Integer = 0
