@@ -159,6 +159,71 @@ Public Class StorefrontTests
 	End Sub
 
 	<Fact>
+	Public Sub CartAddsChangesAndDropsLines()
+		Dim n As String = U("P")
+		Dim p As Integer = Product(n, Category(U("Cat"), 0), 7)
+		Dim uid As Integer
+		Dim b As Browser = Member("m", uid)
+		Assert.Equal("1", b.Post("ashx/add_ordersinfo.ashx", "proid", p))
+		Assert.Equal("1", b.Post("ashx/add_ordersinfo.ashx", "proid", p))
+		Dim cart As Integer = CInt(site.Scalar("select id from MelriTec_Orders where orders='' and uid=" & uid))
+		Dim line As Integer = CInt(site.Scalar("select id from MelriTec_Ordersinfo where ordersid=" & cart))
+		Assert.Equal(2L, site.Scalar("select nums from MelriTec_Ordersinfo where id=" & line))
+		Dim page As String = b.Get("Get_Orders.aspx")
+		Assert.Contains(n & "<br />", page)
+		Assert.Contains("<span class=""ari10"" id=""span_nums_" & line & """>2</span>", page)
+		Assert.Contains("ordersinfo_sub('/ashx/ordersinfo.ashx'," & line & ",'/')", page)
+		Assert.Contains("￥14", page)
+
+		Assert.Equal("1", b.Post("ashx/ordersinfo.ashx", "id", line, "action", "add"))
+		Assert.Equal(3L, site.Scalar("select nums from MelriTec_Ordersinfo where id=" & line))
+		Assert.Equal("1", b.Post("ashx/ordersinfo.ashx", "id", line, "action", "sub"))
+		Assert.Equal(2L, site.Scalar("select nums from MelriTec_Ordersinfo where id=" & line))
+		Assert.Equal("1", b.Post("ashx/ordersinfo.ashx", "id", line, "action", "del"))
+		Assert.Equal(0L, site.Scalar("select count(*) from MelriTec_Ordersinfo where id=" & line))
+		Assert.Contains("您还没有购买商品", b.Get("Get_Orders.aspx"))
+	End Sub
+
+	<Fact>
+	Public Sub GuestCartIsMatchedByAddressAndMemberCartByUser()
+		Dim n As String = U("P")
+		Dim p As Integer = Product(n, Category(U("Cat"), 0))
+		Dim guest As Browser = site.NewBrowser()
+		Assert.Equal("1", guest.Post("ashx/add_ordersinfo.ashx", "proid", p))
+		Dim line As Integer = CInt(site.Scalar("select id from MelriTec_Ordersinfo where proid=" & p))
+		Assert.Equal("-1|127.0.0.1|", site.Scalar("select uid||'|'||Ip||'|'||orders from MelriTec_Orders where id=(select ordersid from MelriTec_Ordersinfo where id=" & line & ")"))
+		Assert.Contains(n & "<br />", site.NewBrowser().Get("Get_Orders.aspx"))
+		Dim uid As Integer
+		Dim b As Browser = Member("m", uid)
+		Assert.DoesNotContain(n & "<br />", b.Get("Get_Orders.aspx"))
+		Assert.Equal("0", b.Post("ashx/ordersinfo.ashx", "id", line, "action", "del"))
+		Assert.Equal("1", guest.Post("ashx/ordersinfo.ashx", "id", line, "action", "del"))
+	End Sub
+
+	<Fact>
+	Public Sub PlacingTheOrderTurnsTheCartIntoAnOrder()
+		Dim p As Integer = Product(U("P"), Category(U("Cat"), 0), 9)
+		site.Exec("insert into MelriTec_Pay (pay,sort) values ('Cash',0)")
+		Dim uid As Integer
+		Dim b As Browser = Member("Nick", uid)
+		Assert.Equal("0", b.Post("ashx/add_orders.ashx", "name", "Li"))
+		b.Post("ashx/add_ordersinfo.ashx", "proid", p)
+		b.Post("ashx/add_ordersinfo.ashx", "proid", p)
+		Dim page As String = b.Get("Get_Orders.aspx")
+		Assert.Contains("id=""orders_name"" size=""14"" value=""Nick""", page)
+		Assert.Contains("id=""orders_address"" size=""14"" value=""Road 9""", page)
+		Assert.Contains("<input name=""rad_pay"" type=""radio"" value=""Cash""", page)
+		Dim cart As Integer = CInt(site.Scalar("select id from MelriTec_Orders where orders='' and uid=" & uid))
+
+		Dim number As String = b.Post("ashx/add_orders.ashx", "name", "Li Lei", "tel", "555", "address", "Road 9", "zip", "100000", "pay", "Cash", "message", "soon")
+		Assert.Matches("^\d{14}" & cart & "$", number)
+		Assert.Equal(number & "|18|0|0|0|Li Lei|555|Road 9|100000|Cash|soon", site.Scalar("select orders||'|'||sumprice||'|'||ispay||'|'||issend||'|'||deleted||'|'||name||'|'||tel||'|'||address||'|'||zip||'|'||pay||'|'||Message from MelriTec_Orders where id=" & cart))
+		Assert.Equal(1L, site.Scalar("select count(*) from MelriTec_Orders where orders<>'' and ispay=0 and issend=0 and deleted=0 and id=" & cart))
+		Assert.Equal(1L, site.Scalar("select ordersnums from MelriTec_users where id=" & uid))
+		Assert.Contains("您还没有购买商品", b.Get("Get_Orders.aspx"))
+	End Sub
+
+	<Fact>
 	Public Sub SignedInMemberSeesOwnStyle()
 		Dim notice As String = U("Own")
 		site.Exec("insert into MelriTec_Style (templates,Nickname,Title_Notice,Notice,Title_Tips,Tips,Title_brannd,DisBrand) values ('default','own','" & notice & "','','','','',1)")
