@@ -224,6 +224,46 @@ Public Class StorefrontTests
 	End Sub
 
 	<Fact>
+	Public Sub LoginBoxShowsTheUserAndTheirHomeLink()
+		Assert.Contains("id=""login_name""", site.NewBrowser().Get("Default.aspx"))
+		Dim page As String = site.SignedIn("admin", "admin123").Get("Default.aspx")
+		Assert.Contains("欢迎您，admin &nbsp; <a href=""/Get.aspx""><span class=""money02"">商城管理</span></a>", page)
+		Assert.DoesNotContain("id=""login_name""", page)
+		Dim uid As Integer
+		page = Member("m", uid).Get("Product_List.aspx?Cid=-1")
+		Assert.Contains(site.Scalar("select userName from MelriTec_users where id=" & uid) & " &nbsp; <a href=""/User_Orders.aspx""><span class=""money02"">个人中心</span></a>", page)
+	End Sub
+
+	<Fact>
+	Public Sub RegisterMakesAMemberWithTheChosenStyle()
+		Dim visitor As Browser = site.NewBrowser()
+		Assert.Contains("<option value=""1"">", visitor.Get("window/Reg.aspx"))
+		Dim name As String = U("r")
+		Assert.Equal("1", visitor.Post("ashx/reg.ashx", "userName", name, "userPwd", "secret", "nickname", "Rick", "email", "r@example.com", "styleid", "1"))
+		Assert.Equal("10|1|Rick|r@example.com|" & Md5("secret"), site.Scalar("select adminid||'|'||styleid||'|'||nickname||'|'||email||'|'||userPwd from MelriTec_users where userName='" & name & "'"))
+		Assert.Contains("/User_Orders.aspx", site.SignedIn(name, "secret").Get("Default.aspx"))
+		Assert.Equal("2", visitor.Post("ashx/reg.ashx", "userName", name.ToUpper(), "userPwd", "x"))
+		Assert.Equal("0", visitor.Post("ashx/reg.ashx", "userName", U("r"), "userPwd", ""))
+	End Sub
+
+	<Fact>
+	Public Sub MessageIsStoredWithTheNicknameOrAsAGuest()
+		Dim n As String = U("P")
+		Dim cid As Integer = Category(U("Cat"), 0)
+		Dim p As Integer = Product(n, cid)
+		Dim guest As Browser = site.NewBrowser()
+		Assert.Contains(n, guest.Get("window/Message.aspx?cid=" & cid & "&proid=" & p))
+		Assert.Equal("1", guest.Post("ashx/add_message.ashx", "cid", cid, "proid", p, "nickname", "", "title", "Q1", "content", "guest asks"))
+		Assert.Equal("-1|游客|" & cid & "|Q1", site.Scalar("select uid||'|'||nickname||'|'||Cid||'|'||title from MelriTec_Guestbook where proid=" & p & " and Content='guest asks'"))
+		Dim uid As Integer
+		Dim b As Browser = Member("Nick" & p, uid)
+		Assert.Contains("id=""msg_nickname"" value=""Nick" & p & """", b.Get("window/Message.aspx?cid=" & cid & "&proid=" & p))
+		Assert.Equal("1", b.Post("ashx/add_message.ashx", "cid", cid, "proid", p, "nickname", "other", "title", "Q2", "content", "member asks"))
+		Assert.Equal(uid & "|Nick" & p, site.Scalar("select uid||'|'||nickname from MelriTec_Guestbook where proid=" & p & " and Content='member asks'"))
+		Assert.Equal("0", b.Post("ashx/add_message.ashx", "cid", cid, "proid", p, "content", " "))
+	End Sub
+
+	<Fact>
 	Public Sub SignedInMemberSeesOwnStyle()
 		Dim notice As String = U("Own")
 		site.Exec("insert into MelriTec_Style (templates,Nickname,Title_Notice,Notice,Title_Tips,Tips,Title_brannd,DisBrand) values ('default','own','" & notice & "','','','','',1)")

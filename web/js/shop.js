@@ -82,3 +82,42 @@ function pay_del(id) { back_row('/ashx/pay_del.ashx', id); }
 function users_del(id) { back_row('/ashx/users_del.ashx', id); }
 function pwd(id) { back_post('/ashx/pwd.ashx', { id: id }, function () { alert('密码已重置为123456!'); }); }
 function change_admin(uid, val) { back_post('/ashx/change_admin.ashx', { id: uid, adminid: val }, function () { alert('修改成功!'); }); }
+
+// The site starts; the storefront jobs work
+// Cart (PublicAscx/Orders.ascx): reloads the cart lines and total from Get_Orders.aspx.
+function orders_reload(shopPath) {
+	$('#div_orders_list').load(shopPath + 'Get_Orders.aspx?t=' + new Date().getTime() + ' #div_orders_list > *');
+}
+function add_ordersinfo(url, proid, shopPath) {
+	$.post(url, { proid: proid }, function (r) {
+		if (r == '1') { orders_reload(shopPath); alert('已放入购物车!'); } else alert('商品不存在!');
+	});
+}
+function ordersinfo_post(url, id, action, shopPath) {
+	$.post(url, { id: id, action: action }, function () { orders_reload(shopPath); });
+}
+function ordersinfo_add(url, id, shopPath) { ordersinfo_post(url, id, 'add', shopPath); }
+function ordersinfo_sub(url, id, shopPath) { ordersinfo_post(url, id, 'sub', shopPath); }
+function del_ordersinfo(url, id, shopPath) { if (confirm('确实要删除吗？')) ordersinfo_post(url, id, 'del', shopPath); }
+// Places the order from the cart's form.
+function add_orders(url, shopPath) {
+	var d = { name: $('#orders_name').val(), tel: $('#orders_tel').val(), address: $('#orders_address').val(), zip: $('#orders_zip').val(), pay: $('input[name=rad_pay]:checked').val() || '', message: $('#orders_message').val() };
+	if (d.name == '' || d.tel == '' || d.address == '') { alert('请填写姓名、电话和地址!'); return; }
+	if (d.pay == '' && $('input[name=rad_pay]').length > 0) { alert('请选择支付方式!'); return; }
+	$.post(url, d, function (r) {
+		if (r == '0') alert('购物车中没有商品!'); else { alert('订单已提交，订单号：' + r); orders_reload(shopPath); }
+	});
+}
+// Register (window/Reg.aspx).
+function user_reg(url) {
+	if ($('#reg_pwd').val() != $('#reg_pwd2').val()) { alert('两次输入的密码不相同!'); return; }
+	$.post(url, { userName: $('#reg_name').val(), userPwd: $('#reg_pwd').val(), nickname: $('#reg_nickname').val(), email: $('#reg_email').val(), styleid: $('#reg_style').val() }, function (r) {
+		if (r == '1') { alert('注册成功，请登录!'); window.close(); } else if (r == '2') alert('用户名已存在!'); else alert('请填写用户名和密码!');
+	});
+}
+// Message on a product (window/Message.aspx).
+function add_message(url, cid, proid) {
+	$.post(url, { cid: cid, proid: proid, nickname: $('#msg_nickname').val(), title: $('#msg_title').val(), content: $('#msg_content').val() }, function (r) {
+		if (r == '1') { alert('留言成功!'); window.close(); } else alert('请填写留言内容!');
+	});
+}
