@@ -83,6 +83,87 @@ function users_del(id) { back_row('/ashx/users_del.ashx', id); }
 function pwd(id) { back_post('/ashx/pwd.ashx', { id: id }, function () { alert('密码已重置为123456!'); }); }
 function change_admin(uid, val) { back_post('/ashx/change_admin.ashx', { id: uid, adminid: val }, function () { alert('修改成功!'); }); }
 
+// Catalogue administration: categories, products, shelves and images
+// 目录操作：POST 到处理程序，返回 "1" 时执行 done（默认刷新本页及打开它的页面）
+function cat_post(url, data, done) {
+	$.post(url, data, function (r) {
+		if (r == '1') (done || cat_reload)(); else alert('操作失败!');
+	});
+}
+function cat_reload() {
+	if (window.opener && !window.opener.closed) window.opener.location.reload();
+	location.reload();
+}
+function add_category(url, fid, txt, sty) {
+	if ($.trim($('#' + txt).val()) == '') { alert('请输入分类名称!'); return; }
+	cat_post(url, { fid: fid, name: $('#' + txt).val(), sty: sty });
+}
+function dis_category(url, id) { cat_post(url, { id: id }); }
+function sort_category(url, id, dir) { cat_post(url, { id: id }); }
+function del_category(url, id) { cat_post(url, { id: id }); }
+function sort_product(url, proid, cid, shopPath) { cat_post(url, { proid: proid, cid: cid }); }
+function clear_product(url, proid, cid, sort, shopPath) { cat_post(url, { proid: proid, cid: cid, sort: sort }); }
+function edit_category(url, txt, id) {
+	cat_post(url, { id: id, name: $('#' + txt).val() }, function () {
+		alert('修改成功!');
+		if (window.opener && !window.opener.closed) window.opener.location.reload();
+	});
+}
+function sort_category_son(url, id, dir) { cat_post(url, { id: id }); }
+function del_category_son(url, id) { cat_post(url, { id: id }); }
+// 分类窗口保存：名称、每行商品数，withFid 时连同所属类别
+function save_category(url, id, withFid) {
+	var d = { id: id, name: $('#txt_title').val(), columnnums: $('#sel_column').val() };
+	if (withFid) d.fid = $('#sel_fid').val();
+	cat_post(url, d, function () { alert('保存成功!'); cat_reload(); });
+}
+// 商品窗口：增加一行所属类别，保存，上传与排列图片
+function add_sel() {
+	var row = $('#tbody_sel tr').clone();
+	row.find('select').attr('name', 'sel_cid');
+	$('#table_sel').append(row);
+}
+function edit_product(url, id, cid) {
+	var cids = [];
+	$('#table_sel select').each(function () { cids.push($(this).val()); });
+	$.post(url, {
+		id: id, name: $('#txt_name').val(), price: $('#txt_price').val(), zprice: $('#txt_zprice').val(),
+		brand: $('#txt_brand').val(), prono: $('#txt_prono').val(),
+		field1: $('#txt1').val(), field1_value: $('#txt1_value').val(), field2: $('#txt2').val(), field2_value: $('#txt2_value').val(),
+		field3: $('#txt3').val(), field3_value: $('#txt3_value').val(), content: $('#txt_message').val(), sel_cid: cids.join(',')
+	}, function (r) {
+		if (r > 0) {
+			alert('保存成功!');
+			if (window.opener && !window.opener.closed) window.opener.location.reload();
+			location.href = location.pathname + '?cid=' + cid + '&id=' + r;
+		} else alert('请填写名称并选择所属类别!');
+	});
+}
+function upload_img(url, proid, cid) {
+	var f = $('#upfile')[0];
+	if (proid <= 0) { alert('请先保存商品!'); return; }
+	if (!f.files.length) { alert('请选择图片!'); return; }
+	var d = new FormData();
+	d.append('proid', proid);
+	d.append('cid', cid);
+	d.append('upfile', f.files[0]);
+	$.ajax({ url: url, type: 'POST', data: d, processData: false, contentType: false, success: function (r) {
+		if (r == '1') cat_reload(); else alert('上传失败!');
+	} });
+}
+function up_img(id) { cat_post('/ashx/up_img.ashx', { id: id }); }
+function down_img(id) { cat_post('/ashx/down_img.ashx', { id: id }); }
+function del_img(proid, id, cid) { if (confirm('确实要删除吗？')) cat_post('/ashx/del_img.ashx', { proid: proid, id: id, cid: cid }); }
+// 货架窗口：列出所选分类的商品，点选后换上这一位
+function choose_pro(cid) { $('#ul_choose_pro').load('/ashx/choose_pro.ashx', { cid: cid }); }
+function set_shelf(proid) {
+	cat_post('/ashx/edit_shelf.ashx', { cid: $('#shelf_cid').val(), id: $('#shelf_proid').val(), proid: proid }, function () {
+		alert('修改成功!');
+		if (window.opener && !window.opener.closed) window.opener.location.reload();
+		window.close();
+	});
+}
+
 // The site starts; the storefront jobs work
 // Cart (PublicAscx/Orders.ascx): reloads the cart lines and total from Get_Orders.aspx.
 function orders_reload(shopPath) {
