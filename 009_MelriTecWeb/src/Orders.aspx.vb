@@ -19,7 +19,7 @@ Partial Class Aspx_1_User_Orders
 
     Private Currency As String = config.Currency
     Dim tbl As String = "MelriTec_Orders"
-    Dim localurl As String = "Get_Orders_New.aspx"
+    Dim localurl As String = "User_Orders.aspx"
 
     Dim PageNow As Integer = 1
     Const PageSize = 10

@@ -1,0 +1,65 @@
+Imports Xunit
+
+''' <summary>
+''' User centre (issue 8): a member's orders, order page, profile, messages and password.
+''' </summary>
+<Collection("Site")>
+Public Class UserCentreTests
+	Private ReadOnly site As SiteFixture
+
+	Public Sub New(ByVal site As SiteFixture)
+		Me.site = site
+	End Sub
+
+	''' <summary>A new member (adminid 10) with a unique name; returns the id.</summary>
+	Private Function NewMember(ByVal name As String, ByVal password As String) As Integer
+		Dim md5 As String = BitConverter.ToString(System.Security.Cryptography.MD5.Create().ComputeHash(System.Text.Encoding.UTF8.GetBytes(password))).Replace("-", "").ToLower()
+		site.Exec("insert into MelriTec_users (userName, userPwd, nickname, adminid, sex, email, bday, tel, address, zip) values ('" & name & "', '" & md5 & "', 'nick', 10, '男', 'a@b.c', '1990-05-06 00:00:00', '123', 'addr', '100000')")
+		Return CInt(site.Scalar("select id from MelriTec_users where userName='" & name & "'"))
+	End Function
+
+	Private Shared Function Unique(ByVal prefix As String) As String
+		Return prefix & Guid.NewGuid().ToString("N").Substring(0, 10)
+	End Function
+
+	''' <summary>An order of uid with the given states; returns the id.</summary>
+	Private Function NewOrder(ByVal orders As String, ByVal uid As Integer, ByVal isPay As Integer, ByVal issend As Integer, Optional ByVal deleted As Integer = 0) As Integer
+		site.Exec("insert into MelriTec_Orders (orders, uid, pay, sumprice, Actualprice, dateandtime, issend, isPay, Deleted, name, tel, address, zip, Message) values ('" & orders & "', " & uid & ", '货到付款', 100, 90, '2026-02-01 10:00:00', " & issend & ", " & isPay & ", " & deleted & ", '张三', '555', '路1', '200000', '')")
+		Return CInt(site.Scalar("select max(id) from MelriTec_Orders where orders='" & orders & "'"))
+	End Function
+
+	<Fact>
+	Public Sub MyOrdersListsTheMembersOrdersByStatePagedWithVoidAndDelete()
+		Dim name As String = Unique("mo")
+		Dim uid As Integer = NewMember(name, "pw")
+		For i As Integer = 1 To 11
+			NewOrder(name & "-" & i.ToString("00"), uid, 0, 0)
+		Next
+		Dim first As Integer = CInt(site.Scalar("select min(id) from MelriTec_Orders where orders like '" & name & "-%'"))
+		Dim voided As Integer = NewOrder(name & "-void", uid, 0, 0, 1)
+		NewOrder(name & "-other", uid + 100000, 0, 0)
+		Dim member As Browser = site.SignedIn(name, "pw")
+
+		Dim page1 As String = member.Get("User_Orders.aspx?sty=1")
+		Assert.Contains("待付款订单", page1)
+		Assert.Equal(10, System.Text.RegularExpressions.Regex.Matches(page1, "<tr id=""tr_").Count)
+		Assert.Contains("/User_Orders.aspx?sty=1&amp;pagenow=2", page1)
+		Assert.DoesNotContain(name & "-other", page1)
+		Dim page2 As String = member.Get("User_Orders.aspx?sty=1&pagenow=2")
+		Assert.Contains("<tr id=""tr_" & first & """>", page2)
+		Assert.Contains("window/Orders_info.aspx',{id:" & first & "}", page2)
+		Assert.Contains("User_Orders_Add.aspx?sty=1&id=" & first, page2)
+		Assert.Contains("orders_del(" & first & ")", page2)
+
+		' 作废与删除走列表行调用的 orders_del / del_orders
+		Assert.Equal("1", member.Post("ashx/orders_del.ashx", "id", first.ToString()))
+		Assert.Equal(1L, site.Scalar("select Deleted from MelriTec_Orders where id=" & first))
+		Dim page5 As String = member.Get("User_Orders.aspx?sty=5")
+		Assert.Contains("作废订单列表", page5)
+		Assert.Contains("del_orders(" & voided & ")", page5)
+		Assert.Contains("del_orders(" & first & ")", page5)
+		Assert.Equal("1", member.Post("ashx/del_orders.ashx", "id", voided.ToString()))
+		Assert.Equal(0L, site.Scalar("select count(*) from MelriTec_Orders where id=" & voided))
+	End Sub
+
+End Class
