@@ -62,4 +62,49 @@ Public Class UserCentreTests
 		Assert.Equal(0L, site.Scalar("select count(*) from MelriTec_Orders where id=" & voided))
 	End Sub
 
+	<Fact>
+	Public Sub OrderPageSavesTheConsigneeAndKeepsAReceivedPayment()
+		Dim name As String = Unique("mn")
+		Dim uid As Integer = NewMember(name, "pw")
+		Dim id As Integer = NewOrder(name, uid, 2, 2)
+		Dim member As Browser = site.SignedIn(name, "pw")
+
+		Dim page As String = member.Get("User_Orders_Add.aspx?sty=3&id=" & id)
+		Assert.Contains(name, page)
+		Assert.Contains("<option selected=""selected"" value=""2"">已到账</option>", page)
+		Dim saved As String = member.Postback("User_Orders_Add.aspx?sty=3&id=" & id, "Txt_name", "李四", "Txt_address", "新地址", "Button1", "提交")
+		Assert.Contains("location.href='User_Orders.aspx?sty=3'", saved)
+		Assert.Equal("李四", site.Scalar("select name from MelriTec_Orders where id=" & id))
+		Assert.Equal("新地址", site.Scalar("select address from MelriTec_Orders where id=" & id))
+		Assert.Equal(2L, site.Scalar("select isPay from MelriTec_Orders where id=" & id))
+		Assert.Equal(2L, site.Scalar("select issend from MelriTec_Orders where id=" & id))
+	End Sub
+
+	<Fact>
+	Public Sub AMemberReachesOnlyHisOwnOrders()
+		Dim name As String = Unique("mr")
+		Dim uid As Integer = NewMember(name, "pw")
+		Dim other As Integer = NewOrder(name & "-other", uid + 100000, 0, 0)
+		Dim member As Browser = site.SignedIn(name, "pw")
+
+		member.Get("User_Orders_Add.aspx?sty=1&id=" & other)
+		Assert.Equal(site.BaseUrl, member.LastUrl)
+		member.Post("ashx/orders_del.ashx", "id", other.ToString())
+		Assert.Equal(0L, site.Scalar("select Deleted from MelriTec_Orders where id=" & other))
+	End Sub
+
+	<Fact>
+	Public Sub AnUnpaidOrderOffersOnlyUnpaidOrPaidAndMarkingItPaidSetsThePayTime()
+		Dim name As String = Unique("mu")
+		Dim uid As Integer = NewMember(name, "pw")
+		Dim id As Integer = NewOrder(name, uid, 0, 0)
+		Dim member As Browser = site.SignedIn(name, "pw")
+
+		Dim page As String = member.Get("User_Orders_Add.aspx?sty=1&id=" & id)
+		Assert.DoesNotContain("已到账", page)
+		member.Postback("User_Orders_Add.aspx?sty=1&id=" & id, "Dro_IsPay", "1", "Button1", "提交")
+		Assert.Equal(1L, site.Scalar("select isPay from MelriTec_Orders where id=" & id))
+		Assert.Equal(Now.Year.ToString(), site.Scalar("select substr(PayTime,1,4) from MelriTec_Orders where id=" & id))
+	End Sub
+
 End Class

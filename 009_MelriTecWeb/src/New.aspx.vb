@@ -79,7 +79,6 @@ Partial Class Aspx_1_User_Orders_New
                 Case 2  '已完成
                     Dro_IsSend.Enabled = False
                     Dro_IsPay.Items.FindByValue(2).Selected = True
-                    Dro_IsPay.Items.Remove(Dro_IsPay.Items(2))
             End Select
 
             '是否已发货
