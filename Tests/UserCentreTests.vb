@@ -81,6 +81,23 @@ Public Class UserCentreTests
 	End Sub
 
 	<Fact>
+	Public Sub ProfileSavesTheFormAndRefusesABadBirthday()
+		Dim name As String = Unique("me")
+		Dim uid As Integer = NewMember(name, "pw")
+		Dim member As Browser = site.SignedIn(name, "pw")
+
+		Dim page As String = member.Get("User_Edit.aspx")
+		Assert.Contains("value=""" & name & """", page)
+		Assert.Contains("<option selected=""selected"" value=""男"">", page)
+		Dim saved As String = member.Postback("User_Edit.aspx", "Txt_NickName", "新昵称", "Dro_Sex", "女", "Txt_Email", "x@y.z", "Txt_Bday", "1991-02-03", "Txt_Tel", "888", "Txt_Address", "新址", "Txt_Zip", "300000", "Button1", "提交")
+		Assert.Contains("更改成功", saved)
+		Assert.Equal("新昵称|女|x@y.z|1991-02-03|888|新址|300000", site.Scalar("select nickname||'|'||sex||'|'||email||'|'||substr(bday,1,10)||'|'||tel||'|'||address||'|'||zip from MelriTec_users where id=" & uid))
+
+		Assert.Contains("出生日期填写出错", member.Postback("User_Edit.aspx", "Txt_NickName", "不存", "Txt_Bday", "not a date", "Button1", "提交"))
+		Assert.Equal("新昵称", site.Scalar("select nickname from MelriTec_users where id=" & uid))
+	End Sub
+
+	<Fact>
 	Public Sub AMemberReachesOnlyHisOwnOrders()
 		Dim name As String = Unique("mr")
 		Dim uid As Integer = NewMember(name, "pw")
