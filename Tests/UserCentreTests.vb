@@ -98,6 +98,22 @@ Public Class UserCentreTests
 	End Sub
 
 	<Fact>
+	Public Sub MyMessagesListsTheMembersMessagesWithReplies()
+		Dim name As String = Unique("mm")
+		Dim uid As Integer = NewMember(name, "pw")
+		site.Exec("insert into MelriTec_Guestbook (proid, uid, nickname, title, Content, dateandtime, Re_Content) values (0, " & uid & ", 'nick', '" & name & "-q1', 'c', '2026-03-01 09:00:00', '" & name & "-reply')")
+		site.Exec("insert into MelriTec_Guestbook (proid, uid, nickname, title, Content, dateandtime, Re_Content) values (0, " & uid & ", 'nick', '" & name & "-q2', 'c', '2026-03-02 09:00:00', '')")
+		site.Exec("insert into MelriTec_Guestbook (proid, uid, nickname, title, Content, dateandtime, Re_Content) values (0, " & uid + 100000 & ", 'nick', '" & name & "-other', 'c', '2026-03-02 09:00:00', '')")
+		Dim member As Browser = site.SignedIn(name, "pw")
+
+		Dim page As String = member.Get("User_Message.aspx")
+		Assert.Contains(name & "-q1", page)
+		Assert.Contains("回复：" & name & "-reply", page)
+		Assert.Contains("未回复", page)
+		Assert.DoesNotContain(name & "-other", page)
+	End Sub
+
+	<Fact>
 	Public Sub AMemberReachesOnlyHisOwnOrders()
 		Dim name As String = Unique("mr")
 		Dim uid As Integer = NewMember(name, "pw")

@@ -18,7 +18,7 @@ Partial Class Aspx_1_User_Message
     Public ShopPath As String = config.ShopPath
 
     Private tbl As String = "MelriTec_Guestbook"
-    Private localurl As String = "Get_Message.aspx"
+    Private localurl As String = "User_Message.aspx"
     Dim PageNow As Integer = 1
     Const PageSize As Integer = 10
 
