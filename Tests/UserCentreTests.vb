@@ -114,6 +114,31 @@ Public Class UserCentreTests
 	End Sub
 
 	<Fact>
+	Public Sub PasswordChecksTheOldOneAndTheRepeatThenOnlyTheNewOneSignsIn()
+		Dim name As String = Unique("mp")
+		NewMember(name, "old1")
+		Dim member As Browser = site.SignedIn(name, "old1")
+
+		Assert.Contains("原密码输入错误", member.Postback("User_Pwd.aspx", "Txt_Pwd0", "wrong", "Txt_Pwd1", "new1", "Txt_Pwd2", "new1", "Button1", "提交"))
+		Assert.Contains("两次输入的密码不相同", member.Postback("User_Pwd.aspx", "Txt_Pwd0", "old1", "Txt_Pwd1", "new1", "Txt_Pwd2", "new2", "Button1", "提交"))
+		Assert.Equal("1", site.NewBrowser().Post("ashx/login.ashx", "userName", name, "userPwd", "old1"))
+		Assert.Contains("修改成功", member.Postback("User_Pwd.aspx", "Txt_Pwd0", "old1", "Txt_Pwd1", " new1 ", "Txt_Pwd2", " new1 ", "Button1", "提交"))
+		Assert.Equal("0", site.NewBrowser().Post("ashx/login.ashx", "userName", name, "userPwd", "old1"))
+		Assert.Equal("1", site.NewBrowser().Post("ashx/login.ashx", "userName", name, "userPwd", "new1"))
+	End Sub
+
+	<Fact>
+	Public Sub AVisitorIsTurnedAwayFromEveryUserCentrePage()
+		Dim id As Integer = NewOrder(Unique("mv"), 1, 0, 0)
+		For Each url As String In {"User_Orders.aspx?sty=1", "User_Orders_Add.aspx?sty=1&id=" & id, "User_Edit.aspx", "User_Message.aspx", "User_Pwd.aspx"}
+			Dim visitor As Browser = site.NewBrowser()
+			Dim page As String = visitor.Get(url)
+			Assert.Equal(site.BaseUrl, visitor.LastUrl)
+			Assert.DoesNotContain("Button1", page)
+		Next
+	End Sub
+
+	<Fact>
 	Public Sub AMemberReachesOnlyHisOwnOrders()
 		Dim name As String = Unique("mr")
 		Dim uid As Integer = NewMember(name, "pw")
