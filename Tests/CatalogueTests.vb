@@ -111,4 +111,46 @@ Public Class CatalogueTests
 		Assert.Equal("0", admin.Post("ashx/del_category.ashx", "id", top.ToString()))
 	End Sub
 
+	<Fact>
+	Public Sub AdminProductListShowsACategoryWithItsSubCategoriesPagedAndSearched()
+		Dim admin As Browser = site.SignedIn("admin", "admin123")
+		Dim top As Integer = AddCategory(admin, 0, Unique("List"))
+		Dim son As Integer = AddCategory(admin, top, Unique("Sub"))
+		site.Exec("update MelriTec_Category set ColumnNums=3 where id=" & top)
+		Dim mark As String = Unique("Item")
+		Dim inSon As Integer = AddProduct(mark & "son", son, 0)
+		For i As Integer = 1 To 15
+			AddProduct(mark & "n" & i, top, i)
+		Next
+		Dim page As String = admin.Get("Get_List.aspx?Cid=" & top)
+		Assert.Contains("id=""li_" & inSon & """", page)
+		Assert.Contains("showWin('url','/window/edit_product.aspx',{cid:" & top & ",id:" & inSon & ",pagenow:1},600)", page)
+		Assert.Contains("sort_product('/ashx/down_product.ashx'," & inSon & "," & top & ",'/')", page)
+		Assert.Contains("showWin('url','/window/edit_category_list.aspx',{cid:" & top & ",action:'product'},600)", page)
+		Assert.Contains("Get_List.aspx?Cid=" & top & "&amp;keys=&amp;pagenow=2", page)
+		Assert.DoesNotContain(mark & "n15<", page)
+		Assert.Contains(mark & "n15<", admin.Get("Get_List.aspx?Cid=" & top & "&Pagenow=2"))
+		' 关键字只留下相符的商品；没有分类时为全店搜索
+		page = admin.Get("Get_List.aspx?Cid=" & top & "&keys=" & mark & "son")
+		Assert.Contains("id=""li_" & inSon & """", page)
+		Assert.DoesNotContain(mark & "n1<", page)
+		Assert.Contains("搜索结果", admin.Get("Get_List.aspx?keys=" & mark & "son"))
+	End Sub
+
+	<Fact>
+	Public Sub OlderListIncludesSubCategoriesAndProductDetailShowsTheProduct()
+		Dim admin As Browser = site.SignedIn("admin", "admin123")
+		Dim top As Integer = AddCategory(admin, 0, Unique("Old"))
+		Dim son As Integer = AddCategory(admin, top, Unique("Sub"))
+		Dim name As String = Unique("Deep")
+		Dim proid As Integer = AddProduct(name, son, 0)
+		Dim page As String = admin.Get("Get_Product.aspx?cid=" & top)
+		Assert.Contains("id=""li_" & proid & """", page)
+		Assert.Contains("window/edit_product.aspx',{cid:" & top & ",id:" & proid & ",pagenow:1}", page)
+		page = admin.Get("Get_product_info.aspx?cid=" & son & "&proid=" & proid)
+		Assert.Contains("<h3>" & name & "</h3>", page)
+		Assert.Contains("<span class=""money"">￥10</span>", page)
+		Assert.Contains("showWin('url','/window/edit_product.aspx',{cid:" & son & ",id:" & proid & "},624)", page)
+	End Sub
+
 End Class

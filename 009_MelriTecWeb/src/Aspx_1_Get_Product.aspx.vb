@@ -71,7 +71,7 @@ Partial Class Aspx_1_Get_Product
         End Select
         Dim where As String = "1=1"
         Dim str As String = cid.ToString
-        Dim ds_category As DataSet = Bll_Category.GetList("'|' + path + '|' like '|" & cid.ToString & "|'")
+        Dim ds_category As DataSet = Bll_Category.GetList("'|' + path + '|' like '%|" & cid.ToString & "|%'")
         For i = 0 To ds_category.Tables(0).Rows.Count - 1
             str = str & "," & ds_category.Tables(0).Rows(i)("id")
         Next
@@ -160,8 +160,6 @@ Partial Class Aspx_1_Get_Product
                     End If
 
                 End Select
-            Else
-                j = j - 1
             End If
         Next
         PageEnd1.homepage = ShopPath & "Get_List.aspx"

@@ -253,8 +253,6 @@ Partial Class Aspx_1_Get_List
                             strtmp.Append("<div class=""clear""></div>")
                         End If
                 End Select
-            Else
-                j = j - 1
             End If
         Next
 
