@@ -1,3 +1,6 @@
+Imports System.IO
+Imports System.Net
+Imports System.Net.Http
 Imports Xunit
 
 ''' <summary>
@@ -36,6 +39,20 @@ Public Class CatalogueTests
 	Private Function Sort(ByVal cid As Integer, ByVal proid As Integer) As Integer
 		Return Id("select sort from MelriTec_Sort where cid=" & cid & " and proid=" & proid)
 	End Function
+
+	''' <summary>以管理员身份把文件作为 upfile 上传到 upload_img.ashx（商品窗口的上传）</summary>
+	Private Function Upload(ByVal proid As Integer, ByVal fileName As String, ByVal bytes As Byte()) As String
+		Dim client As New HttpClient(New HttpClientHandler() With {.CookieContainer = New CookieContainer()}) With {.BaseAddress = New Uri(site.BaseUrl)}
+		Dim login As New FormUrlEncodedContent(New Dictionary(Of String, String) From {{"userName", "admin"}, {"userPwd", "admin123"}})
+		Assert.Equal("1", client.PostAsync("ashx/login.ashx", login).Result.Content.ReadAsStringAsync().Result)
+		Dim form As New MultipartFormDataContent()
+		form.Add(New StringContent(proid.ToString()), "proid")
+		form.Add(New ByteArrayContent(bytes), "upfile", fileName)
+		Return client.PostAsync("ashx/upload_img.ashx", form).Result.Content.ReadAsStringAsync().Result
+	End Function
+
+	''' <summary>1×1 的 GIF 图片</summary>
+	Private Shared ReadOnly Gif As Byte() = Convert.FromBase64String("R0lGODlhAQABAIAAAP///wAAACH5BAEAAAAALAAAAAABAAEAAAICRAEAOw==")
 
 	<Fact>
 	Public Sub AVisitorIsTurnedAwayFromTheAdminPagesAndHandlers()
@@ -151,6 +168,159 @@ Public Class CatalogueTests
 		Assert.Contains("<h3>" & name & "</h3>", page)
 		Assert.Contains("<span class=""money"">￥10</span>", page)
 		Assert.Contains("showWin('url','/window/edit_product.aspx',{cid:" & son & ",id:" & proid & "},624)", page)
+	End Sub
+
+	<Fact>
+	Public Sub CategoryWindowRenamesAndSortsDeletesAndAddsSubCategories()
+		Dim admin As Browser = site.SignedIn("admin", "admin123")
+		Dim top As Integer = AddCategory(admin, 0, Unique("Win"))
+		Dim a As Integer = AddCategory(admin, top, Unique("A"))
+		Dim b As Integer = AddCategory(admin, top, Unique("B"))
+		Dim page As String = admin.Get("window/edit_category.aspx?cid=" & top)
+		Assert.Contains("edit_category('/ashx/edit_category.ashx','txt_title'," & top & ")", page)
+		Assert.Contains("id=""txt_title_" & b & """", page)
+		Assert.Contains("del_category_son('/ashx/del_category.ashx'," & a & ")", page)
+		Dim name As String = Unique("Renamed")
+		Assert.Equal("1", admin.Post("ashx/edit_category.ashx", "id", top.ToString(), "name", name))
+		Assert.Equal("1", admin.Post("ashx/edit_category.ashx", "id", a.ToString(), "name", name & "a"))
+		Assert.Contains("value=""" & name & """", admin.Get("window/edit_category.aspx?cid=" & top))
+		Assert.Equal("1", admin.Post("ashx/up_category.ashx", "id", b.ToString()))
+		page = admin.Get("window/edit_category.aspx?cid=" & top)
+		Assert.True(page.IndexOf("id=""li_" & b & """") < page.IndexOf("id=""li_" & a & """"))
+		Assert.Equal("1", admin.Post("ashx/del_category.ashx", "id", a.ToString()))
+		Dim c As Integer = AddCategory(admin, top, Unique("C"))
+		Assert.Equal(top & "|" & c, site.Scalar("select Path from MelriTec_Category where id=" & c))
+		Assert.Equal(2, Id("select Depth from MelriTec_Category where id=" & c))
+		page = admin.Get("window/edit_category.aspx?cid=" & top)
+		Assert.DoesNotContain("id=""li_" & a & """", page)
+		Assert.Contains("id=""li_" & c & """", page)
+		Assert.Contains("<li id=""li_category_" & c & """>", admin.Get("Get.aspx"))
+	End Sub
+
+	<Fact>
+	Public Sub ShelfCategoryWindowSavesNameParentAndRowSize()
+		Dim admin As Browser = site.SignedIn("admin", "admin123")
+		Dim shelf As Integer = AddCategory(admin, 0, Unique("Shelf"), 1)
+		AddProduct(Unique("Pro"), shelf, 0)
+		Dim page As String = admin.Get("window/edit_category_son.aspx?cid=" & shelf)
+		Assert.Contains("<td>1 件</td>", page)
+		Assert.Contains("<option value='" & shelf & "' >", page)
+		Assert.Contains("$('#sel_column').val('5')", page)
+		Dim name As String = Unique("Rack")
+		Assert.Equal("1", admin.Post("ashx/save_category.ashx", "id", shelf.ToString(), "name", name, "fid", "0", "columnnums", "3"))
+		Assert.Equal(3, Id("select ColumnNums from MelriTec_Category where id=" & shelf))
+		page = admin.Get("Get.aspx")
+		Assert.Contains("<div id=""div_category_" & shelf & """>" & name & "</div>", page)
+		Assert.Contains("width=""170px""", page)
+		' 把自己选作上级、其他每行数都不改；选另一个分类作上级时路径随之改变
+		Dim top As Integer = AddCategory(admin, 0, Unique("Top"))
+		Assert.Equal("1", admin.Post("ashx/save_category.ashx", "id", shelf.ToString(), "name", name, "fid", shelf.ToString(), "columnnums", "4"))
+		Assert.Equal(0, Id("select fid from MelriTec_Category where id=" & shelf))
+		Assert.Equal(3, Id("select ColumnNums from MelriTec_Category where id=" & shelf))
+		Assert.Equal("1", admin.Post("ashx/save_category.ashx", "id", shelf.ToString(), "name", name, "fid", top.ToString(), "columnnums", "3"))
+		Assert.Equal(top & "|" & shelf, site.Scalar("select Path from MelriTec_Category where id=" & shelf))
+	End Sub
+
+	<Fact>
+	Public Sub CategoryListWindowEditsTheCategoryOrStartsANewProduct()
+		Dim admin As Browser = site.SignedIn("admin", "admin123")
+		Dim cid As Integer = AddCategory(admin, 0, Unique("Cl"))
+		Dim page As String = admin.Get("window/edit_category_list.aspx?cid=" & cid & "&action=category")
+		Assert.Contains("save_category('/ashx/save_category.ashx'," & cid & ",false)", page)
+		Assert.Contains("<div style=""display:none;"">" & vbLf & vbTab & "<div class=""title01"">添加商品", page)
+		page = admin.Get("window/edit_category_list.aspx?cid=" & cid & "&action=product")
+		Assert.Contains("<option value='" & cid & "' selected>", page)
+		Assert.Contains("window/edit_product.aspx?cid='+$('#sel_cid').val()", page)
+		Dim name As String = Unique("Cl")
+		Assert.Equal("1", admin.Post("ashx/save_category.ashx", "id", cid.ToString(), "name", name, "columnnums", "3"))
+		Assert.Equal(name, site.Scalar("select Name from MelriTec_Category where id=" & cid))
+		Assert.Equal(3, Id("select ColumnNums from MelriTec_Category where id=" & cid))
+	End Sub
+
+	<Fact>
+	Public Sub ProductWindowSavesTheProductFilesItAndManagesItsImages()
+		Dim admin As Browser = site.SignedIn("admin", "admin123")
+		Dim cid As Integer = AddCategory(admin, 0, Unique("Pw"))
+		Dim shelf As Integer = AddCategory(admin, 0, Unique("PwShelf"), 1)
+		Dim page As String = admin.Get("window/edit_product.aspx?cid=" & cid)
+		Assert.Contains("<option value='" & cid & "' selected>", page)
+		Assert.Contains("edit_product('/ashx/edit_product.ashx',-1," & cid & ")", page)
+		Dim name As String = Unique("Pw")
+		Dim proid As Integer = CInt(admin.Post("ashx/edit_product.ashx", "id", "-1", "name", name, "price", "99", "zprice", "120", "brand", "Acme", "prono", "X-1",
+			"field1", "Color", "field1_value", "Red", "field2", "", "field2_value", "", "field3", "Size", "field3_value", "L", "content", "<p>Hi</p>", "sel_cid", cid & "," & shelf & ",0"))
+		Assert.Equal(cid & "," & shelf, site.Scalar("select Cid from MelriTec_Product where id=" & proid))
+		Assert.Equal(99, Id("select price from MelriTec_Product where id=" & proid))
+		Assert.Equal(2, Id("select count(*) from MelriTec_Sort where proid=" & proid))
+		Assert.Contains("id=""li_" & proid & """", admin.Get("Get_List.aspx?Cid=" & cid))
+		Assert.Contains("id=""li_" & proid & """", admin.Get("Get.aspx"))
+		page = admin.Get("window/edit_product.aspx?cid=" & cid & "&id=" & proid)
+		Assert.Contains("value=""Red""", page)
+		Assert.Contains("&lt;p&gt;Hi&lt;/p&gt;</textarea>", page)
+		Assert.Contains("<option value='" & shelf & "' selected>", page)
+		' 去掉货架，只留在分类中
+		Assert.Equal(proid.ToString(), admin.Post("ashx/edit_product.ashx", "id", proid.ToString(), "name", name, "price", "89", "sel_cid", cid.ToString()))
+		Assert.Equal(0, Id("select count(*) from MelriTec_Sort where proid=" & proid & " and cid=" & shelf))
+		Assert.Equal(89, Id("select price from MelriTec_Product where id=" & proid))
+
+		' 图片：上传两张（原图与 S、M、L 缩略图），下移、删除
+		Assert.Equal("1", Upload(proid, "a.gif", Gif))
+		Assert.Equal("1", Upload(proid, "b.gif", Gif))
+		Dim first As Integer = Id("select id from MelriTec_Img where proid=" & proid & " order by id")
+		Dim second As Integer = Id("select id from MelriTec_Img where proid=" & proid & " order by id desc")
+		Dim url As String = CStr(site.Scalar("select imgurl from MelriTec_Img where id=" & first))
+		Assert.StartsWith("/UpFile/", url)
+		For Each size As String In {"", "_S", "_M", "_L"}
+			Assert.True(File.Exists(Path.Combine(site.Root, "UpFile", Path.GetFileNameWithoutExtension(url) & size & ".gif")), size)
+		Next
+		page = admin.Get("window/edit_product.aspx?cid=" & cid & "&id=" & proid)
+		Assert.Contains("<img id=""img0"" value=""" & first & """", page)
+		Assert.Contains("down_img(" & first & ")", page)
+		Assert.Contains("src=""/./UpFile/" & Path.GetFileNameWithoutExtension(url) & "_S.gif""", admin.Get("Get_List.aspx?Cid=" & cid))
+		Assert.Equal("1", admin.Post("ashx/down_img.ashx", "id", first.ToString()))
+		Assert.Contains("<img id=""img0"" value=""" & second & """", admin.Get("window/edit_product.aspx?cid=" & cid & "&id=" & proid))
+		Assert.Equal("1", admin.Post("ashx/up_img.ashx", "id", first.ToString()))
+		Assert.Equal("1", admin.Post("ashx/del_img.ashx", "proid", proid.ToString(), "id", first.ToString(), "cid", cid.ToString()))
+		Assert.Equal(0, Id("select count(*) from MelriTec_Img where id=" & first))
+		Assert.False(File.Exists(Path.Combine(site.Root, "UpFile", Path.GetFileNameWithoutExtension(url) & "_S.gif")))
+	End Sub
+
+	<Fact>
+	Public Sub ProductNeedsANameACategoryAndAnImageFile()
+		Dim admin As Browser = site.SignedIn("admin", "admin123")
+		Dim cid As Integer = AddCategory(admin, 0, Unique("Rule"))
+		Dim name As String = Unique("Rule")
+		Assert.Equal("0", admin.Post("ashx/edit_product.ashx", "id", "-1", "name", name, "sel_cid", "0"))
+		Assert.Equal("0", admin.Post("ashx/edit_product.ashx", "id", "-1", "name", " ", "sel_cid", cid.ToString()))
+		Assert.Equal(0, Id("select count(*) from MelriTec_Product where name='" & name & "'"))
+		Dim proid As Integer = AddProduct(name, cid, 0)
+		Assert.Equal("0", Upload(proid, "note.txt", Text.Encoding.ASCII.GetBytes("not an image")))
+		Assert.Equal("0", Upload(-1, "a.gif", Gif))
+		Assert.Equal(0, Id("select count(*) from MelriTec_Img where proid=" & proid))
+	End Sub
+
+	<Fact>
+	Public Sub ShelfWindowPutsAnotherProductOnTheSlot()
+		Dim admin As Browser = site.SignedIn("admin", "admin123")
+		Dim cid As Integer = AddCategory(admin, 0, Unique("From"))
+		Dim shelf As Integer = AddCategory(admin, 0, Unique("OnShelf"), 1)
+		Dim old As Integer = AddProduct(Unique("Old"), cid, 0)
+		site.Exec("insert into MelriTec_Sort(cid,proid,sort,sty) values(" & shelf & "," & old & ",0,0)")
+		site.Exec("update MelriTec_Product set Cid='" & cid & "," & shelf & "' where id=" & old)
+		Dim name As String = Unique("New")
+		Dim pick As Integer = AddProduct(name, cid, 1)
+		Dim page As String = admin.Get("window/edit_shelf.aspx?cid=" & shelf & "&id=" & old)
+		Assert.Contains("onchange=""javascript:choose_pro($('#sel_cid').val())""", page)
+		Assert.Contains("<option value='" & cid & "' >", page)
+		Assert.DoesNotContain("<option value='" & shelf & "' ", page)
+		Assert.Contains("<a href=""javascript:"" onclick=""set_shelf(" & pick & ")"">" & name & "</a>", admin.Post("ashx/choose_pro.ashx", "cid", cid.ToString()))
+		Assert.Equal("1", admin.Post("ashx/edit_shelf.ashx", "cid", shelf.ToString(), "id", old.ToString(), "proid", pick.ToString()))
+		page = admin.Get("Get.aspx")
+		Assert.Contains("id=""li_" & pick & """", page)
+		Assert.DoesNotContain("id=""li_" & old & """", page)
+		Assert.Equal(cid.ToString(), site.Scalar("select Cid from MelriTec_Product where id=" & old))
+		Assert.Equal(shelf & "," & cid, site.Scalar("select Cid from MelriTec_Product where id=" & pick))
+		' 已在货架上的商品不能再放一次
+		Assert.Equal("0", admin.Post("ashx/edit_shelf.ashx", "cid", shelf.ToString(), "id", pick.ToString(), "proid", pick.ToString()))
 	End Sub
 
 End Class
