@@ -93,6 +93,21 @@ Public Class AppearanceTests
 		Assert.Equal(1L, site.Scalar("select count(*) from MelriTec_Product where id=" & id & " and Url is null"))
 	End Sub
 
+	<Fact>
+	Public Sub LogoAndBannerUploadsReplaceTheHomePageImages()
+		Dim home As String = site.NewBrowser().Get("Default.aspx")
+		For Each up As String() In {New String() {"edit_logo", "img_logo", "logo.jpg"}, New String() {"edit_banner", "img_banner", "flash01.jpg"}}
+			Dim bytes As Byte() = Gif.Concat(Guid.NewGuid().ToByteArray()).ToArray()
+			Assert.Equal("1", AdminUpload("ashx/" & up(0) & ".ashx", bytes))
+			Assert.Equal(bytes, File.ReadAllBytes(Path.Combine(site.Root, "Css", "default", "img", up(2))))
+			Assert.Matches("<img[^>]*src=""/Css/default/img/" & up(2) & """[^>]*id=""" & up(1) & """|<img id=""" & up(1) & """ src=""/Css/default/img/" & up(2) & """", home)
+			Assert.Equal(bytes, New HttpClient().GetByteArrayAsync(site.BaseUrl & "Css/default/img/" & up(2)).Result)
+			Assert.Contains("src=""/Css/default/img/" & up(2) & """", site.SignedIn("admin", "admin123").Get("window/" & up(0) & ".aspx"))
+		Next
+		' 没有选择文件时不改动图片
+		Assert.Equal("0", AdminUpload("ashx/edit_logo.ashx", Nothing))
+	End Sub
+
 	''' <summary>1×1 的 GIF 图片</summary>
 	Private Shared ReadOnly Gif As Byte() = Convert.FromBase64String("R0lGODlhAQABAIAAAAAAAP///yH5BAEAAAAALAAAAAABAAEAAAICRAEAOw==")
 

@@ -51,6 +51,17 @@ function del(id) {
 		} else alert('删除失败!');
 	});
 }
+// Logo、Banner 窗口：上传图片后刷新图片 imgid
+function edit_style_img(url, imgid) {
+	var data = new FormData();
+	if ($('#fileToUpload')[0].files.length > 0) data.append('fileToUpload', $('#fileToUpload')[0].files[0]);
+	$.ajax({ url: url, type: 'POST', data: data, processData: false, contentType: false, success: function (r) {
+		if (r == '1') {
+			$('#' + imgid).attr('src', $('#' + imgid).attr('src').split('?')[0] + '?' + new Date().getTime());
+			if (window.opener) window.opener.location.reload();
+		} else alert('上传失败!');
+	} });
+}
 
 // Back office: information pages, messages, orders, payment methods, members
 // 后台操作：POST 到处理程序，返回 "1" 时执行 done

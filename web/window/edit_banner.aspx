@@ -1,0 +1,13 @@
+<%@ Page Language="C#" AutoEventWireup="false" Inherits="MelriTec.Web.Aspx_1_Window_Edit_Banner" %>
+<%@ Register Src="~/PublicAscx/Header.ascx" TagName="Header" TagPrefix="uc1" %>
+<!DOCTYPE html>
+<html>
+<uc1:Header ID="Header1" runat="server" Title="更换 Banner" IsGet="1" />
+<body>
+<form id="form1" runat="server">
+<p><img id="img_banner" src="<%= ImgPath %>img/flash01.jpg" alt="Banner" /></p>
+<p><input id="fileToUpload" name="fileToUpload" type="file" size="45" class="input315_19" />
+<input type="button" class="button01" value="上传" onclick="edit_style_img('<%= ShopPath %>ashx/edit_banner.ashx','img_banner')" /></p>
+</form>
+</body>
+</html>
