@@ -108,6 +108,23 @@ Public Class AppearanceTests
 		Assert.Equal("0", AdminUpload("ashx/edit_logo.ashx", Nothing))
 	End Sub
 
+	<Fact>
+	Public Sub FooterAndIcpWindowsSaveTheTextOfEveryFooter()
+		Dim admin As Browser = site.SignedIn("admin", "admin123")
+		Dim key As String = "关于" & Guid.NewGuid().ToString("N").Substring(0, 6)
+		Dim fooder As String = "<b>" & key & "</b>"
+		Dim icp As String = "京ICP备" & New Random().Next(10000, 99999) & "号"
+		Assert.Equal("1", admin.Post("ashx/edit_fooder.ashx", "fooder", fooder))
+		Assert.Equal("1", admin.Post("ashx/edit_icp.ashx", "icp", icp))
+		Assert.Equal(fooder, site.Scalar("select fooder from MelriTec_Config order by id desc"))
+		Assert.Equal(icp, site.Scalar("select icp from MelriTec_Config order by id desc"))
+		Assert.Contains("&lt;b&gt;" & key & "&lt;/b&gt;</textarea>", admin.Get("window/edit_fooder.aspx"))
+		Assert.Contains("value=""" & icp & """", admin.Get("window/edit_icp.aspx"))
+		Dim home As String = site.NewBrowser().Get("Default.aspx")
+		Assert.Contains("<div class=""footer_text"">" & fooder, home)
+		Assert.Contains(icp & "</div>", home)
+	End Sub
+
 	''' <summary>1×1 的 GIF 图片</summary>
 	Private Shared ReadOnly Gif As Byte() = Convert.FromBase64String("R0lGODlhAQABAIAAAAAAAP///yH5BAEAAAAALAAAAAABAAEAAAICRAEAOw==")
 

@@ -27,6 +27,8 @@ function save_style(url, data) {
 function edit_notice(url) { save_style(url, { title: $('#txt_title').val(), notice: $('#txt_notice').val() }); }
 function edit_tips(url) { save_style(url, { title: $('#txt_title').val(), tips: $('#txt_tips').val() }); }
 function edit_brand(url) { save_style(url, { title: $('#txt_title').val() }); }
+function edit_fooder(url) { save_style(url, { fooder: $('#txt_fooder').val() }); }
+function edit_icp(url) { save_style(url, { icp: $('#txt_icp').val() }); }
 // 品牌窗口：上传品牌 Logo 并保存链接（id 为 0 时新增品牌）
 function ajaxFileUpload(id) {
 	var data = new FormData();
