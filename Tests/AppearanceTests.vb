@@ -125,6 +125,39 @@ Public Class AppearanceTests
 		Assert.Contains(icp & "</div>", home)
 	End Sub
 
+	<Fact>
+	Public Sub SettingsPageSavesTheSiteAndClosingSendsVisitorsToTheErrorPage()
+		Dim columns As String() = {"sitename", "url", "Currency", "keywords", "copyright", "Title", "Description", "isclose", "closetips"}
+		Dim before As New Dictionary(Of String, String)
+		For Each c As String In columns
+			before(c) = Convert.ToString(site.Scalar("select " & c & " from MelriTec_Config order by id desc"))
+		Next
+		Dim admin As Browser = site.SignedIn("admin", "admin123")
+		Dim tips As String = "维护中" & Guid.NewGuid().ToString("N").Substring(0, 6)
+		Try
+			Assert.Equal("1", admin.Post("ashx/edit_config.ashx", "sitename", "小店", "url", "http://shop.example/", "currency", "$", "keywords", "关键字", "copyright", "版权",
+				"title", "商店标题", "description", "描述", "isclose", "1", "closetips", tips))
+			Assert.Equal("$", site.Scalar("select Currency from MelriTec_Config order by id desc"))
+			Assert.Equal(tips, site.Scalar("select closetips from MelriTec_Config order by id desc"))
+			' 表单按值选中保存的货币和状态
+			Dim page As String = admin.Get("Get_Config.aspx")
+			Assert.Contains("<option selected=""selected"" value=""$"">", page)
+			Assert.Contains("value=""1"" checked=""checked""", page)
+			Assert.Contains("value=""商店标题""", page)
+			Dim visitor As String = site.NewBrowser().Get("Default.aspx")
+			Assert.StartsWith("<script>parent.location.href='/Error.aspx?Error_Str=" & System.Web.HttpUtility.UrlEncode(tips) & "'</script>", visitor)
+			Assert.Contains(tips, site.NewBrowser().Get("Error.aspx?Error_Str=" & System.Web.HttpUtility.UrlEncode(tips)))
+			' 管理页面与窗口不受关闭影响
+			Assert.DoesNotContain("Error.aspx", admin.Get("Get.aspx"))
+			Assert.DoesNotContain("Error.aspx", admin.Get("window/edit_notice.aspx"))
+		Finally
+			For Each c As String In columns
+				site.Exec("update MelriTec_Config set " & c & "='" & before(c).Replace("'", "''") & "'")
+			Next
+		End Try
+		Assert.DoesNotContain("Error.aspx", site.NewBrowser().Get("Default.aspx"))
+	End Sub
+
 	''' <summary>1×1 的 GIF 图片</summary>
 	Private Shared ReadOnly Gif As Byte() = Convert.FromBase64String("R0lGODlhAQABAIAAAAAAAP///yH5BAEAAAAALAAAAAABAAEAAAICRAEAOw==")
 

@@ -29,6 +29,12 @@ function edit_tips(url) { save_style(url, { title: $('#txt_title').val(), tips: 
 function edit_brand(url) { save_style(url, { title: $('#txt_title').val() }); }
 function edit_fooder(url) { save_style(url, { fooder: $('#txt_fooder').val() }); }
 function edit_icp(url) { save_style(url, { icp: $('#txt_icp').val() }); }
+// 网站设置（Get_Config.aspx）
+function edit_config(url) {
+	save_style(url, { sitename: $('#txt_sitename').val(), url: $('#txt_url').val(), currency: $('#sel_currency').val(), keywords: $('#txt_keywords').val(),
+		copyright: $('#txt_copyright').val(), title: $('#txt_title').val(), description: $('#txt_description').val(),
+		isclose: $('input[name=Rad_IsClose]:checked').val(), closetips: $('#area_closetips').val() });
+}
 // 品牌窗口：上传品牌 Logo 并保存链接（id 为 0 时新增品牌）
 function ajaxFileUpload(id) {
 	var data = new FormData();
