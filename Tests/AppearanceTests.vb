@@ -158,6 +158,30 @@ Public Class AppearanceTests
 		Assert.DoesNotContain("Error.aspx", site.NewBrowser().Get("Default.aspx"))
 	End Sub
 
+	<Fact>
+	Public Sub TemplatePageChoosesTheShopStyle()
+		Dim name As String = "模版" & Guid.NewGuid().ToString("N").Substring(0, 6)
+		site.Exec("insert into MelriTec_Style (templates, Nickname, Title_Notice, Notice, Title_Tips, Tips, Title_brannd, DisBrand, Imgurl) values ('default', '" & name & "', '" & name & "公告', '', '', '', '', 1, '')")
+		Dim id As String = site.Scalar("select id from MelriTec_Style where Nickname='" & name & "'").ToString()
+		Dim styleBefore As Object = site.Scalar("select StyleID from MelriTec_Config order by id desc")
+		Dim adminStyleBefore As Object = site.Scalar("select styleid from MelriTec_users where userName='admin'")
+		Dim admin As Browser = site.SignedIn("admin", "admin123")
+		Try
+			Assert.Contains("choose(" & id & ")", admin.Get("Get_template.aspx"))
+			Assert.NotEqual("1", site.NewBrowser().Post("ashx/choose_template.ashx", "id", id))
+			Assert.Equal("0", admin.Post("ashx/choose_template.ashx", "id", "99999"))
+			Assert.Equal(styleBefore, site.Scalar("select StyleID from MelriTec_Config order by id desc"))
+			Assert.Equal("1", admin.Post("ashx/choose_template.ashx", "id", id))
+			Assert.Equal(CLng(id), site.Scalar("select StyleID from MelriTec_Config order by id desc"))
+			Assert.Contains("<span id=""Lab_name"">" & name & "</span>", admin.Get("Get_template.aspx"))
+			Assert.Contains(name & "公告", site.NewBrowser().Get("Default.aspx"))
+			Assert.Contains(name & "公告", admin.Get("Get.aspx"))
+		Finally
+			site.Exec("update MelriTec_Config set StyleID=" & styleBefore)
+			site.Exec("update MelriTec_users set styleid=" & adminStyleBefore & " where userName='admin'")
+		End Try
+	End Sub
+
 	''' <summary>1×1 的 GIF 图片</summary>
 	Private Shared ReadOnly Gif As Byte() = Convert.FromBase64String("R0lGODlhAQABAIAAAAAAAP///yH5BAEAAAAALAAAAAABAAEAAAICRAEAOw==")
 

@@ -70,6 +70,13 @@ function edit_style_img(url, imgid) {
 		} else alert('上传失败!');
 	} });
 }
+// 模版（Get_template.aspx）：选用风格 id
+function choose(id) {
+	if (!confirm('确实要使用此模版吗？')) return;
+	$.post('/ashx/choose_template.ashx', { id: id }, function (r) {
+		if (r == '1') location.reload(); else alert('操作失败!');
+	});
+}
 
 // Back office: information pages, messages, orders, payment methods, members
 // 后台操作：POST 到处理程序，返回 "1" 时执行 done
