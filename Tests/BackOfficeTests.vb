@@ -118,4 +118,23 @@ Public Class BackOfficeTests
 		Assert.Equal(0, Id("select count(*) from MelriTec_Ordersinfo where ordersid=" & oid))
 	End Sub
 
+	<Fact>
+	Public Sub PaymentMethodsAreAddedEditedAndDeleted()
+		Dim admin As Browser = site.SignedIn("admin", "admin123")
+		Dim pay As String = Unique("Bank ")
+		Assert.Contains("添加成功", admin.Postback("Get_Pay_Add.aspx", "Txt_Pay", pay, "Txt_Sort", "3", "Button1", "保存"))
+		Dim pid As Integer = Id("select id from MelriTec_Pay where pay='" & pay & "'")
+		Assert.Contains("<td>" & pay & "</td>", admin.Get("Get_Pay.aspx"))
+		Assert.Contains("value=""" & pay & """", admin.Get("Get_Pay_Add.aspx?id=" & pid))
+
+		Assert.Contains("修改成功", admin.Postback("Get_Pay_Add.aspx?id=" & pid, "Txt_Pay", pay & "'s", "Txt_Sort", "7", "Button1", "保存"))
+		Assert.Equal(pay & "'s", site.Scalar("select pay from MelriTec_Pay where id=" & pid))
+		Assert.Equal(7L, site.Scalar("select sort from MelriTec_Pay where id=" & pid))
+		Assert.Contains("value=""" & pay & "'s""", site.NewBrowser().Get("Get_Orders.aspx"))
+
+		Assert.Equal("1", admin.Post("ashx/pay_del.ashx", "id", pid.ToString()))
+		Assert.Equal(0, Id("select count(*) from MelriTec_Pay where id=" & pid))
+		Assert.DoesNotContain(pay, site.NewBrowser().Get("Get_Orders.aspx"))
+	End Sub
+
 End Class
