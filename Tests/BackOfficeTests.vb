@@ -137,4 +137,88 @@ Public Class BackOfficeTests
 		Assert.DoesNotContain(pay, site.NewBrowser().Get("Get_Orders.aspx"))
 	End Sub
 
+	''' <summary>会员列表中该会员的权限选择框</summary>
+	Private Shared Function RoleSelect(ByVal page As String, ByVal uid As Integer) As String
+		Dim start As Integer = page.IndexOf("<select name=""admin_" & uid & """")
+		Return page.Substring(start, page.IndexOf("</select>", start) - start)
+	End Function
+
+	<Fact>
+	Public Sub MembersAreViewedChangedResetAndDeleted()
+		Dim admin As Browser = site.SignedIn("admin", "admin123")
+		Dim name As String = Unique("m")
+		Dim uid As Integer = NewMember(name, "secret1")
+		Dim oid As Integer = NewOrder(Unique("SN"), uid)
+		Assert.Contains(">" & name & "</td>", admin.Get("Get_Users.aspx"))
+		Assert.Contains(name & "@example.com", admin.Get("window/Users_info.aspx?id=" & uid))
+
+		' 冻结的会员不能登录；改回普通会员后可以
+		Assert.Equal("1", admin.Post("ashx/change_admin.ashx", "id", uid.ToString(), "adminid", "-1"))
+		Assert.Equal(-1L, site.Scalar("select adminid from MelriTec_users where id=" & uid))
+		Assert.Contains("value=""-1"" selected", RoleSelect(admin.Get("Get_Users.aspx"), uid))
+		Assert.Equal("0", site.NewBrowser().Post("ashx/login.ashx", "userName", name, "userPwd", "secret1"))
+		Assert.Equal("1", admin.Post("ashx/change_admin.ashx", "id", uid.ToString(), "adminid", "10"))
+		Assert.Contains("value=""10"" selected", RoleSelect(admin.Get("Get_Users.aspx"), uid))
+
+		Assert.Equal("1", admin.Post("ashx/pwd.ashx", "id", uid.ToString()))
+		site.SignedIn(name, "123456")
+
+		Assert.Equal("1", admin.Post("ashx/users_del.ashx", "id", uid.ToString()))
+		Assert.Equal(0, Id("select count(*) from MelriTec_users where id=" & uid))
+		Assert.Equal(0, Id("select count(*) from MelriTec_Orders where id=" & oid))
+		Assert.DoesNotContain(">" & name & "</td>", admin.Get("Get_Users.aspx"))
+	End Sub
+
+	<Fact>
+	Public Sub VisitorsAndMembersAreTurnedAwayFromOthersRecords()
+		Dim visitor As Browser = site.NewBrowser()
+		Assert.DoesNotContain("会员管理", visitor.Get("Get_Users.aspx"))
+		Assert.Equal(site.BaseUrl, visitor.LastUrl)
+		Dim pay As String = Unique("Cash ")
+		site.Exec("insert into MelriTec_Pay(pay,sort) values('" & pay & "',1)")
+		visitor.Post("ashx/pay_del.ashx", "id", Id("select id from MelriTec_Pay where pay='" & pay & "'").ToString())
+		Assert.Equal(1, Id("select count(*) from MelriTec_Pay where pay='" & pay & "'"))
+
+		' 会员只看得到、作废得了自己的订单
+		Dim name As String = Unique("m")
+		Dim own As Integer = NewOrder(Unique("SN"), NewMember(name, "secret1"))
+		Dim other As Integer = NewOrder(Unique("SN"), NewMember(Unique("m"), "secret1"))
+		Dim member As Browser = site.SignedIn(name, "secret1")
+		Assert.DoesNotContain("待处理订单", member.Get("Get_Orders_New.aspx?sty=0"))
+		Assert.Contains("Widget", member.Get("window/Orders_info.aspx?id=" & own))
+		Assert.DoesNotContain("Widget", member.Get("window/Orders_info.aspx?id=" & other))
+		Assert.Equal("1", member.Post("ashx/orders_del.ashx", "id", own.ToString()))
+		Assert.Equal(1L, site.Scalar("select Deleted from MelriTec_Orders where id=" & own))
+		member.Post("ashx/orders_del.ashx", "id", other.ToString())
+		member.Post("ashx/orders_back.ashx", "id", own.ToString())
+		Assert.Equal(0L, site.Scalar("select Deleted from MelriTec_Orders where id=" & other))
+		Assert.Equal(1L, site.Scalar("select Deleted from MelriTec_Orders where id=" & own))
+	End Sub
+
+	<Fact>
+	Public Sub OrderListsKeepToTheirStateAcrossPages()
+		Dim admin As Browser = site.SignedIn("admin", "admin123")
+		Dim paid As String = Unique("SN"), done As String = Unique("SN")
+		NewOrder(paid, -1, isPay:=1)
+		NewOrder(done, -1, isPay:=2, issend:=2)
+		Assert.DoesNotContain(paid, admin.Get("Get_Orders_New.aspx?sty=0"))
+		Assert.DoesNotContain(paid, admin.Get("Get_Orders_New.aspx?sty=1"))
+		Assert.Contains(paid, admin.Get("Get_Orders_New.aspx?sty=2"))
+		Assert.Contains(done, admin.Get("Get_Orders_New.aspx?sty=3"))
+		Assert.DoesNotContain(paid, admin.Get("Get_Orders_New.aspx?sty=3"))
+
+		' 11 张作废订单：第 1 页 10 张（新的在前），第 2 页是最早的那张，翻页仍在作废列表
+		Dim voided As New List(Of String)
+		For i As Integer = 1 To 11
+			voided.Add(Unique("SN"))
+			NewOrder(voided(i - 1), -1, deleted:=1)
+		Next
+		Dim first As String = admin.Get("Get_Orders_New.aspx?sty=5")
+		Assert.Contains(voided(10), first)
+		Assert.DoesNotContain(voided(0), first)
+		Assert.Contains("Get_Orders_New.aspx?sty=5&amp;pagenow=2", first)
+		Assert.Contains(voided(0), admin.Get("Get_Orders_New.aspx?sty=5&pagenow=2"))
+		Assert.DoesNotContain(voided(0), admin.Get("Get_Orders_New.aspx?sty=4&pagenow=2"))
+	End Sub
+
 End Class

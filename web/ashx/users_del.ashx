@@ -1,0 +1,1 @@
+<%@ WebHandler Language="C#" Class="MelriTec.Web.Ashx_Users_Del" %>
