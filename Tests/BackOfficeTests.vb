@@ -36,6 +36,9 @@ Public Class BackOfficeTests
 		Dim page As String = admin.Get("Get_Other.aspx?id=" & a)
 		Assert.Contains("<p>It's open</p>", page)
 		Assert.Contains("<a href=""Get_Other.aspx?id=" & a & """>" & first & "x</a>", page)
+		Dim visitor As Browser = site.NewBrowser()
+		Assert.Contains("<p>It's open</p>", visitor.Get("Other.aspx?id=" & a))
+		Assert.Contains("<a href=""Other.aspx?id=" & a & """>" & first & "x</a>", visitor.Get(""))
 
 		' 改名、下移、删除（栏目管理窗口）
 		Assert.Contains("id=""txt_other_" & b & """", admin.Get("window/edit_other.aspx"))
@@ -46,6 +49,7 @@ Public Class BackOfficeTests
 		Assert.Equal("1", admin.Post("ashx/del_other.ashx", "id", a.ToString()))
 		Assert.Equal(0, Id("select count(*) from MelriTec_Other where id=" & a))
 		Assert.DoesNotContain("Get_Other.aspx?id=" & a & """", admin.Get("Get_Other.aspx"))
+		Assert.DoesNotContain("Other.aspx?id=" & a & """", visitor.Get(""))
 	End Sub
 
 	<Fact>
