@@ -45,6 +45,7 @@ Public Class SiteFixture
 			End Try
 			Threading.Thread.Sleep(1000)
 		Next
+		Dispose()
 		Throw New Exception("the site did not start")
 	End Sub
 
