@@ -7,6 +7,13 @@ Imports System.Web.SessionState
 Public Class Ashx_Change_Admin
 	Implements IHttpHandler, IRequiresSessionState
 
+	''' <summary>
+	''' 写入表单的值
+	''' </summary>
+	Protected Overridable Sub SetValue(ByVal Model_Users As MelriTec.Model.MelriTec_users)
+		Model_Users.adminid = MelriTec.Common.GSRequest.GetInt("adminid", Model_Users.adminid)
+	End Sub
+
 	Public Sub ProcessRequest(ByVal context As HttpContext) Implements IHttpHandler.ProcessRequest
 		Call New PubLib().IsAdmin()
 		Dim id As Integer = MelriTec.Common.GSRequest.GetInt("id", 0)
@@ -16,7 +23,7 @@ Public Class Ashx_Change_Admin
 			Return
 		End If
 		Dim Model_Users As MelriTec.Model.MelriTec_users = Bll_Users.GetModel(id)
-		Model_Users.adminid = MelriTec.Common.GSRequest.GetInt("adminid", Model_Users.adminid)
+		SetValue(Model_Users)
 		Bll_Users.Update(Model_Users)
 		context.Response.Write("1")
 	End Sub

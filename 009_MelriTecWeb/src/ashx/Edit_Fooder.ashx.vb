@@ -7,12 +7,19 @@ Imports System.Web.SessionState
 Public Class Ashx_Edit_Fooder
 	Implements IHttpHandler, IRequiresSessionState
 
+	''' <summary>
+	''' 写入表单的值
+	''' </summary>
+	Protected Overridable Sub SetValue(ByVal Model_Config As MelriTec.Model.MelriTec_Config)
+		Model_Config.fooder = MelriTec.Common.GSRequest.GetString("fooder")
+	End Sub
+
 	Public Sub ProcessRequest(ByVal context As HttpContext) Implements IHttpHandler.ProcessRequest
 		Call New PubLib().IsAdmin()
 		Dim Bll_Config As New MelriTec.BLL.MelriTec_Config()
 		If Bll_Config.Exists() Then
 			Dim Model_Config As MelriTec.Model.MelriTec_Config = Bll_Config.GetModel()
-			Model_Config.fooder = MelriTec.Common.GSRequest.GetString("fooder")
+			SetValue(Model_Config)
 			Bll_Config.Update(Model_Config)
 			context.Response.Write("1")
 		Else

@@ -7,14 +7,21 @@ Imports System.Web.SessionState
 Public Class Ashx_Edit_Notice
 	Implements IHttpHandler, IRequiresSessionState
 
+	''' <summary>
+	''' 写入表单的值
+	''' </summary>
+	Protected Overridable Sub SetValue(ByVal Model_Style As MelriTec.Model.MelriTec_Style)
+		Model_Style.Title_Notice = MelriTec.Common.GSRequest.GetString("title")
+		Model_Style.Notice = MelriTec.Common.GSRequest.GetString("notice")
+	End Sub
+
 	Public Sub ProcessRequest(ByVal context As HttpContext) Implements IHttpHandler.ProcessRequest
 		Call New PubLib().IsAdmin()
 		Dim Bll_Style As New MelriTec.BLL.MelriTec_Style()
 		Dim id As Integer = CInt(New Config().StyleId())
 		If Bll_Style.Exists(id) Then
 			Dim Model_Style As MelriTec.Model.MelriTec_Style = Bll_Style.GetModel(id)
-			Model_Style.Title_Notice = MelriTec.Common.GSRequest.GetString("title")
-			Model_Style.Notice = MelriTec.Common.GSRequest.GetString("notice")
+			SetValue(Model_Style)
 			Bll_Style.Update(Model_Style)
 			context.Response.Write("1")
 		Else

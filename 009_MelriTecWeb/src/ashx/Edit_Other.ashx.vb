@@ -7,6 +7,13 @@ Imports System.Web.SessionState
 Public Class Ashx_Edit_Other
 	Implements IHttpHandler, IRequiresSessionState
 
+	''' <summary>
+	''' 写入表单的值
+	''' </summary>
+	Protected Overridable Sub SetValue(ByVal Model_Other As MelriTec.Model.MelriTec_Other)
+		Model_Other.title = MelriTec.Common.GSRequest.GetString("title")
+	End Sub
+
 	Public Sub ProcessRequest(ByVal context As HttpContext) Implements IHttpHandler.ProcessRequest
 		Call New PubLib().IsAdmin()
 		Dim id As Integer = MelriTec.Common.GSRequest.GetInt("id", 0)
@@ -16,7 +23,7 @@ Public Class Ashx_Edit_Other
 			Return
 		End If
 		Dim Model_Other As MelriTec.Model.MelriTec_Other = Bll_Other.GetModel(id)
-		Model_Other.title = MelriTec.Common.GSRequest.GetString("title")
+		SetValue(Model_Other)
 		Bll_Other.Update(Model_Other)
 		context.Response.Write("1")
 	End Sub

@@ -1,31 +1,12 @@
-Imports System.Web
-Imports System.Web.SessionState
-
 ''' <summary>
 ''' 保存信息页面：POST id、title、content，返回 "1"；没有该页时返回 "0"
 ''' </summary>
 Public Class Ashx_Edit_Other_Title
-	Implements IHttpHandler, IRequiresSessionState
+	Inherits Ashx_Edit_Other
 
-	Public Sub ProcessRequest(ByVal context As HttpContext) Implements IHttpHandler.ProcessRequest
-		Call New PubLib().IsAdmin()
-		Dim id As Integer = MelriTec.Common.GSRequest.GetInt("id", 0)
-		Dim Bll_Other As New MelriTec.BLL.MelriTec_Other()
-		If Not Bll_Other.Exists(id) Then
-			context.Response.Write("0")
-			Return
-		End If
-		Dim Model_Other As MelriTec.Model.MelriTec_Other = Bll_Other.GetModel(id)
+	Protected Overrides Sub SetValue(ByVal Model_Other As MelriTec.Model.MelriTec_Other)
 		Model_Other.title = MelriTec.Common.GSRequest.GetString("title")
 		Model_Other.content = MelriTec.Common.GSRequest.GetString("content")
-		Bll_Other.Update(Model_Other)
-		context.Response.Write("1")
 	End Sub
-
-	Public ReadOnly Property IsReusable() As Boolean Implements IHttpHandler.IsReusable
-		Get
-			Return False
-		End Get
-	End Property
 
 End Class

@@ -1,30 +1,11 @@
-Imports System.Web
-Imports System.Web.SessionState
-
 ''' <summary>
 ''' 重置会员密码为 123456（存为小写 MD5）：POST id，返回 "1"；没有该会员时返回 "0"
 ''' </summary>
 Public Class Ashx_Pwd
-	Implements IHttpHandler, IRequiresSessionState
+	Inherits Ashx_Change_Admin
 
-	Public Sub ProcessRequest(ByVal context As HttpContext) Implements IHttpHandler.ProcessRequest
-		Call New PubLib().IsAdmin()
-		Dim id As Integer = MelriTec.Common.GSRequest.GetInt("id", 0)
-		Dim Bll_Users As New MelriTec.BLL.MelriTec_users()
-		If Not Bll_Users.Exists(id) Then
-			context.Response.Write("0")
-			Return
-		End If
-		Dim Model_Users As MelriTec.Model.MelriTec_users = Bll_Users.GetModel(id)
+	Protected Overrides Sub SetValue(ByVal Model_Users As MelriTec.Model.MelriTec_users)
 		Model_Users.userPwd = System.Web.Security.FormsAuthentication.HashPasswordForStoringInConfigFile("123456", "MD5").ToLower
-		Bll_Users.Update(Model_Users)
-		context.Response.Write("1")
 	End Sub
-
-	Public ReadOnly Property IsReusable() As Boolean Implements IHttpHandler.IsReusable
-		Get
-			Return False
-		End Get
-	End Property
 
 End Class

@@ -18,21 +18,13 @@ Public Class Ashx_Up_Other
 		Call New PubLib().IsAdmin()
 		Dim id As Integer = MelriTec.Common.GSRequest.GetInt("id", 0)
 		Dim Bll_Other As New MelriTec.BLL.MelriTec_Other()
-		' 与信息页面列表同样的顺序
-		Dim ids As New List(Of Integer)
-		For Each row As System.Data.DataRow In Bll_Other.GetList(" 1=1 order by sort,id desc").Tables(0).Rows
-			ids.Add(CInt(row("id")))
-		Next
-		Dim i As Integer = ids.IndexOf(id)
-		If i < 0 Then
+		If Not Bll_Other.Exists(id) Then
 			context.Response.Write("0")
 			Return
 		End If
-		Dim j As Integer = i + Offset()
-		If j >= 0 AndAlso j < ids.Count Then
-			ids(i) = ids(j)
-			ids(j) = id
-		End If
+		' 与信息页面列表同样的顺序
+		Dim ids As List(Of Integer) = CatalogueLib.Ids(Bll_Other.GetList(" 1=1 order by sort,id desc"))
+		CatalogueLib.Move(ids, id, Offset())
 		For k As Integer = 0 To ids.Count - 1
 			Dim Model_Other As MelriTec.Model.MelriTec_Other = Bll_Other.GetModel(ids(k))
 			If Model_Other.sort <> k Then
