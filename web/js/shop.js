@@ -7,6 +7,13 @@ function showWin(type, url, params, w, h) {
 	window.open(url, '_blank', 'width=' + (w || 600) + ',height=' + (h || 500) + ',scrollbars=yes,resizable=yes');
 }
 
+// 后台操作：POST 到处理程序，返回 "1" 时执行 done（默认刷新本页及打开它的页面）
+function post_action(url, data, done) {
+	$.post(url, data, function (r) {
+		if (r == '1') (done || cat_reload)(); else alert('操作失败!');
+	});
+}
+
 // Sign-in (PublicAscx/Login.ascx).
 function user_login(url) {
 	$.post(url, { userName: $('#login_name').val(), userPwd: $('#login_pwd').val() }, function (r) {
@@ -79,69 +86,57 @@ function choose(id) {
 }
 
 // Back office: information pages, messages, orders, payment methods, members
-// 后台操作：POST 到处理程序，返回 "1" 时执行 done
-function back_post(url, data, done) {
-	$.post(url, data, function (r) {
-		if (r == '1') done(); else alert('操作失败!');
-	});
-}
-function add_other(url) { back_post(url, { title: $('#txt_other').val() }, function () { location.reload(); }); }
-function up_other(url, id) { back_post(url, { id: id }, function () { location.reload(); }); }
+function add_other(url) { post_action(url, { title: $('#txt_other').val() }, function () { location.reload(); }); }
+function up_other(url, id) { post_action(url, { id: id }, function () { location.reload(); }); }
 function down_other(url, id) { up_other(url, id); }
 function sort_other_son(url, id, dir) { up_other(url, id); }
 function del_other(id) { up_other('/ashx/del_other.ashx', id); }
-function edit_other(id, title) { back_post('/ashx/edit_other.ashx', { id: id, title: title }, function () { alert('修改成功!'); }); }
+function edit_other(id, title) { post_action('/ashx/edit_other.ashx', { id: id, title: title }, function () { alert('修改成功!'); }); }
 function edit_other_title(url, id) {
-	back_post(url, { id: id, title: $('#txt_title').val(), content: $('#txt_content').val() }, function () {
+	post_action(url, { id: id, title: $('#txt_title').val(), content: $('#txt_content').val() }, function () {
 		alert('保存成功!');
 		if (window.opener) window.opener.location.reload();
 		window.close();
 	});
 }
 // 列表中的一行 tr_id 随操作去掉
-function back_row(url, id) { back_post(url, { id: id }, function () { $('#tr_' + id + ',#tr_re_' + id).remove(); }); }
+function back_row(url, id) { post_action(url, { id: id }, function () { $('#tr_' + id + ',#tr_re_' + id).remove(); }); }
 function message_del(id) { back_row('/ashx/message_del.ashx', id); }
 function orders_back(id) { back_row('/ashx/orders_back.ashx', id); }
 function del_orders(id) { back_row('/ashx/del_orders.ashx', id); }
 function orders_del(id) { back_row('/ashx/orders_del.ashx', id); }
 function pay_del(id) { back_row('/ashx/pay_del.ashx', id); }
 function users_del(id) { back_row('/ashx/users_del.ashx', id); }
-function pwd(id) { back_post('/ashx/pwd.ashx', { id: id }, function () { alert('密码已重置为123456!'); }); }
-function change_admin(uid, val) { back_post('/ashx/change_admin.ashx', { id: uid, adminid: val }, function () { alert('修改成功!'); }); }
+function pwd(id) { post_action('/ashx/pwd.ashx', { id: id }, function () { alert('密码已重置为123456!'); }); }
+function change_admin(uid, val) { post_action('/ashx/change_admin.ashx', { id: uid, adminid: val }, function () { alert('修改成功!'); }); }
 
 // Catalogue administration: categories, products, shelves and images
-// 目录操作：POST 到处理程序，返回 "1" 时执行 done（默认刷新本页及打开它的页面）
-function cat_post(url, data, done) {
-	$.post(url, data, function (r) {
-		if (r == '1') (done || cat_reload)(); else alert('操作失败!');
-	});
-}
 function cat_reload() {
 	if (window.opener && !window.opener.closed) window.opener.location.reload();
 	location.reload();
 }
 function add_category(url, fid, txt, sty) {
 	if ($.trim($('#' + txt).val()) == '') { alert('请输入分类名称!'); return; }
-	cat_post(url, { fid: fid, name: $('#' + txt).val(), sty: sty });
+	post_action(url, { fid: fid, name: $('#' + txt).val(), sty: sty });
 }
-function dis_category(url, id) { cat_post(url, { id: id }); }
-function sort_category(url, id, dir) { cat_post(url, { id: id }); }
-function del_category(url, id) { cat_post(url, { id: id }); }
-function sort_product(url, proid, cid, shopPath) { cat_post(url, { proid: proid, cid: cid }); }
-function clear_product(url, proid, cid, sort, shopPath) { cat_post(url, { proid: proid, cid: cid, sort: sort }); }
+function dis_category(url, id) { post_action(url, { id: id }); }
+function sort_category(url, id, dir) { post_action(url, { id: id }); }
+function del_category(url, id) { post_action(url, { id: id }); }
+function sort_product(url, proid, cid, shopPath) { post_action(url, { proid: proid, cid: cid }); }
+function clear_product(url, proid, cid, sort, shopPath) { post_action(url, { proid: proid, cid: cid, sort: sort }); }
 function edit_category(url, txt, id) {
-	cat_post(url, { id: id, name: $('#' + txt).val() }, function () {
+	post_action(url, { id: id, name: $('#' + txt).val() }, function () {
 		alert('修改成功!');
 		if (window.opener && !window.opener.closed) window.opener.location.reload();
 	});
 }
-function sort_category_son(url, id, dir) { cat_post(url, { id: id }); }
-function del_category_son(url, id) { cat_post(url, { id: id }); }
+function sort_category_son(url, id, dir) { post_action(url, { id: id }); }
+function del_category_son(url, id) { post_action(url, { id: id }); }
 // 分类窗口保存：名称、每行商品数，withFid 时连同所属类别
 function save_category(url, id, withFid) {
 	var d = { id: id, name: $('#txt_title').val(), columnnums: $('#sel_column').val() };
 	if (withFid) d.fid = $('#sel_fid').val();
-	cat_post(url, d, function () { alert('保存成功!'); cat_reload(); });
+	post_action(url, d, function () { alert('保存成功!'); cat_reload(); });
 }
 // 商品窗口：增加一行所属类别，保存，上传与排列图片
 function add_sel() {
@@ -177,13 +172,13 @@ function upload_img(url, proid, cid) {
 		if (r == '1') cat_reload(); else alert('上传失败!');
 	} });
 }
-function up_img(id) { cat_post('/ashx/up_img.ashx', { id: id }); }
-function down_img(id) { cat_post('/ashx/down_img.ashx', { id: id }); }
-function del_img(proid, id, cid) { if (confirm('确实要删除吗？')) cat_post('/ashx/del_img.ashx', { proid: proid, id: id, cid: cid }); }
+function up_img(id) { post_action('/ashx/up_img.ashx', { id: id }); }
+function down_img(id) { post_action('/ashx/down_img.ashx', { id: id }); }
+function del_img(proid, id, cid) { if (confirm('确实要删除吗？')) post_action('/ashx/del_img.ashx', { proid: proid, id: id, cid: cid }); }
 // 货架窗口：列出所选分类的商品，点选后换上这一位
 function choose_pro(cid) { $('#ul_choose_pro').load('/ashx/choose_pro.ashx', { cid: cid }); }
 function set_shelf(proid) {
-	cat_post('/ashx/edit_shelf.ashx', { cid: $('#shelf_cid').val(), id: $('#shelf_proid').val(), proid: proid }, function () {
+	post_action('/ashx/edit_shelf.ashx', { cid: $('#shelf_cid').val(), id: $('#shelf_proid').val(), proid: proid }, function () {
 		alert('修改成功!');
 		if (window.opener && !window.opener.closed) window.opener.location.reload();
 		window.close();

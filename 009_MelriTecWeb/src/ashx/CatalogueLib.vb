@@ -31,6 +31,19 @@ Public NotInheritable Class CatalogueLib
 	End Function
 
 	''' <summary>
+	''' 按列表顺序把 sort 重排为 0、1、2…，只更新变了的行；bll 为该表的 BLL 对象（MelriTec_Category、_Img、_Other、_Sort）
+	''' </summary>
+	Public Shared Sub Renumber(ByVal bll As Object, ByVal ids As List(Of Integer))
+		For k As Integer = 0 To ids.Count - 1
+			Dim model As Object = bll.GetModel(ids(k))
+			If model.sort <> k Then
+				model.sort = k
+				bll.Update(model)
+			End If
+		Next
+	End Sub
+
+	''' <summary>
 	''' 数据集第一列（id）的列表
 	''' </summary>
 	Public Shared Function Ids(ByVal ds As DataSet) As List(Of Integer)

@@ -26,13 +26,7 @@ Public Class Ashx_Up_Category
 		' 与分类树同样的顺序
 		Dim ids As List(Of Integer) = CatalogueLib.Ids(Bll_Category.GetList(" fid=" & Model_Category.fid & " and sty=" & Model_Category.sty & " order by sort,id"))
 		CatalogueLib.Move(ids, id, Offset())
-		For k As Integer = 0 To ids.Count - 1
-			Model_Category = Bll_Category.GetModel(ids(k))
-			If Model_Category.sort <> k Then
-				Model_Category.sort = k
-				Bll_Category.Update(Model_Category)
-			End If
-		Next
+		CatalogueLib.Renumber(Bll_Category, ids)
 		context.Response.Write("1")
 	End Sub
 

@@ -25,13 +25,7 @@ Public Class Ashx_Up_Img
 		' 与商品窗口同样的顺序
 		Dim ids As List(Of Integer) = CatalogueLib.Ids(Bll_Img.GetList(" proid=" & Bll_Img.GetModel(id).proid & " order by sort,id desc"))
 		CatalogueLib.Move(ids, id, Offset())
-		For k As Integer = 0 To ids.Count - 1
-			Dim Model_Img As MelriTec.Model.MelriTec_Img = Bll_Img.GetModel(ids(k))
-			If Model_Img.Sort <> k Then
-				Model_Img.Sort = k
-				Bll_Img.Update(Model_Img)
-			End If
-		Next
+		CatalogueLib.Renumber(Bll_Img, ids)
 		context.Response.Write("1")
 	End Sub
 

@@ -25,13 +25,7 @@ Public Class Ashx_Up_Other
 		' 与信息页面列表同样的顺序
 		Dim ids As List(Of Integer) = CatalogueLib.Ids(Bll_Other.GetList(" 1=1 order by sort,id desc"))
 		CatalogueLib.Move(ids, id, Offset())
-		For k As Integer = 0 To ids.Count - 1
-			Dim Model_Other As MelriTec.Model.MelriTec_Other = Bll_Other.GetModel(ids(k))
-			If Model_Other.sort <> k Then
-				Model_Other.sort = k
-				Bll_Other.Update(Model_Other)
-			End If
-		Next
+		CatalogueLib.Renumber(Bll_Other, ids)
 		context.Response.Write("1")
 	End Sub
 

@@ -28,13 +28,7 @@ Public Class Ashx_Up_Product
 			Return
 		End If
 		CatalogueLib.Move(ids, CInt(rows(0)("id")), Offset())
-		For k As Integer = 0 To ids.Count - 1
-			Dim Model_Sort As MelriTec.Model.MelriTec_Sort = Bll_Sort.GetModel(ids(k))
-			If Model_Sort.sort <> k Then
-				Model_Sort.sort = k
-				Bll_Sort.Update(Model_Sort)
-			End If
-		Next
+		CatalogueLib.Renumber(Bll_Sort, ids)
 		context.Response.Write("1")
 	End Sub
 
