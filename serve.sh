@@ -27,6 +27,7 @@ http {
 	scgi_temp_path $RUN/scgi;
 	server {
 		listen 127.0.0.1:$PORT;
+		charset utf-8;
 		root $WEB;
 		location / {
 			include /etc/nginx/fastcgi_params;

@@ -146,7 +146,14 @@ Public Class AppearanceTests
 			Assert.Contains("value=""商店标题""", page)
 			Dim visitor As String = site.NewBrowser().Get("Default.aspx")
 			Assert.StartsWith("<script>parent.location.href='/Error.aspx?Error_Str=" & System.Web.HttpUtility.UrlEncode(tips) & "'</script>", visitor)
-			Assert.Contains(tips, site.NewBrowser().Get("Error.aspx?Error_Str=" & System.Web.HttpUtility.UrlEncode(tips)))
+			' 关闭时管理员在出错页登录，再进入后台
+			Dim closed As Browser = site.NewBrowser()
+			Dim errorPage As String = closed.Get("Error.aspx?Error_Str=" & System.Web.HttpUtility.UrlEncode(tips))
+			Assert.Contains(tips, errorPage)
+			Assert.Contains("id=""login_pwd""", errorPage)
+			Assert.Equal("1", closed.Post("ashx/login.ashx", "userName", "admin", "userPwd", "admin123"))
+			Assert.Contains("<a href=""/Get.aspx"">", closed.Get("Error.aspx?Error_Str=" & System.Web.HttpUtility.UrlEncode(tips)))
+			Assert.Contains("value=""商店标题""", closed.Get("Get_Config.aspx"))
 			' 管理页面与窗口不受关闭影响
 			Assert.DoesNotContain("Error.aspx", admin.Get("Get.aspx"))
 			Assert.DoesNotContain("Error.aspx", admin.Get("window/edit_notice.aspx"))

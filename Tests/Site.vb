@@ -96,6 +96,7 @@ End Class
 Public Class Browser
 	Private ReadOnly Client As HttpClient
 	Public LastUrl As String
+	Public LastContentType As String
 
 	Public Sub New(ByVal baseUrl As String)
 		Client = New HttpClient(New HttpClientHandler() With {.CookieContainer = New CookieContainer()}) With {.BaseAddress = New Uri(baseUrl), .Timeout = TimeSpan.FromSeconds(120)}
@@ -148,6 +149,7 @@ Public Class Browser
 
 	Private Function Read(ByVal response As HttpResponseMessage) As String
 		LastUrl = response.RequestMessage.RequestUri.ToString()
+		LastContentType = response.Content.Headers.ContentType.ToString()
 		Dim body As String = response.Content.ReadAsStringAsync().Result
 		If response.StatusCode = HttpStatusCode.InternalServerError Then Throw New Exception("500 at " & LastUrl & ": " & Regex.Replace(body, "<[^>]*>", " "))
 		Return body

@@ -156,6 +156,7 @@ Public Class StorefrontTests
 		Assert.Contains("￥12", page)
 		Assert.Contains("id=""info_img_", page)
 		Assert.DoesNotContain("div_orders", page)
+		Assert.Contains("<script type=""text/javascript"" src=""/js/jquery.min.js"">", page)
 	End Sub
 
 	<Fact>

@@ -123,6 +123,7 @@ Public Class UserCentreTests
 		Assert.Contains("两次输入的密码不相同", member.Postback("User_Pwd.aspx", "Txt_Pwd0", "old1", "Txt_Pwd1", "new1", "Txt_Pwd2", "new2", "Button1", "提交"))
 		Assert.Equal("1", site.NewBrowser().Post("ashx/login.ashx", "userName", name, "userPwd", "old1"))
 		Assert.Contains("修改成功", member.Postback("User_Pwd.aspx", "Txt_Pwd0", "old1", "Txt_Pwd1", " new1 ", "Txt_Pwd2", " new1 ", "Button1", "提交"))
+		Assert.Contains("charset=utf-8", member.LastContentType)
 		Assert.Equal("0", site.NewBrowser().Post("ashx/login.ashx", "userName", name, "userPwd", "old1"))
 		Assert.Equal("1", site.NewBrowser().Post("ashx/login.ashx", "userName", name, "userPwd", "new1"))
 	End Sub

@@ -1,4 +1,13 @@
 <%@ Page Language="C#" AutoEventWireup="false" Inherits="MelriTec.Web.Aspx_1_Get_Info" %>
+<!DOCTYPE html>
+<html>
+<head>
+	<meta http-equiv="Content-Type" content="text/html; charset=utf-8" />
+	<title>商品</title>
+	<script type="text/javascript" src="/js/jquery.min.js"></script>
+	<script type="text/javascript" src="/js/shop.js"></script>
+</head>
+<body>
 <form id="form1" runat="server">
 <div class="lr_box01">
 	<div class="title01"><asp:Literal ID="Lit_Path" runat="server" /></div>
@@ -22,3 +31,5 @@
 	</div>
 </div>
 </form>
+</body>
+</html>
