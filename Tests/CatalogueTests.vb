@@ -195,6 +195,16 @@ Public Class CatalogueTests
 		Assert.DoesNotContain("id=""li_" & a & """", page)
 		Assert.Contains("id=""li_" & c & """", page)
 		Assert.Contains("<li id=""li_category_" & c & """>", admin.Get("Get.aspx"))
+		' 两个分类都有下级时，商品窗口的类别列表把每个下级列在它的上级之下
+		Dim other As Integer = AddCategory(admin, 0, Unique("Win"))
+		Dim d As Integer = AddCategory(admin, other, Unique("D"))
+		Dim e As Integer = AddCategory(admin, top, Unique("E"))
+		Assert.Equal("1", admin.Post("ashx/up_category.ashx", "id", other.ToString()))
+		page = admin.Get("window/edit_product.aspx?cid=" & top)
+		Dim order As Integer() = {other, d, top, b, c, e}
+		For i As Integer = 1 To order.Length - 1
+			Assert.True(page.IndexOf("<option value='" & order(i - 1) & "'") < page.IndexOf("<option value='" & order(i) & "'"), i.ToString())
+		Next
 	End Sub
 
 	<Fact>
@@ -212,13 +222,19 @@ Public Class CatalogueTests
 		page = admin.Get("Get.aspx")
 		Assert.Contains("<div id=""div_category_" & shelf & """>" & name & "</div>", page)
 		Assert.Contains("width=""170px""", page)
-		' 把自己选作上级、其他每行数都不改；选另一个分类作上级时路径随之改变
+		' 其他每行数不改；选另一个分类作上级时路径随之改变，再次保存（未选上级）时上级不变
 		Dim top As Integer = AddCategory(admin, 0, Unique("Top"))
-		Assert.Equal("1", admin.Post("ashx/save_category.ashx", "id", shelf.ToString(), "name", name, "fid", shelf.ToString(), "columnnums", "4"))
-		Assert.Equal(0, Id("select fid from MelriTec_Category where id=" & shelf))
+		Assert.Equal("1", admin.Post("ashx/save_category.ashx", "id", shelf.ToString(), "name", name, "fid", top.ToString(), "columnnums", "4"))
 		Assert.Equal(3, Id("select ColumnNums from MelriTec_Category where id=" & shelf))
-		Assert.Equal("1", admin.Post("ashx/save_category.ashx", "id", shelf.ToString(), "name", name, "fid", top.ToString(), "columnnums", "3"))
 		Assert.Equal(top & "|" & shelf, site.Scalar("select Path from MelriTec_Category where id=" & shelf))
+		Assert.Equal("1", admin.Post("ashx/save_category.ashx", "id", shelf.ToString(), "name", name, "fid", "0", "columnnums", "3"))
+		Assert.Equal(top, Id("select fid from MelriTec_Category where id=" & shelf))
+		' 上级不能是它自己或它的下级
+		Dim son As Integer = AddCategory(admin, shelf, Unique("Son"))
+		Assert.Equal("0", admin.Post("ashx/save_category.ashx", "id", shelf.ToString(), "name", name, "fid", son.ToString()))
+		Assert.Equal("0", admin.Post("ashx/save_category.ashx", "id", shelf.ToString(), "name", name, "fid", shelf.ToString()))
+		Assert.Equal(top, Id("select fid from MelriTec_Category where id=" & shelf))
+		Assert.Contains("<td>1 件</td>", admin.Get("window/edit_category_son.aspx?cid=" & shelf))
 	End Sub
 
 	<Fact>
@@ -253,6 +269,8 @@ Public Class CatalogueTests
 		Assert.Equal(2, Id("select count(*) from MelriTec_Sort where proid=" & proid))
 		Assert.Contains("id=""li_" & proid & """", admin.Get("Get_List.aspx?Cid=" & cid))
 		Assert.Contains("id=""li_" & proid & """", admin.Get("Get.aspx"))
+		' 货架上的一位不算目录中的归类：全店搜索只列出一次
+		Assert.Equal(1, Text.RegularExpressions.Regex.Matches(site.NewBrowser().Get("Product_List.aspx?keys=" & name), "add_ordersinfo\(").Count)
 		page = admin.Get("window/edit_product.aspx?cid=" & cid & "&id=" & proid)
 		Assert.Contains("value=""Red""", page)
 		Assert.Contains("&lt;p&gt;Hi&lt;/p&gt;</textarea>", page)

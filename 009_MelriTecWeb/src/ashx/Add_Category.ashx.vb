@@ -35,6 +35,7 @@ Public Class Ashx_Add_Category
 		Bll_Category.Add(Model_Category)
 		Model_Category = Bll_Category.GetModel(CInt(Bll_Category.GetList(" fid=" & fid & " order by id desc").Tables(0).Rows(0)("id")))
 		CatalogueLib.SetPath(Model_Category)
+		CatalogueLib.SortTree()
 		context.Response.Write("1")
 	End Sub
 

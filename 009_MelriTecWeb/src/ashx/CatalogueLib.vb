@@ -44,6 +44,25 @@ Public NotInheritable Class CatalogueLib
 	End Sub
 
 	''' <summary>
+	''' 按分类树的先序重排全表分类的 sort（同级之间先后不变），使按 sort 列出时下级分类紧跟在上级之后
+	''' </summary>
+	Public Shared Sub SortTree()
+		Dim Bll_Category As New MelriTec.BLL.MelriTec_Category()
+		Dim ids As New List(Of Integer)
+		AddTree(Bll_Category.GetList(" 1=1 order by sty,sort,id").Tables(0).Rows, 0, ids)
+		Renumber(Bll_Category, ids)
+	End Sub
+
+	Private Shared Sub AddTree(ByVal rows As DataRowCollection, ByVal fid As Integer, ByVal ids As List(Of Integer))
+		For Each row As DataRow In rows
+			If CInt(row("fid")) = fid Then
+				ids.Add(CInt(row("id")))
+				AddTree(rows, CInt(row("id")), ids)
+			End If
+		Next
+	End Sub
+
+	''' <summary>
 	''' 数据集第一列（id）的列表
 	''' </summary>
 	Public Shared Function Ids(ByVal ds As DataSet) As List(Of Integer)

@@ -59,6 +59,7 @@ Public Class Ashx_Edit_Product
 				Model_Sort.cid = CInt(cid)
 				Model_Sort.proid = id
 				Model_Sort.sort = CatalogueLib.NextSort(CInt(cid))
+				Model_Sort.sty = Bll_Category.GetModel(CInt(cid)).sty
 				Bll_Sort.Add(Model_Sort)
 			End If
 		Next

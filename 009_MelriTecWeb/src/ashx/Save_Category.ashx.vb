@@ -2,7 +2,7 @@ Imports System.Web
 Imports System.Web.SessionState
 
 ''' <summary>
-''' 保存分类窗口：POST id、name、columnnums（每行商品 3 或 5），有 fid 时改到该上级下（0 为顶级），返回 "1"；名称为空或没有该分类时返回 "0"
+''' 保存分类窗口：POST id、name、columnnums（每行商品 3 或 5），fid 大于 0 时改到该上级下（0 不改），返回 "1"；名称为空、没有该分类或上级在它自己的子树中时返回 "0"
 ''' </summary>
 Public Class Ashx_Save_Category
 	Implements IHttpHandler, IRequiresSessionState
@@ -18,12 +18,17 @@ Public Class Ashx_Save_Category
 			context.Response.Write("0")
 			Return
 		End If
+		If fid > 0 AndAlso Array.IndexOf(CatalogueLib.SubTree(id).Split(","c), fid.ToString()) >= 0 Then
+			context.Response.Write("0")
+			Return
+		End If
 		Dim Model_Category As MelriTec.Model.MelriTec_Category = Bll_Category.GetModel(id)
 		Model_Category.Name = name
 		If columnnums = 3 OrElse columnnums = 5 Then Model_Category.ColumnNums = columnnums
-		If fid >= 0 AndAlso fid <> id AndAlso fid <> Model_Category.fid AndAlso (fid = 0 OrElse Bll_Category.Exists(fid)) Then
+		If fid > 0 AndAlso fid <> Model_Category.fid AndAlso Bll_Category.Exists(fid) Then
 			Model_Category.fid = fid
 			CatalogueLib.SetPath(Model_Category)
+			CatalogueLib.SortTree()
 		Else
 			Bll_Category.Update(Model_Category)
 		End If

@@ -2,7 +2,7 @@ Imports System.Web
 Imports System.Web.SessionState
 
 ''' <summary>
-''' 分类上移：POST id，与同级的前一个分类对调位置并把 sort 依次重排，返回 "1"；没有该分类时返回 "0"
+''' 分类上移：POST id，与同级的前一个分类对调位置，再按分类树重排 sort，返回 "1"；没有该分类时返回 "0"
 ''' </summary>
 Public Class Ashx_Up_Category
 	Implements IHttpHandler, IRequiresSessionState
@@ -27,6 +27,7 @@ Public Class Ashx_Up_Category
 		Dim ids As List(Of Integer) = CatalogueLib.Ids(Bll_Category.GetList(" fid=" & Model_Category.fid & " and sty=" & Model_Category.sty & " order by sort,id"))
 		CatalogueLib.Move(ids, id, Offset())
 		CatalogueLib.Renumber(Bll_Category, ids)
+		CatalogueLib.SortTree()
 		context.Response.Write("1")
 	End Sub
 
