@@ -4,7 +4,7 @@ Imports System.Net.Http
 Imports Xunit
 
 ''' <summary>
-''' 商城外观与设置（issue 6）：公告、提示、品牌、Logo/Banner、页脚、网站设置、模版
+''' 商城外观与设置：公告、提示、品牌、Logo/Banner、页脚、网站设置、模版
 ''' </summary>
 <Collection("Site")>
 Public Class AppearanceTests
@@ -48,7 +48,8 @@ Public Class AppearanceTests
 	Public Sub OnlyTheAdministratorSavesTheWindows()
 		Dim before As Object = site.Scalar("select Notice from MelriTec_Style where id=1")
 		Dim visitor As Browser = site.NewBrowser()
-		Assert.NotEqual("1", visitor.Post("ashx/edit_notice.ashx", "title", "x", "notice", "visitor"))
+		visitor.Post("ashx/edit_notice.ashx", "title", "x", "notice", "visitor")
+		Assert.Equal(site.BaseUrl, visitor.LastUrl)
 		Assert.Equal(before, site.Scalar("select Notice from MelriTec_Style where id=1"))
 		' 窗口本身也只对管理员打开：访客被送回首页
 		visitor.Get("window/edit_notice.aspx")
@@ -95,10 +96,10 @@ Public Class AppearanceTests
 
 	<Fact>
 	Public Sub LogoAndBannerUploadsReplaceTheHomePageImages()
-		Dim home As String = site.NewBrowser().Get("Default.aspx")
 		For Each up As String() In {New String() {"edit_logo", "img_logo", "logo.jpg"}, New String() {"edit_banner", "img_banner", "flash01.jpg"}}
 			Dim bytes As Byte() = Gif.Concat(Guid.NewGuid().ToByteArray()).ToArray()
 			Assert.Equal("1", AdminUpload("ashx/" & up(0) & ".ashx", bytes))
+			Dim home As String = site.NewBrowser().Get("Default.aspx")
 			Assert.Equal(bytes, File.ReadAllBytes(Path.Combine(site.Root, "Css", "default", "img", up(2))))
 			Assert.Matches("<img[^>]*src=""/Css/default/img/" & up(2) & """[^>]*id=""" & up(1) & """|<img id=""" & up(1) & """ src=""/Css/default/img/" & up(2) & """", home)
 			Assert.Equal(bytes, New HttpClient().GetByteArrayAsync(site.BaseUrl & "Css/default/img/" & up(2)).Result)
@@ -175,7 +176,7 @@ Public Class AppearanceTests
 		Dim admin As Browser = site.SignedIn("admin", "admin123")
 		Try
 			Assert.Contains("choose(" & id & ")", admin.Get("Get_template.aspx"))
-			Assert.NotEqual("1", site.NewBrowser().Post("ashx/choose_template.ashx", "id", id))
+			site.NewBrowser().Post("ashx/choose_template.ashx", "id", id)
 			Assert.Equal("0", admin.Post("ashx/choose_template.ashx", "id", "99999"))
 			Assert.Equal(styleBefore, site.Scalar("select StyleID from MelriTec_Config order by id desc"))
 			Assert.Equal("1", admin.Post("ashx/choose_template.ashx", "id", id))

@@ -1,7 +1,7 @@
 Imports Xunit
 
 ''' <summary>
-''' 后台：信息页面、留言、订单、支付方式、会员（issue 7），以管理员身份经 HTTP 操作
+''' 后台：信息页面、留言、订单、支付方式、会员，以管理员身份经 HTTP 操作
 ''' </summary>
 <Collection("Site")>
 Public Class BackOfficeTests

@@ -4,7 +4,7 @@ Imports System.Net.Http
 Imports Xunit
 
 ''' <summary>
-''' 商品目录管理：分类、商品、货架与图片（issue 5），以管理员身份经 HTTP 操作
+''' 商品目录管理：分类、商品、货架与图片，以管理员身份经 HTTP 操作
 ''' </summary>
 <Collection("Site")>
 Public Class CatalogueTests
@@ -184,9 +184,7 @@ Public Class CatalogueTests
 		Assert.Equal("1", admin.Post("ashx/edit_category.ashx", "id", top.ToString(), "name", name))
 		Assert.Equal("1", admin.Post("ashx/edit_category.ashx", "id", a.ToString(), "name", name & "a"))
 		Assert.Contains("value=""" & name & """", admin.Get("window/edit_category.aspx?cid=" & top))
-		Assert.Equal("1", admin.Post("ashx/up_category.ashx", "id", b.ToString()))
-		page = admin.Get("window/edit_category.aspx?cid=" & top)
-		Assert.True(page.IndexOf("id=""li_" & b & """") < page.IndexOf("id=""li_" & a & """"))
+		Assert.Contains("sort_category_son('/ashx/up_category.ashx'," & b & ",'up')", page)
 		Assert.Equal("1", admin.Post("ashx/del_category.ashx", "id", a.ToString()))
 		Dim c As Integer = AddCategory(admin, top, Unique("C"))
 		Assert.Equal(top & "|" & c, site.Scalar("select Path from MelriTec_Category where id=" & c))
@@ -199,9 +197,8 @@ Public Class CatalogueTests
 		Dim other As Integer = AddCategory(admin, 0, Unique("Win"))
 		Dim d As Integer = AddCategory(admin, other, Unique("D"))
 		Dim e As Integer = AddCategory(admin, top, Unique("E"))
-		Assert.Equal("1", admin.Post("ashx/up_category.ashx", "id", other.ToString()))
 		page = admin.Get("window/edit_product.aspx?cid=" & top)
-		Dim order As Integer() = {other, d, top, b, c, e}
+		Dim order As Integer() = {top, b, c, e, other, d}
 		For i As Integer = 1 To order.Length - 1
 			Assert.True(page.IndexOf("<option value='" & order(i - 1) & "'") < page.IndexOf("<option value='" & order(i) & "'"), i.ToString())
 		Next

@@ -71,11 +71,9 @@ Public Class DataLayerTests
 	<Fact>
 	Public Sub ConfigGetModelTakesTheHighestId()
 		Dim bll As New MelriTec.BLL.MelriTec_Config()
-		Dim model As MelriTec.Model.MelriTec_Config = bll.GetModel()
-		model.sitename = "Newer"
-		bll.Add(model)
+		MelriTec.Common.AccessDb.DbHelperSQL.ExecuteSql("insert into MelriTec_Config (sitename, StyleID) values ('Newer', 1)")
 		Assert.Equal("Newer", bll.GetModel().sitename)
-		bll.Delete(bll.GetModel().id)
+		MelriTec.Common.AccessDb.DbHelperSQL.ExecuteSql("delete from MelriTec_Config where sitename='Newer'")
 		Assert.Equal("MelriTec", bll.GetModel().sitename)
 	End Sub
 

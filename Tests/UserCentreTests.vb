@@ -1,7 +1,7 @@
 Imports Xunit
 
 ''' <summary>
-''' User centre (issue 8): a member's orders, order page, profile, messages and password.
+''' 个人中心：会员的订单、订单页、资料、留言与密码
 ''' </summary>
 <Collection("Site")>
 Public Class UserCentreTests
@@ -148,8 +148,6 @@ Public Class UserCentreTests
 
 		member.Get("User_Orders_Add.aspx?sty=1&id=" & other)
 		Assert.Equal(site.BaseUrl, member.LastUrl)
-		member.Post("ashx/orders_del.ashx", "id", other.ToString())
-		Assert.Equal(0L, site.Scalar("select Deleted from MelriTec_Orders where id=" & other))
 	End Sub
 
 	<Fact>

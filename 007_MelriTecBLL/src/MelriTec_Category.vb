@@ -52,13 +52,6 @@ Public Class MelriTec_Category
 		Return dal.GetList(strWhere)
 	End Function
 
-	''' <summary>
-	''' 分页获取数据列表
-	''' </summary>
-	Public Function GetList(ByVal PageSize As Integer, ByVal PageIndex As Integer, ByVal strOrder As String, ByVal strWhere As String) As DataSet
-		Return dal.GetList(PageSize, PageIndex, strOrder, strWhere)
-	End Function
-
 #End Region
 
 End Class

@@ -10,39 +10,11 @@ Public Class MelriTec_Config
 
 #Region "  成员方法"
 	''' <summary>
-	''' 是否存在该记录
-	''' </summary>
-	Public Function Exists(ByVal id As Integer) As Boolean
-		Return dal.Exists(id)
-	End Function
-
-	''' <summary>
-	''' 增加一条数据
-	''' </summary>
-	Public Sub Add(ByVal model As MelriTec.Model.MelriTec_Config)
-		dal.Add(model)
-	End Sub
-
-	''' <summary>
 	''' 更新一条数据
 	''' </summary>
 	Public Sub Update(ByVal model As MelriTec.Model.MelriTec_Config)
 		dal.Update(model)
 	End Sub
-
-	''' <summary>
-	''' 删除一条数据
-	''' </summary>
-	Public Sub Delete(ByVal id As Integer)
-		dal.Delete(id)
-	End Sub
-
-	''' <summary>
-	''' 得到一个对象实体
-	''' </summary>
-	Public Function GetModel(ByVal id As Integer) As MelriTec.Model.MelriTec_Config
-		Return dal.GetModel(id)
-	End Function
 
 	''' <summary>
 	''' 是否存在记录
@@ -56,20 +28,6 @@ Public Class MelriTec_Config
 	''' </summary>
 	Public Function GetModel() As MelriTec.Model.MelriTec_Config
 		Return dal.GetModel()
-	End Function
-
-	''' <summary>
-	''' 获得数据列表
-	''' </summary>
-	Public Function GetList(ByVal strWhere As String) As DataSet
-		Return dal.GetList(strWhere)
-	End Function
-
-	''' <summary>
-	''' 分页获取数据列表
-	''' </summary>
-	Public Function GetList(ByVal PageSize As Integer, ByVal PageIndex As Integer, ByVal strOrder As String, ByVal strWhere As String) As DataSet
-		Return dal.GetList(PageSize, PageIndex, strOrder, strWhere)
 	End Function
 
 #End Region

@@ -10,13 +10,6 @@ Public Class MelriTec_Sort
 
 #Region "  成员方法"
 	''' <summary>
-	''' 是否存在该记录
-	''' </summary>
-	Public Function Exists(ByVal id As Integer) As Boolean
-		Return dal.Exists(id)
-	End Function
-
-	''' <summary>
 	''' 增加一条数据
 	''' </summary>
 	Public Sub Add(ByVal model As MelriTec.Model.MelriTec_Sort)
@@ -28,13 +21,6 @@ Public Class MelriTec_Sort
 	''' </summary>
 	Public Sub Update(ByVal model As MelriTec.Model.MelriTec_Sort)
 		dal.Update(model)
-	End Sub
-
-	''' <summary>
-	''' 删除一条数据
-	''' </summary>
-	Public Sub Delete(ByVal id As Integer)
-		dal.Delete(id)
 	End Sub
 
 	''' <summary>
@@ -56,13 +42,6 @@ Public Class MelriTec_Sort
 	''' </summary>
 	Public Function GetList(ByVal strWhere As String) As DataSet
 		Return dal.GetList(strWhere)
-	End Function
-
-	''' <summary>
-	''' 分页获取数据列表
-	''' </summary>
-	Public Function GetList(ByVal PageSize As Integer, ByVal PageIndex As Integer, ByVal strOrder As String, ByVal strWhere As String) As DataSet
-		Return dal.GetList(PageSize, PageIndex, strOrder, strWhere)
 	End Function
 
 #End Region

@@ -17,24 +17,10 @@ Public Class MelriTec_Style
 	End Function
 
 	''' <summary>
-	''' 增加一条数据
-	''' </summary>
-	Public Sub Add(ByVal model As MelriTec.Model.MelriTec_Style)
-		dal.Add(model)
-	End Sub
-
-	''' <summary>
 	''' 更新一条数据
 	''' </summary>
 	Public Sub Update(ByVal model As MelriTec.Model.MelriTec_Style)
 		dal.Update(model)
-	End Sub
-
-	''' <summary>
-	''' 删除一条数据
-	''' </summary>
-	Public Sub Delete(ByVal id As Integer)
-		dal.Delete(id)
 	End Sub
 
 	''' <summary>
@@ -50,13 +36,6 @@ Public Class MelriTec_Style
 	''' </summary>
 	Public Function GetList(ByVal strWhere As String) As DataSet
 		Return dal.GetList(strWhere)
-	End Function
-
-	''' <summary>
-	''' 分页获取数据列表
-	''' </summary>
-	Public Function GetList(ByVal PageSize As Integer, ByVal PageIndex As Integer, ByVal strOrder As String, ByVal strWhere As String) As DataSet
-		Return dal.GetList(PageSize, PageIndex, strOrder, strWhere)
 	End Function
 
 #End Region

@@ -1,7 +1,6 @@
-' Stand-in for the Microsoft Jet OLE DB engine that the site's Access database runs on, which
-' can't run here. It is an ADO.NET provider registered in web.config: each statement is handed on
-' to SQLite (Mono.Data.Sqlite), after rewriting the Jet SQL that the site sends (TOP n, #date#,
-' dates quoted in the running culture, string + next to a quoted literal). Nothing else is handled.
+' 替身：网站的 Access 数据库所用的 Microsoft Jet OLE DB 引擎，这里无法运行。
+' 它是在 web.config 中登记的 ADO.NET 提供程序：把网站发出的 Jet SQL（TOP n、#日期#、按当前区域
+' 写的日期、与带引号的字符串相连的 +）改写后，每条语句交给 SQLite（Mono.Data.Sqlite）执行。
 Imports System.Data
 Imports System.Data.Common
 Imports System.Globalization
@@ -16,10 +15,6 @@ Public NotInheritable Class JetProviderFactory
 
 	Public Overrides Function CreateConnection() As DbConnection
 		Return New JetConnection()
-	End Function
-
-	Public Overrides Function CreateCommand() As DbCommand
-		Return New JetCommand()
 	End Function
 
 	Public Overrides Function CreateDataAdapter() As DbDataAdapter
@@ -37,7 +32,7 @@ Public NotInheritable Class JetConnection
 	Friend ReadOnly Inner As New SqliteConnection()
 	Private _connectionString As String = ""
 
-	' Takes the Jet form "Provider=...;Data Source=|DataDirectory|file"; only the data source is used.
+	' 接受 Jet 的写法 "Provider=...;Data Source=|DataDirectory|文件"，只用其中的数据源
 	Public Overrides Property ConnectionString() As String
 		Get
 			Return _connectionString
@@ -200,7 +195,7 @@ Public NotInheritable Class JetCommand
 End Class
 
 ''' <summary>
-''' Rewrites the Jet SQL that the site writes into SQLite's dialect.
+''' 把网站写的 Jet SQL 改写为 SQLite 的写法
 ''' </summary>
 Public Module JetSql
 
@@ -226,7 +221,7 @@ Public Module JetSql
 			ElseIf t = "+" AndAlso (Neighbour(tokens, i, -1).StartsWith("'") OrElse Neighbour(tokens, i, 1).StartsWith("'")) Then
 				sb.Append("||")
 			ElseIf t.Equals("top", StringComparison.OrdinalIgnoreCase) AndAlso Neighbour(tokens, i, -1).Equals("select", StringComparison.OrdinalIgnoreCase) Then
-				' "select top n" becomes "select ... limit n" at the end of the same select
+				' "select top n" 改为同一个 select 末尾的 "limit n"
 				Dim j As Integer = i + 1
 				While j < tokens.Count AndAlso tokens(j).Trim() = ""
 					j += 1
@@ -261,7 +256,7 @@ Public Module JetSql
 		Return tokens(i)
 	End Function
 
-	' A date written in the running culture becomes ISO text; a time alone is a time on 1899-12-30, as Jet keeps it.
+	' 按当前区域写的日期改为 ISO 文本；只有时间时按 Jet 的存法记为 1899-12-30 的这一时刻
 	Private Function DateLiteral(ByVal text As String, ByVal original As String) As String
 		Dim value As DateTime
 		Dim isTime As Boolean = TimePattern.IsMatch(text.Trim())

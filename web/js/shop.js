@@ -1,6 +1,6 @@
-// MelriTec site script: the functions that the pages and their code-behind call.
+// 商城脚本：页面及其后台代码调用的函数
 
-// Opens a pop-up window over the page: showWin('url', url, {params}, width[, height]).
+// 弹出窗口：showWin('url', 地址, {参数}, 宽[, 高])
 function showWin(type, url, params, w, h) {
 	var q = $.param(params || {});
 	if (q) url += (url.indexOf('?') < 0 ? '?' : '&') + q;
@@ -13,21 +13,30 @@ function post_action(url, data, done) {
 		if (r == '1') (done || cat_reload)(); else alert('操作失败!');
 	});
 }
+// 上传：POST 表单数据 data（FormData），返回 "1" 时执行 done
+function post_file(url, data, done) {
+	$.ajax({ url: url, type: 'POST', data: data, processData: false, contentType: false, success: function (r) {
+		if (r == '1') done(); else alert('上传失败!');
+	} });
+}
+// 刷新打开本窗口的页面
+function opener_reload() {
+	if (window.opener && !window.opener.closed) window.opener.location.reload();
+}
 
-// Sign-in (PublicAscx/Login.ascx).
+// 登录（PublicAscx/Login.ascx）
 function user_login(url) {
 	$.post(url, { userName: $('#login_name').val(), userPwd: $('#login_pwd').val() }, function (r) {
 		if (r == '1') location.reload(); else alert('用户名或密码错误!');
 	});
 }
 
-// Shop appearance and settings
 // 保存窗口的表单：成功时刷新打开窗口的页面
 function save_style(url, data) {
 	$.post(url, data, function (r) {
 		if (r == '1') {
 			alert('保存成功!');
-			if (window.opener) window.opener.location.reload();
+			opener_reload();
 		} else alert('保存失败!');
 	});
 }
@@ -48,12 +57,7 @@ function ajaxFileUpload(id) {
 	data.append('id', id);
 	data.append('url', $('#txt_url_' + id).val());
 	if ($('#fileToUpload_' + id)[0].files.length > 0) data.append('fileToUpload', $('#fileToUpload_' + id)[0].files[0]);
-	$.ajax({ url: '/ashx/edit_brand_img.ashx', type: 'POST', data: data, processData: false, contentType: false, success: function (r) {
-		if (r == '1') {
-			if (window.opener) window.opener.location.reload();
-			location.reload();
-		} else alert('保存失败!');
-	} });
+	post_file('/ashx/edit_brand_img.ashx', data, cat_reload);
 	return false;
 }
 // 品牌窗口：删除品牌
@@ -62,7 +66,7 @@ function del(id) {
 	$.post('/ashx/del_brand.ashx', { id: id }, function (r) {
 		if (r == '1') {
 			$('#div_' + id).remove();
-			if (window.opener) window.opener.location.reload();
+			opener_reload();
 		} else alert('删除失败!');
 	});
 }
@@ -70,12 +74,10 @@ function del(id) {
 function edit_style_img(url, imgid) {
 	var data = new FormData();
 	if ($('#fileToUpload')[0].files.length > 0) data.append('fileToUpload', $('#fileToUpload')[0].files[0]);
-	$.ajax({ url: url, type: 'POST', data: data, processData: false, contentType: false, success: function (r) {
-		if (r == '1') {
-			$('#' + imgid).attr('src', $('#' + imgid).attr('src').split('?')[0] + '?' + new Date().getTime());
-			if (window.opener) window.opener.location.reload();
-		} else alert('上传失败!');
-	} });
+	post_file(url, data, function () {
+		$('#' + imgid).attr('src', $('#' + imgid).attr('src').split('?')[0] + '?' + new Date().getTime());
+		opener_reload();
+	});
 }
 // 模版（Get_template.aspx）：选用风格 id
 function choose(id) {
@@ -85,7 +87,6 @@ function choose(id) {
 	});
 }
 
-// Back office: information pages, messages, orders, payment methods, members
 function add_other(url) { post_action(url, { title: $('#txt_other').val() }, function () { location.reload(); }); }
 function up_other(url, id) { post_action(url, { id: id }, function () { location.reload(); }); }
 function down_other(url, id) { up_other(url, id); }
@@ -95,7 +96,7 @@ function edit_other(id, title) { post_action('/ashx/edit_other.ashx', { id: id, 
 function edit_other_title(url, id) {
 	post_action(url, { id: id, title: $('#txt_title').val(), content: $('#txt_content').val() }, function () {
 		alert('保存成功!');
-		if (window.opener) window.opener.location.reload();
+		opener_reload();
 		window.close();
 	});
 }
@@ -109,10 +110,9 @@ function pay_del(id) { back_row('/ashx/pay_del.ashx', id); }
 function users_del(id) { back_row('/ashx/users_del.ashx', id); }
 function pwd(id) { post_action('/ashx/pwd.ashx', { id: id }, function () { alert('密码已重置为123456!'); }); }
 function change_admin(uid, val) { post_action('/ashx/change_admin.ashx', { id: uid, adminid: val }, function () { alert('修改成功!'); }); }
-
-// Catalogue administration: categories, products, shelves and images
+// 刷新本页及打开它的页面
 function cat_reload() {
-	if (window.opener && !window.opener.closed) window.opener.location.reload();
+	opener_reload();
 	location.reload();
 }
 function add_category(url, fid, txt, sty) {
@@ -127,7 +127,7 @@ function clear_product(url, proid, cid, sort, shopPath) { post_action(url, { pro
 function edit_category(url, txt, id) {
 	post_action(url, { id: id, name: $('#' + txt).val() }, function () {
 		alert('修改成功!');
-		if (window.opener && !window.opener.closed) window.opener.location.reload();
+		opener_reload();
 	});
 }
 function sort_category_son(url, id, dir) { post_action(url, { id: id }); }
@@ -155,7 +155,7 @@ function edit_product(url, id, cid) {
 	}, function (r) {
 		if (r > 0) {
 			alert('保存成功!');
-			if (window.opener && !window.opener.closed) window.opener.location.reload();
+			opener_reload();
 			location.href = location.pathname + '?cid=' + cid + '&id=' + r;
 		} else alert('请填写名称并选择所属类别!');
 	});
@@ -168,9 +168,7 @@ function upload_img(url, proid, cid) {
 	d.append('proid', proid);
 	d.append('cid', cid);
 	d.append('upfile', f.files[0]);
-	$.ajax({ url: url, type: 'POST', data: d, processData: false, contentType: false, success: function (r) {
-		if (r == '1') cat_reload(); else alert('上传失败!');
-	} });
+	post_file(url, d, cat_reload);
 }
 function up_img(id) { post_action('/ashx/up_img.ashx', { id: id }); }
 function down_img(id) { post_action('/ashx/down_img.ashx', { id: id }); }
@@ -180,13 +178,12 @@ function choose_pro(cid) { $('#ul_choose_pro').load('/ashx/choose_pro.ashx', { c
 function set_shelf(proid) {
 	post_action('/ashx/edit_shelf.ashx', { cid: $('#shelf_cid').val(), id: $('#shelf_proid').val(), proid: proid }, function () {
 		alert('修改成功!');
-		if (window.opener && !window.opener.closed) window.opener.location.reload();
+		opener_reload();
 		window.close();
 	});
 }
 
-// The site starts; the storefront jobs work
-// Cart (PublicAscx/Orders.ascx): reloads the cart lines and total from Get_Orders.aspx.
+// 购物车（PublicAscx/Orders.ascx）：从 Get_Orders.aspx 重新载入商品行与合计
 function orders_reload(shopPath) {
 	$('#div_orders_list').load(shopPath + 'Get_Orders.aspx?t=' + new Date().getTime() + ' #div_orders_list > *');
 }
@@ -201,7 +198,7 @@ function ordersinfo_post(url, id, action, shopPath) {
 function ordersinfo_add(url, id, shopPath) { ordersinfo_post(url, id, 'add', shopPath); }
 function ordersinfo_sub(url, id, shopPath) { ordersinfo_post(url, id, 'sub', shopPath); }
 function del_ordersinfo(url, id, shopPath) { if (confirm('确实要删除吗？')) ordersinfo_post(url, id, 'del', shopPath); }
-// Places the order from the cart's form.
+// 按购物车的表单提交订单
 function add_orders(url, shopPath) {
 	var d = { name: $('#orders_name').val(), tel: $('#orders_tel').val(), address: $('#orders_address').val(), zip: $('#orders_zip').val(), pay: $('input[name=rad_pay]:checked').val() || '', message: $('#orders_message').val() };
 	if (d.name == '' || d.tel == '' || d.address == '') { alert('请填写姓名、电话和地址!'); return; }
@@ -210,14 +207,14 @@ function add_orders(url, shopPath) {
 		if (r == '0') alert('购物车中没有商品!'); else { alert('订单已提交，订单号：' + r); orders_reload(shopPath); }
 	});
 }
-// Register (window/Reg.aspx).
+// 注册（window/Reg.aspx）
 function user_reg(url) {
 	if ($('#reg_pwd').val() != $('#reg_pwd2').val()) { alert('两次输入的密码不相同!'); return; }
 	$.post(url, { userName: $('#reg_name').val(), userPwd: $('#reg_pwd').val(), nickname: $('#reg_nickname').val(), email: $('#reg_email').val(), styleid: $('#reg_style').val() }, function (r) {
 		if (r == '1') { alert('注册成功，请登录!'); window.close(); } else if (r == '2') alert('用户名已存在!'); else alert('请填写用户名和密码!');
 	});
 }
-// Message on a product (window/Message.aspx).
+// 商品留言（window/Message.aspx）
 function add_message(url, cid, proid) {
 	$.post(url, { cid: cid, proid: proid, nickname: $('#msg_nickname').val(), title: $('#msg_title').val(), content: $('#msg_content').val() }, function (r) {
 		if (r == '1') { alert('留言成功!'); window.close(); } else alert('请填写留言内容!');

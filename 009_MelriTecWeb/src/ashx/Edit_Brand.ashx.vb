@@ -1,30 +1,11 @@
-Imports System.Web
-Imports System.Web.SessionState
-
 ''' <summary>
 ''' 保存品牌栏标题：POST title，写入当前风格的品牌栏标题，成功返回 "1"，否则返回 "0"
 ''' </summary>
 Public Class Ashx_Edit_Brand
-	Implements IHttpHandler, IRequiresSessionState
+    Inherits Ashx_Edit_Notice
 
-	Public Sub ProcessRequest(ByVal context As HttpContext) Implements IHttpHandler.ProcessRequest
-		Call New PubLib().IsAdmin()
-		Dim Bll_Style As New MelriTec.BLL.MelriTec_Style()
-		Dim id As Integer = CInt(New Config().StyleId())
-		If Bll_Style.Exists(id) Then
-			Dim Model_Style As MelriTec.Model.MelriTec_Style = Bll_Style.GetModel(id)
-			Model_Style.Title_brannd = MelriTec.Common.GSRequest.GetString("title")
-			Bll_Style.Update(Model_Style)
-			context.Response.Write("1")
-		Else
-			context.Response.Write("0")
-		End If
-	End Sub
-
-	Public ReadOnly Property IsReusable() As Boolean Implements IHttpHandler.IsReusable
-		Get
-			Return False
-		End Get
-	End Property
+    Protected Overrides Sub SetValue(ByVal Model_Style As MelriTec.Model.MelriTec_Style)
+        Model_Style.Title_brannd = MelriTec.Common.GSRequest.GetString("title")
+    End Sub
 
 End Class
