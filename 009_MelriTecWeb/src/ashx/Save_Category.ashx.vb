@@ -15,11 +15,7 @@ Public Class Ashx_Save_Category
         Dim fid As Integer = MelriTec.Common.GSRequest.GetInt("fid", -1)
         Dim columnnums As Integer = MelriTec.Common.GSRequest.GetInt("columnnums", 0)
         Dim Bll_Category As New MelriTec.BLL.MelriTec_Category()
-        If name = "" OrElse Not Bll_Category.Exists(id) Then
-            context.Response.Write("0")
-            Return
-        End If
-        If fid > 0 AndAlso Array.IndexOf(CatalogueLib.SubTree(id).Split(","c), fid.ToString()) >= 0 Then
+        If name = "" OrElse Not Bll_Category.Exists(id) OrElse (fid > 0 AndAlso Array.IndexOf(CatalogueLib.SubTree(id).Split(","c), fid.ToString()) >= 0) Then
             context.Response.Write("0")
             Return
         End If
