@@ -58,9 +58,12 @@ Public Class BackOfficeTests
 		Dim title As String = Unique("Q")
 		site.Exec("insert into MelriTec_Product(name,ProNo,Sty,Cid) values('" & title & "','P-1',0,'')")
 		Dim proid As Integer = Id("select id from MelriTec_Product where name='" & title & "'")
-		site.Exec("insert into MelriTec_Guestbook(Cid,proid,uid,nickname,title,Content,dateandtime,Ip,Re_Content) values(''," & proid & ",-1,'Ann','" & title & "','Is it red?','2026-01-02 10:00:00','127.0.0.1','')")
+		site.Exec("insert into MelriTec_Guestbook(Cid,proid,uid,nickname,title,Content,dateandtime,Ip,Re_Content) values(''," & proid & ",-1,'<b>Ann</b>','" & title & "','Is it <i>red</i>?','2026-01-02 10:00:00','127.0.0.1','')")
 		Dim mid As Integer = Id("select id from MelriTec_Guestbook where title='" & title & "'")
 		Assert.Contains("<font color='red'>未回复</font>", admin.Get("Get_Message.aspx"))
+		Dim form As String = admin.Get("Get_Message_Add.aspx?id=" & mid)
+		Assert.Contains("&lt;b&gt;Ann&lt;/b&gt;", form)
+		Assert.Contains("Is it &lt;i&gt;red&lt;/i&gt;?", form)
 
 		' 回复中的撇号只存一个
 		Dim reply As String = admin.Postback("Get_Message_Add.aspx?id=" & mid, "Txt_Re_Content", "Yes, it's red", "Button1", "回复")
@@ -180,6 +183,8 @@ Public Class BackOfficeTests
 		Assert.Equal(site.BaseUrl, visitor.LastUrl)
 		Dim pay As String = Unique("Cash ")
 		site.Exec("insert into MelriTec_Pay(pay,sort) values('" & pay & "',1)")
+		Assert.DoesNotContain("pay_del(", visitor.Get("Get_Pay.aspx"))
+		Assert.Equal(site.BaseUrl, visitor.LastUrl)
 		visitor.Post("ashx/pay_del.ashx", "id", Id("select id from MelriTec_Pay where pay='" & pay & "'").ToString())
 		Assert.Equal(1, Id("select count(*) from MelriTec_Pay where pay='" & pay & "'"))
 

@@ -105,6 +105,19 @@ Public Class CatalogueTests
 		Assert.Equal("1", admin.Post("ashx/clear_product.ashx", "proid", p1.ToString(), "cid", shelf.ToString(), "sort", Sort(shelf, p1).ToString()))
 		Assert.DoesNotContain("id=""li_" & p1 & """", admin.Get("Get.aspx"))
 		Assert.Equal(0, Id("select count(*) from MelriTec_Sort where proid=" & p1))
+
+		' 只剩一件的货架与末尾没有标志的品牌，列表与表格行都闭合
+		site.Exec("insert into MelriTec_Product(name,Sty,url,Cid,Brand,ProNo,Content) values('nologo',2,'http://a.example/','','','','')")
+		Dim bare As Integer = Id("select max(id) from MelriTec_Product")
+		site.Exec("insert into MelriTec_Product(name,Sty,url,Cid,Brand,ProNo,Content) values('logo',2,'http://b.example/','','','','')")
+		Dim logo As Integer = Id("select max(id) from MelriTec_Product")
+		site.Exec("insert into MelriTec_Img(Cid,proid,sty,Sort,imgurl) values('0'," & logo & ",2,0,'/UpFile/logo.jpg')")
+		page = admin.Get("Get.aspx")
+		site.Exec("delete from MelriTec_Img where proid=" & logo)
+		site.Exec("delete from MelriTec_Product where id in (" & bare & "," & logo & ")")
+		Assert.Contains("http://b.example/", page)
+		Assert.Equal(SiteFixture.Count(page, "<ul"), SiteFixture.Count(page, "</ul>"))
+		Assert.Equal(SiteFixture.Count(page, "<tr"), SiteFixture.Count(page, "</tr>"))
 	End Sub
 
 	<Fact>
@@ -209,8 +222,11 @@ Public Class CatalogueTests
 		Dim admin As Browser = site.SignedIn("admin", "admin123")
 		Dim shelf As Integer = AddCategory(admin, 0, Unique("Shelf"), 1)
 		AddProduct(Unique("Pro"), shelf, 0)
+		Dim marked As String = "<i>" & Unique("Tag") & "</i>"
+		AddCategory(admin, 0, marked)
 		Dim page As String = admin.Get("window/edit_category_son.aspx?cid=" & shelf)
 		Assert.Contains("<td>1 件</td>", page)
+		Assert.Contains(">" & WebUtility.HtmlEncode(marked) & "</option>", page)
 		Assert.Contains("<option value='" & shelf & "' >", page)
 		Assert.Contains("$('#sel_column').val('5')", page)
 		Dim name As String = Unique("Rack")

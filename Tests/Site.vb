@@ -66,6 +66,11 @@ Public Class SiteFixture
 		End Using
 	End Sub
 
+	''' <summary>How many times tag occurs in page.</summary>
+	Public Shared Function Count(ByVal page As String, ByVal tag As String) As Integer
+		Return (page.Length - page.Replace(tag, "").Length) \ tag.Length
+	End Function
+
 	''' <summary>A new visitor with its own cookies.</summary>
 	Public Function NewBrowser() As Browser
 		Return New Browser(BaseUrl)

@@ -73,6 +73,15 @@ Public Class StorefrontTests
 		Assert.Contains("/./UpFile/" & n5 & "_S.jpg", page)
 		Assert.Contains("/./UpFile/" & n3 & "_M.jpg", page)
 		Assert.Contains("add_ordersinfo('/ashx/add_ordersinfo.ashx'," & p3 & ",'/')", page)
+		Assert.Equal(SiteFixture.Count(page, "<ul"), SiteFixture.Count(page, "</ul>"))
+
+		' The brand strip, when switched off, stays hidden after a postback
+		site.Exec("update MelriTec_Style set DisBrand=0 where id=1")
+		Dim visitor As Browser = site.NewBrowser()
+		Dim state As String = Text.RegularExpressions.Regex.Match(visitor.Get("Default.aspx"), "id=""__VIEWSTATE"" value=""([^""]*)""").Groups(1).Value
+		page = visitor.Post("Default.aspx", "__VIEWSTATE", Net.WebUtility.HtmlDecode(state))
+		site.Exec("update MelriTec_Style set DisBrand=1 where id=1")
+		Assert.Contains("id=""div_brand"" class=""box01"" style=""display:none;""", page)
 	End Sub
 
 	<Fact>
@@ -119,7 +128,7 @@ Public Class StorefrontTests
 		site.Exec("insert into MelriTec_Img (Cid,proid,sty,Sort,imgurl) values ('" & cid & "'," & p & ",0,1,'/UpFile/" & n & "2.jpg')")
 
 		Dim page As String = site.NewBrowser().Get("product_info.aspx?cid=" & cid & "&proid=" & p)
-		Assert.Contains(cname & " <span class=""fontSet00""> <span class=""fontSet00"">> " & n & "</span>", page)
+		Assert.Contains(">" & cname & " <span class=""fontSet00"">> " & n & "</span>", page)
 		Assert.Contains("<img id=""info_img0"" value=""" & LastId("MelriTec_Img") - 1 & """ src=""/./UpFile/" & n & ".jpg""", page)
 		Assert.Contains("$('#info_img0').attr('src','/UpFile/" & n & "2_L.jpg')", page)
 		Assert.Contains("<img src=""/./UpFile/" & n & "2_S.jpg"" id=""info_img_" & LastId("MelriTec_Img") & """", page)

@@ -159,8 +159,9 @@ Public Class UserCentreTests
 
 		Dim page As String = member.Get("User_Orders_Add.aspx?sty=1&id=" & id)
 		Assert.DoesNotContain("已到账", page)
-		member.Postback("User_Orders_Add.aspx?sty=1&id=" & id, "Dro_IsPay", "1", "Button1", "提交")
+		member.Postback("User_Orders_Add.aspx?sty=1&id=" & id, "Dro_IsPay", "1", "Txt_Actualprice", "1", "Button1", "提交")
 		Assert.Equal(1L, site.Scalar("select isPay from MelriTec_Orders where id=" & id))
+		Assert.Equal(90.0, CDbl(site.Scalar("select Actualprice from MelriTec_Orders where id=" & id)))
 		Assert.Equal(Now.Year.ToString(), site.Scalar("select substr(PayTime,1,4) from MelriTec_Orders where id=" & id))
 	End Sub
 

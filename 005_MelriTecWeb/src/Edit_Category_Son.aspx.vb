@@ -77,11 +77,11 @@ Partial Class Aspx_1_Window_Edit_Category_Son
             End If
             Dim Depth As String = ds.Tables(0).Rows(i)("Depth").ToString()
             If Depth = "1" Then
-                sb.Append("<option value='" & ds.Tables(0).Rows(i)("id") & "' " & select_id & ">" & ds.Tables(0).Rows(i)("name").ToString() & "</option>")
+                sb.Append("<option value='" & ds.Tables(0).Rows(i)("id") & "' " & select_id & ">" & Server.HtmlEncode(ds.Tables(0).Rows(i)("name").ToString()) & "</option>")
             ElseIf Depth = "2" Then
-                sb.Append("<option value='" & ds.Tables(0).Rows(i)("id") & "' " & select_id & ">├" & ds.Tables(0).Rows(i)("name").ToString() & "</option>")
+                sb.Append("<option value='" & ds.Tables(0).Rows(i)("id") & "' " & select_id & ">├" & Server.HtmlEncode(ds.Tables(0).Rows(i)("name").ToString()) & "</option>")
             ElseIf Depth = "3" Then
-                sb.Append("<option value='" & ds.Tables(0).Rows(i)("id") & "' " & select_id & ">│    ├" & ds.Tables(0).Rows(i)("name").ToString() & "</option>")
+                sb.Append("<option value='" & ds.Tables(0).Rows(i)("id") & "' " & select_id & ">│    ├" & Server.HtmlEncode(ds.Tables(0).Rows(i)("name").ToString()) & "</option>")
             End If
             ' Cleared after each row so that only the matching option is marked selected.
             select_id = ""

@@ -68,14 +68,17 @@ Partial Class Aspx_1_Window_Message
             For i = 0 To strTemp.Length - 1
                 If Bll_Category.Exists(Integer.Parse(strTemp(i))) Then
                     Model_Category = Bll_Category.GetModel(Integer.Parse(strTemp(i)))
-                    ' The first name opens the span, middle names end with a tab and the last
-                    ' closes it. "1|5|12" gives "A <span class="fontSet00">> B<tab>> C </span>".
-                    If i = 0 Then
-                        Path.Append(Model_Category.Name & " <span class=""fontSet00"">")
+                    ' A one-id path gives the name alone. Otherwise the first name opens the span,
+                    ' middle names end with a tab and the last closes it. "1|5|12" gives
+                    ' "A <span class="fontSet00">> B<tab>> C </span>".
+                    If i = 0 And strTemp.Length <= 1 Then
+                        Path.Append(Server.HtmlEncode(Model_Category.Name))
+                    ElseIf i = 0 Then
+                        Path.Append(Server.HtmlEncode(Model_Category.Name) & " <span class=""fontSet00"">")
                     ElseIf i = strTemp.Length - 1 Then
-                        Path.Append("> " & Model_Category.Name & " </span>")
+                        Path.Append("> " & Server.HtmlEncode(Model_Category.Name) & " </span>")
                     Else
-                        Path.Append("> " & Model_Category.Name & vbTab)
+                        Path.Append("> " & Server.HtmlEncode(Model_Category.Name) & vbTab)
                     End If
                 End If
             Next

@@ -116,7 +116,7 @@ Public Class Aspx_1_Window_Edit_Shelf
         ' An unknown id gives an empty name, so the breadcrumb shows a gap instead of failing.
         If Bll_Category.Exists(id) Then
             Model_Category = Bll_Category.GetModel(id)
-            Return Model_Category.Name.ToString
+            Return Server.HtmlEncode(Model_Category.Name.ToString)
         Else
             Return ""
         End If
@@ -143,11 +143,11 @@ Public Class Aspx_1_Window_Edit_Shelf
             Select Case ds.Tables(0).Rows(i)("Depth").ToString
 
                 Case "1"
-                    sb.Append("<option value='" & ds.Tables(0).Rows(i)("id") & "' " & mark & ">" & ds.Tables(0).Rows(i)("name").ToString & "</option>")
+                    sb.Append("<option value='" & ds.Tables(0).Rows(i)("id") & "' " & mark & ">" & Server.HtmlEncode(ds.Tables(0).Rows(i)("name").ToString) & "</option>")
                 Case "2"
-                    sb.Append("<option value='" & ds.Tables(0).Rows(i)("id") & "' " & mark & ">├" & ds.Tables(0).Rows(i)("name").ToString & "</option>")
+                    sb.Append("<option value='" & ds.Tables(0).Rows(i)("id") & "' " & mark & ">├" & Server.HtmlEncode(ds.Tables(0).Rows(i)("name").ToString) & "</option>")
                 Case "3"
-                    sb.Append("<option value='" & ds.Tables(0).Rows(i)("id") & "' " & mark & ">│    ├" & ds.Tables(0).Rows(i)("name").ToString & "</option>")
+                    sb.Append("<option value='" & ds.Tables(0).Rows(i)("id") & "' " & mark & ">│    ├" & Server.HtmlEncode(ds.Tables(0).Rows(i)("name").ToString) & "</option>")
             End Select
             ' Resetting mark after every row keeps "selected" on the matching row alone.
             mark = ""

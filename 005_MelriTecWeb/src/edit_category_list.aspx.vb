@@ -98,13 +98,13 @@ Partial Class Aspx_1_Window_Edit_Category_List
             Select Case dtCategory.Tables(0).Rows(i).Item("Depth").ToString
 
                 Case "1"
-                    Builder.Append("<option value='" & dtCategory.Tables(0).Rows(i).Item("id") & "' " & k & ">" & dtCategory.Tables(0).Rows(i).Item("name").ToString & "</option>")
+                    Builder.Append("<option value='" & dtCategory.Tables(0).Rows(i).Item("id") & "' " & k & ">" & Server.HtmlEncode(dtCategory.Tables(0).Rows(i).Item("name").ToString) & "</option>")
 
                 Case "2"
-                    Builder.Append("<option value='" & dtCategory.Tables(0).Rows(i).Item("id") & "' " & k & ">├" & dtCategory.Tables(0).Rows(i).Item("name").ToString & "</option>")
+                    Builder.Append("<option value='" & dtCategory.Tables(0).Rows(i).Item("id") & "' " & k & ">├" & Server.HtmlEncode(dtCategory.Tables(0).Rows(i).Item("name").ToString) & "</option>")
 
                 Case "3"
-                    Builder.Append("<option value='" & dtCategory.Tables(0).Rows(i).Item("id") & "' " & k & ">│    ├" & dtCategory.Tables(0).Rows(i).Item("name").ToString & "</option>")
+                    Builder.Append("<option value='" & dtCategory.Tables(0).Rows(i).Item("id") & "' " & k & ">│    ├" & Server.HtmlEncode(dtCategory.Tables(0).Rows(i).Item("name").ToString) & "</option>")
 
             End Select
 

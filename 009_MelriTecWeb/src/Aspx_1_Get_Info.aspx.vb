@@ -51,13 +51,13 @@ Partial Public Class Aspx_1_Get_Info
                         ' first name and close it at the last index. Ids that no longer exist are
                         ' skipped, but they still take up an index.
                         If i = 0 And ArrList_Id.Length <= 1 Then
-                            sb.Append(Model_Category.Name)
+                            sb.Append(Server.HtmlEncode(Model_Category.Name))
                         ElseIf i = 0 Then
-                            sb.Append(Model_Category.Name & " <span class=""fontSet00"">")
+                            sb.Append(Server.HtmlEncode(Model_Category.Name) & " <span class=""fontSet00"">")
                         ElseIf i = ArrList_Id.Length - 1 Then
-                            sb.Append("> " & Model_Category.Name & " </span>")
+                            sb.Append("> " & Server.HtmlEncode(Model_Category.Name) & " </span>")
                         Else
-                            sb.Append("> " & Model_Category.Name & vbTab)
+                            sb.Append("> " & Server.HtmlEncode(Model_Category.Name) & vbTab)
                         End If
                     End If
                 Next
@@ -162,12 +162,14 @@ Partial Public Class Aspx_1_Get_Info
             For i = 0 To ArrList_Id.Length - 1
                 If Bll_Category.Exists(Integer.Parse(ArrList_Id(i))) Then
                     Model_Category = Bll_Category.GetModel(Integer.Parse(ArrList_Id(i)))
-                    If i = 0 Then
-                        sb.Append(Model_Category.Name & " <span class=""fontSet00"">")
+                    If i = 0 And ArrList_Id.Length <= 1 Then
+                        sb.Append(Server.HtmlEncode(Model_Category.Name))
+                    ElseIf i = 0 Then
+                        sb.Append(Server.HtmlEncode(Model_Category.Name) & " <span class=""fontSet00"">")
                     ElseIf i = ArrList_Id.Length - 1 Then
-                        sb.Append("> " & Model_Category.Name & " </span>")
+                        sb.Append("> " & Server.HtmlEncode(Model_Category.Name) & " </span>")
                     Else
-                        sb.Append("> " & Model_Category.Name & vbTab)
+                        sb.Append("> " & Server.HtmlEncode(Model_Category.Name) & vbTab)
                     End If
                 End If
             Next

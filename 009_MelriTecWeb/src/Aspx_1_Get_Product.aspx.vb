@@ -34,7 +34,7 @@ Partial Class Aspx_1_Get_Product
 
             Sb.Append("<!---->" + ControlChars.Cr)
             Sb.Append("<div id=""div_tree_" & Cid & """ class=""lr_box01"">" + ControlChars.Cr)
-            Sb.Append("	<div class=""title01 mb7""><div style=""float:left;"" id=""div_category_" & Cid & """>" & ds_category.Tables(0).Rows(0)("Name") & "</div>&nbsp;<a href=""javascript:showWin('url','" & ShopPath & "window/edit_category_list.aspx',{cid:" & Cid & ",action:'category'},482,689);""><img src=""" + ImgPath + "img/b01.gif"" title=""编辑此分类""></a><a href=""javascript:showWin('url','" & ShopPath & "window/edit_category_list.aspx',{cid:" & Cid & ",action:'product'},600,500);""><img src=""" + ImgPath + "img/b06.gif"" title=""点击此处添加商品""></a><a href=""javascript:"" onclick=""if (confirm('删除此类将同时删除下属所有子类及产品相关信息，确实要删除吗？')==true) {del_category('" & ShopPath & "ashx/del_category.ashx'," & Cid & ")}""><img src=""" + ImgPath + "img/b05.gif"" title=""删除此分类""></a></div>" + ControlChars.Cr)
+            Sb.Append("	<div class=""title01 mb7""><div style=""float:left;"" id=""div_category_" & Cid & """>" & Server.HtmlEncode(Convert.ToString(ds_category.Tables(0).Rows(0)("Name"))) & "</div>&nbsp;<a href=""javascript:showWin('url','" & ShopPath & "window/edit_category_list.aspx',{cid:" & Cid & ",action:'category'},482,689);""><img src=""" + ImgPath + "img/b01.gif"" title=""编辑此分类""></a><a href=""javascript:showWin('url','" & ShopPath & "window/edit_category_list.aspx',{cid:" & Cid & ",action:'product'},600,500);""><img src=""" + ImgPath + "img/b06.gif"" title=""点击此处添加商品""></a><a href=""javascript:"" onclick=""if (confirm('删除此类将同时删除下属所有子类及产品相关信息，确实要删除吗？')==true) {del_category('" & ShopPath & "ashx/del_category.ashx'," & Cid & ")}""><img src=""" + ImgPath + "img/b05.gif"" title=""删除此分类""></a></div>" + ControlChars.Cr)
             Sb.Append("	<div class=""lr_text01""  id=""div_tree_content_" & Cid & """>" + ControlChars.Cr)
             Sb.Append(dispro(Cid, ds_category.Tables(0).Rows(0)("ColumnNums")))
             Sb.Append("	</div>" + ControlChars.Cr)
@@ -98,7 +98,7 @@ Partial Class Aspx_1_Get_Product
                 Select Case trnums
                     Case 3
 
-                        If (j + 1) Mod trnums = 0 Or j = PageSize - 1 Or i = ds_category.Tables(0).Rows.Count - 1 Then
+                        If ((j + 1) Mod trnums = 0 Or j = PageSize - 1 Or i = ds_category.Tables(0).Rows.Count - 1) And (j + 1) Mod trnums <> 1 Then
                             sb.Append("<li id=""li_" & ds_category.Tables(0).Rows(i)("proid") & """ style=""float:left;padding-bottom:10px;"">" + ControlChars.Cr)
                         ElseIf (j + 1) Mod trnums = 1 Then
                             sb.Append("<ul>" + ControlChars.Cr)
@@ -129,7 +129,7 @@ Partial Class Aspx_1_Get_Product
 
                     Case 5
 
-                    If (j + 1) Mod trnums = 0 Or j = PageSize - 1 Or i = ds_category.Tables(0).Rows.Count - 1 Then
+                    If ((j + 1) Mod trnums = 0 Or j = PageSize - 1 Or i = ds_category.Tables(0).Rows.Count - 1) And (j + 1) Mod trnums <> 1 Then
 
                         sb.Append("<li id=""li_" & ds_category.Tables(0).Rows(i)("proid") & """ style=""float:left;padding-bottom:10px;"">" + ControlChars.Cr)
 
@@ -203,7 +203,7 @@ Partial Class Aspx_1_Get_Product
             Select Case trnums
                 Case 3
 
-                    If (j + 1) Mod trnums = 0 Or j = PageSize - 1 Or i = ds_Product.Tables(0).Rows.Count - 1 Then
+                    If ((j + 1) Mod trnums = 0 Or j = PageSize - 1 Or i = ds_Product.Tables(0).Rows.Count - 1) And (j + 1) Mod trnums <> 1 Then
                         sb.Append("<li id=""li_" & ds_Product.Tables(0).Rows(i)("proid") & """ style=""float:left;padding-bottom:10px;"">" + ControlChars.Cr)
                     ElseIf (j + 1) Mod trnums = 1 Then
                         sb.Append("<ul>" + ControlChars.Cr)
@@ -232,7 +232,7 @@ Partial Class Aspx_1_Get_Product
 
                 Case 5
 
-                    If (j + 1) Mod trnums = 0 Or j = PageSize - 1 Or i = ds_Product.Tables(0).Rows.Count - 1 Then
+                    If ((j + 1) Mod trnums = 0 Or j = PageSize - 1 Or i = ds_Product.Tables(0).Rows.Count - 1) And (j + 1) Mod trnums <> 1 Then
                         sb.Append("<li id=""li_" & ds_Product.Tables(0).Rows(i)("proid") & """ style=""float:left;padding-bottom:10px;"">" + ControlChars.Cr)
                     ElseIf (j + 1) Mod trnums = 1 Then
                         sb.Append("<ul>" + ControlChars.Cr)

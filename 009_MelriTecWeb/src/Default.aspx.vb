@@ -37,10 +37,13 @@ Public Class Aspx_1_Default
     Dim Obj As New PubLib
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        ' The HTML is built only on the first request. On postback the literals and labels keep
-        ' their text through view state, and nothing is queried again.
+        ' The HTML is built only on the first request. On postback the literals, labels and
+        ' DisBrand keep their values through view state, and nothing is queried again.
         If Not IsPostBack Then
             Main()
+            ViewState("DisBrand") = DisBrand
+        Else
+            DisBrand = ViewState("DisBrand")
         End If
     End Sub
     Private Sub Main()
@@ -87,13 +90,13 @@ Public Class Aspx_1_Default
                     sbHtml.Append("<tr>")
                 End If
                 sbHtml.Append("<td height=""24""><a href=""" & dsProduct.Tables(0).Rows(i)("url") & """><img src=""" & ShopPath & "." & Model_Img.imgurl & """ height=""24px"" width=""108px""></a></td>")
-                ' A row closes on its seventh logo, or when the loop reaches the last product row
-                ' so a short final row is still closed.
-                If num Mod 7 = 0 Or i = dsProduct.Tables(0).Rows.Count - 1 Then
+                ' A row closes on its seventh logo; a short final row is closed after the loop.
+                If num Mod 7 = 0 Then
                     sbHtml.Append("</tr>")
                 End If
             End If
         Next
+        If num Mod 7 <> 0 Then sbHtml.Append("</tr>")
         Lit_Brand.Text = sbHtml.ToString()
         ' The one builder is reused for each section, so it must be emptied before the next
         ' section is appended.
@@ -105,7 +108,7 @@ Public Class Aspx_1_Default
         Dim dsCategory As DataSet = Bll_Category.GetList(" display=1 and sty=0 and fid=0 order by sort")
         For i = 0 To dsCategory.Tables(0).Rows.Count - 1
             sbHtml.Append("<div id=""div_tree_" & dsCategory.Tables(0).Rows(i)("id") & """ class=""ll_box01 mb10"">")
-            sbHtml.Append("<div class=""title01 mb7""><div id=""div_category_" & dsCategory.Tables(0).Rows(i)("id") & """><a href=""Product_List.aspx?Cid=" & dsCategory.Tables(0).Rows(i)("id") & """  style=""color:#000000"">" & dsCategory.Tables(0).Rows(i)("Name") & "</a></div></div>" & Chr(13))
+            sbHtml.Append("<div class=""title01 mb7""><div id=""div_category_" & dsCategory.Tables(0).Rows(i)("id") & """><a href=""Product_List.aspx?Cid=" & dsCategory.Tables(0).Rows(i)("id") & """  style=""color:#000000"">" & Server.HtmlEncode(Convert.ToString(dsCategory.Tables(0).Rows(i)("Name"))) & "</a></div></div>" & Chr(13))
             sbHtml.Append("<div class=""ll_area01"">" & Chr(13))
             sbHtml.Append(vbTab & "<ul class=""list01"" id=""ul_category_" & dsCategory.Tables(0).Rows(i)("id") & """>" & Chr(13))
             ' Only one level of children is listed under each top category; distree does not
@@ -122,7 +125,7 @@ Public Class Aspx_1_Default
         For i = 0 To dsCategory.Tables(0).Rows.Count - 1
             sbHtml.Append("<!---->" & Chr(13))
             sbHtml.Append("<div id=""div_tree_" & dsCategory.Tables(0).Rows(i)("id") & """ class=""lr_box01"">" & Chr(13))
-            sbHtml.Append(vbTab & "<div class=""title01 mb7""><div id=""div_category_" & dsCategory.Tables(0).Rows(i)("id") & """>" & dsCategory.Tables(0).Rows(i)("Name") & "</div></div>" & Chr(13))
+            sbHtml.Append(vbTab & "<div class=""title01 mb7""><div id=""div_category_" & dsCategory.Tables(0).Rows(i)("id") & """>" & Server.HtmlEncode(Convert.ToString(dsCategory.Tables(0).Rows(i)("Name"))) & "</div></div>" & Chr(13))
             sbHtml.Append(vbTab & "<div class=""lr_text01""  id=""div_tree_content_" & dsCategory.Tables(0).Rows(i)("id") & """>" & Chr(13))
             ' ColumnNums picks the shelf layout, three or five items per row.
             sbHtml.Append(dispro(dsCategory.Tables(0).Rows(i)("id"), dsCategory.Tables(0).Rows(i)("ColumnNums")))
@@ -150,16 +153,22 @@ Public Class Aspx_1_Default
         If dsSort.Tables(0).Rows.Count < 1 Then
             Return ""
         End If
+        ' The last sort row whose product still exists ends the shelf's last row.
+        Dim last As Integer = dsSort.Tables(0).Rows.Count - 1
+        Do While last > 0 AndAlso Not Bll_Product.Exists(dsSort.Tables(0).Rows(last)("proid"))
+            last = last - 1
+        Loop
         For i = 0 To dsSort.Tables(0).Rows.Count - 1
             If Bll_Product.Exists(dsSort.Tables(0).Rows(i)("proid")) Then
                 Model_Product = Bll_Product.GetModel(dsSort.Tables(0).Rows(i)("proid"))
 
                 ' Row position comes from num, which counts only rendered products, not from i.
                 ' With three columns, num 0, 3, 6 open a "<ul>" and num 2, 5, 8 close it. The
-                ' end-of-row test runs first, so the last cell of a row gets no right padding.
+                ' end-of-row test runs first, so the last cell of a row gets no right padding,
+                ' unless that cell also opens the row.
                 Select Case trnums
                     Case 3
-                        If (num + 1) Mod trnums = 0 Or i = dsSort.Tables(0).Rows.Count - 1 Then
+                        If ((num + 1) Mod trnums = 0 Or i = last) And (num + 1) Mod trnums <> 1 Then
                             sbHtml.Append("<li id=""li_" & dsSort.Tables(0).Rows(i)("proid") & """ style=""float:left;padding-bottom:10px;"">" & Chr(13))
                         ElseIf (num + 1) Mod trnums = 1 Then
                             sbHtml.Append("<ul>" & Chr(13))
@@ -191,13 +200,13 @@ Public Class Aspx_1_Default
                         End If
                         sbHtml.Append(vbTab & vbTab & vbTab & vbTab & vbTab & "</table>" & Chr(13))
                         sbHtml.Append("</li>" & Chr(13))
-                        If (num + 1) Mod trnums = 0 Or i = dsSort.Tables(0).Rows.Count - 1 Then
+                        If (num + 1) Mod trnums = 0 Or i = last Then
                             sbHtml.Append("</ul>" & Chr(13))
                             sbHtml.Append("<div class=""clear""></div>")
                         End If
 
                     Case 5
-                        If (num + 1) Mod trnums = 0 Or i = dsSort.Tables(0).Rows.Count - 1 Then
+                        If ((num + 1) Mod trnums = 0 Or i = last) And (num + 1) Mod trnums <> 1 Then
                             sbHtml.Append("<li id=""li_" & dsSort.Tables(0).Rows(i)("proid") & """ style=""float:left;padding-bottom:10px;"">" & Chr(13))
                         ElseIf (num + 1) Mod trnums = 1 Then
                             sbHtml.Append("<ul>" & Chr(13))
@@ -219,7 +228,7 @@ Public Class Aspx_1_Default
                         End If
                         sbHtml.Append(vbTab & vbTab & vbTab & vbTab & vbTab & "</table>" & Chr(13))
                         sbHtml.Append("</li>" & Chr(13))
-                        If (num + 1) Mod trnums = 0 Or i = dsSort.Tables(0).Rows.Count - 1 Then
+                        If (num + 1) Mod trnums = 0 Or i = last Then
                             sbHtml.Append("</ul>" & Chr(13))
                             sbHtml.Append("<div class=""clear""></div>")
                         End If
@@ -240,7 +249,7 @@ Public Class Aspx_1_Default
         Dim i As Integer = 0
         Dim dsCategory As DataSet = Bll_Category.GetList(" display=1 and fid=" & fid & " order by sort")
         For i = 0 To dsCategory.Tables(0).Rows.Count - 1
-            sbHtml.Append(vbTab & vbTab & "<li id=""li_category_" & dsCategory.Tables(0).Rows(i)("id") & """><a href=""Product_List.aspx?Cid=" & dsCategory.Tables(0).Rows(i)("id") & """><div id=""div_category_" & dsCategory.Tables(0).Rows(i)("id") & """>" & dsCategory.Tables(0).Rows(i)("Name") & "</div></a></li>" & Chr(13))
+            sbHtml.Append(vbTab & vbTab & "<li id=""li_category_" & dsCategory.Tables(0).Rows(i)("id") & """><a href=""Product_List.aspx?Cid=" & dsCategory.Tables(0).Rows(i)("id") & """><div id=""div_category_" & dsCategory.Tables(0).Rows(i)("id") & """>" & Server.HtmlEncode(Convert.ToString(dsCategory.Tables(0).Rows(i)("Name"))) & "</div></a></li>" & Chr(13))
         Next
         Return sbHtml.ToString()
     End Function

@@ -19,13 +19,16 @@ Partial Class Aspx_1_Get
     Dim obj As New PubLib
     ''' <summary>
     ''' Runs the admin check before anything is built. The page is rendered only on the first
-    ''' request; postbacks keep the literals and labels from view state.
+    ''' request; postbacks keep the literals, labels and DisBrand from view state.
     ''' </summary>
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim PubLib As New PubLib
         PubLib.IsAdmin()
         If Not IsPostBack Then
             main()
+            ViewState("DisBrand") = DisBrand
+        Else
+            DisBrand = ViewState("DisBrand")
         End If
     End Sub
 
@@ -69,11 +72,11 @@ Partial Class Aspx_1_Get
                 tr = tr + 1
                 If tr Mod 7 = 1 Then sb.Append("<tr>")
                 sb.Append("<td height=""24""><a href=""" & Server.HtmlEncode(Convert.ToString(ds.Tables(0).Rows(i)("url"))) & """><img src=""" & Server.HtmlEncode(ShopPath & "." & Convert.ToString(Model_Img.imgurl)) & """ height=""24px"" width=""108px""></a></td>")
-                ' A row also closes at the last product of the list, so 9 shown logos make rows of
-                ' 7 and 2.
-                If tr Mod 7 = 0 Or i = ds.Tables(0).Rows.Count - 1 Then sb.Append("</tr>")
+                ' A short last row is closed after the loop, so 9 shown logos make rows of 7 and 2.
+                If tr Mod 7 = 0 Then sb.Append("</tr>")
             End If
         Next
+        If tr Mod 7 <> 0 Then sb.Append("</tr>")
         Lit_Brand.Text = sb.ToString
         ' The same builder is reused for each section, so it must be emptied before the next one
         ' is built.
@@ -128,6 +131,11 @@ Partial Class Aspx_1_Get
         If ds.Tables(0).Rows.Count < 1 Then
             Return ""
         Else
+            ' The last sort row whose product still exists ends the shelf's last row.
+            Dim last As Integer = ds.Tables(0).Rows.Count - 1
+            Do While last > 0 AndAlso Not Bll_Product.Exists(ds.Tables(0).Rows(last)("proid"))
+                last = last - 1
+            Loop
             For i = 0 To ds.Tables(0).Rows.Count - 1
                 ' Sort rows whose product no longer exists are skipped and do not advance n. This
                 ' keeps the row breaks counted on shown products only.
@@ -138,7 +146,7 @@ Partial Class Aspx_1_Get
                             ' A row opens when (n+1) Mod trnums = 1 and closes when it is 0. With
                             ' trnums=3, n=0 opens the <ul> and n=2 closes it. The closing item
                             ' gets no right padding.
-                            If (n + 1) Mod trnums = 0 Or i = ds.Tables(0).Rows.Count - 1 Then
+                            If ((n + 1) Mod trnums = 0 Or i = last) And (n + 1) Mod trnums <> 1 Then
                                 '一列结尾
                                 sb.Append("<li id=""li_" & ds.Tables(0).Rows(i)("proid") & """ style=""float:left;padding-bottom:10px;"">" & vbCr)
                             ElseIf (n + 1) Mod trnums = 1 Then
@@ -169,7 +177,7 @@ Partial Class Aspx_1_Get
                             sb.Append("						  <a href=""javascript:showWin('url','/window/edit_shelf.aspx',{cid:" & cid & ",id:" & ds.Tables(0).Rows(i)("proid") & "},482);""><img src=""" & ImgPath & "img/b01.gif"" title=""编辑此产品""></a><a href=""javascript:"" onclick=""sort_product('" & ShopPath & "ashx/up_product.ashx'," & ds.Tables(0).Rows(i)("proid") & "," & cid & ",'" & ShopPath & "')""><img src=""" & ImgPath & "img/b03.gif"" title=""点上移一位""></a><a href=""javascript:"" onclick=""sort_product('" & ShopPath & "ashx/down_product.ashx'," & ds.Tables(0).Rows(i)("proid") & "," & cid & ",'" & ShopPath & "')""><img src=""" & ImgPath & "img/b04.gif"" title=""下移一位""></a><a href=""javascript:"" onclick=""if (confirm('确实要删除吗？')==true) {clear_product('" & ShopPath & "ashx/clear_product.ashx'," & Model_Product.id & "," & cid & "," & ds.Tables(0).Rows(i)("sort") & ",'" & ShopPath & "')}""><img src=""" & ImgPath & "img/b05.gif"" title=""删除此产品""></a></td></tr>" & vbCr)
                             sb.Append("					</table>" & vbCr)
                             sb.Append("</li>" & vbCr)
-                            If (n + 1) Mod trnums = 0 Or i = ds.Tables(0).Rows.Count - 1 Then
+                            If (n + 1) Mod trnums = 0 Or i = last Then
                                 '一列结尾
                                 sb.Append("</ul>" & vbCr)
                                 sb.Append("<div class=""clear""></div>")
@@ -177,7 +185,7 @@ Partial Class Aspx_1_Get
                         Case 5
                             ' The same row rule as the 3-column case, with trnums=5: n=0 opens and
                             ' n=4 closes.
-                            If (n + 1) Mod trnums = 0 Or i = ds.Tables(0).Rows.Count - 1 Then
+                            If ((n + 1) Mod trnums = 0 Or i = last) And (n + 1) Mod trnums <> 1 Then
                                 '一列结尾
                                 sb.Append("<li id=""li_" & ds.Tables(0).Rows(i)("proid") & """ style=""float:left;padding-bottom:10px;"">" & vbCr)
                             ElseIf (n + 1) Mod trnums = 1 Then
@@ -200,7 +208,7 @@ Partial Class Aspx_1_Get
                             sb.Append("						  <a href=""javascript:showWin('url','/window/edit_shelf.aspx',{cid:" & cid & ",id:" & ds.Tables(0).Rows(i)("proid") & "},482);""><img src=""" & ImgPath & "img/b01.gif"" title=""编辑此产品""></a><a href=""javascript:"" onclick=""sort_product('" & ShopPath & "ashx/up_product.ashx'," & ds.Tables(0).Rows(i)("proid") & "," & cid & ",'" & ShopPath & "')""><img src=""" & ImgPath & "img/b03.gif"" title=""点上移一位""></a><a href=""javascript:"" onclick=""sort_product('" & ShopPath & "ashx/down_product.ashx'," & ds.Tables(0).Rows(i)("proid") & "," & cid & ",'" & ShopPath & "')""><img src=""" & ImgPath & "img/b04.gif"" title=""下移一位""></a><a href=""javascript:"" onclick=""if (confirm('确实要删除吗？')==true) {clear_product('" & ShopPath & "ashx/clear_product.ashx'," & Model_Product.id & "," & cid & "," & ds.Tables(0).Rows(i)("sort") & ",'" & ShopPath & "')}""><img src=""" & ImgPath & "img/b05.gif"" title=""删除此产品""></a></td></tr>" & vbCr)
                             sb.Append("					</table>" & vbCr)
                             sb.Append("</li>" & vbCr)
-                            If (n + 1) Mod trnums = 0 Or i = ds.Tables(0).Rows.Count - 1 Then
+                            If (n + 1) Mod trnums = 0 Or i = last Then
                                 '一列结尾
                                 sb.Append("</ul>" & vbCr)
                                 sb.Append("<div class=""clear""></div>")
@@ -227,8 +235,8 @@ Partial Class Aspx_1_Get
     End Function
 
     ''' <summary>
-    ''' The emitted script depends on DisBrand, which only main changes. On a request where main did
-    ''' not run, the brand strip is never dimmed.
+    ''' The emitted script depends on DisBrand, which main sets and a postback takes back from view
+    ''' state.
     ''' </summary>
     Public Function JSload() As String
         Dim sb As New StringBuilder

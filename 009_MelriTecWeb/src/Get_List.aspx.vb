@@ -35,6 +35,9 @@ Partial Class Aspx_1_Get_List
         ' The listing is built only on the first request. Postbacks do not rebuild it.
         If Not IsPostBack Then
             main()
+            ViewState("DisBrand") = DisBrand
+        Else
+            DisBrand = ViewState("DisBrand")
         End If
     End Sub
     Private Sub main()
@@ -79,13 +82,13 @@ Partial Class Aspx_1_Get_List
                     strtmp.Append("<tr>")
                 End If
                 strtmp.Append("<td height=""24""><a href=""" & ds_img.Tables(0).Rows(i)("url") & """><img src=""" & ShopPath & "." & Model_Img.imgurl & """ height=""24px"" width=""108px""></a></td>")
-                ' The row also closes on the last product row, so a partial final row is still
-                ' terminated.
-                If (m Mod 7) = 0 Or i = ds_img.Tables(0).Rows.Count - 1 Then
+                ' A partial final row is terminated after the loop.
+                If (m Mod 7) = 0 Then
                     strtmp.Append("</tr>")
                 End If
             End If
         Next
+        If (m Mod 7) <> 0 Then strtmp.Append("</tr>")
         Lit_Brand.Text = strtmp.ToString
         ' The builder is reused for each section, so it is emptied after each Literal is filled.
         strtmp.Remove(0, strtmp.Length)
@@ -96,7 +99,7 @@ Partial Class Aspx_1_Get_List
         Dim ds_category As DataSet = Bll_Category.GetList("sty=0 and fid=0 order by sort")
         For i = 0 To ds_category.Tables(0).Rows.Count - 1
             strtmp.Append("<div id=""div_tree_" & ds_category.Tables(0).Rows(i)("id") & """ class=""ll_box01 mb10"">")
-            strtmp.Append("<div class=""title01 mb7""><div id=""div_category_" & ds_category.Tables(0).Rows(i)("id") & """><a href=""Get_List.aspx?Cid=" & ds_category.Tables(0).Rows(i)("id") & """  style=""color:#000000"">" & ds_category.Tables(0).Rows(i)("Name") & "</a></div><a href=""javascript:showWin('url','/window/edit_category.aspx',{cid:" & ds_category.Tables(0).Rows(i)("id") & "},424);""><img src=""" & ImgPath & "img/b01.gif"" title=""编辑此分类及其所属分类""></a><a href=""javascript:"" onclick=""dis_category('" & ShopPath & "ashx/dis_category.ashx'," & ds_category.Tables(0).Rows(i)("id") & ")""><img src=""" & ImgPath & "img/b02.gif"" title=""点击此处可隐藏""></a><a href=""javascript:"" onclick=""sort_category('" & ShopPath & "ashx/up_category.ashx'," & ds_category.Tables(0).Rows(i)("id") & ",'up')""><img src=""" & ImgPath & "img/b03.gif"" title=""点上移一位""></a><a href=""javascript:"" onclick=""sort_category('" & ShopPath & "ashx/down_category.ashx'," & ds_category.Tables(0).Rows(i)("id") & ",'down')""><img src=""" & ImgPath & "img/b04.gif"" title=""下移一位""></a><a href=""javascript:"" onclick=""if (confirm('删除此类将同时删除下属所有子类及产品相关信息，确实要删除吗？')==true) {del_category('" & ShopPath & "ashx/del_category.ashx'," & ds_category.Tables(0).Rows(i)("id") & ")}""><img src=""" & ImgPath & "img/b05.gif"" title=""删除此分类""></a></div>" & vbCr)
+            strtmp.Append("<div class=""title01 mb7""><div id=""div_category_" & ds_category.Tables(0).Rows(i)("id") & """><a href=""Get_List.aspx?Cid=" & ds_category.Tables(0).Rows(i)("id") & """  style=""color:#000000"">" & Server.HtmlEncode(Convert.ToString(ds_category.Tables(0).Rows(i)("Name"))) & "</a></div><a href=""javascript:showWin('url','/window/edit_category.aspx',{cid:" & ds_category.Tables(0).Rows(i)("id") & "},424);""><img src=""" & ImgPath & "img/b01.gif"" title=""编辑此分类及其所属分类""></a><a href=""javascript:"" onclick=""dis_category('" & ShopPath & "ashx/dis_category.ashx'," & ds_category.Tables(0).Rows(i)("id") & ")""><img src=""" & ImgPath & "img/b02.gif"" title=""点击此处可隐藏""></a><a href=""javascript:"" onclick=""sort_category('" & ShopPath & "ashx/up_category.ashx'," & ds_category.Tables(0).Rows(i)("id") & ",'up')""><img src=""" & ImgPath & "img/b03.gif"" title=""点上移一位""></a><a href=""javascript:"" onclick=""sort_category('" & ShopPath & "ashx/down_category.ashx'," & ds_category.Tables(0).Rows(i)("id") & ",'down')""><img src=""" & ImgPath & "img/b04.gif"" title=""下移一位""></a><a href=""javascript:"" onclick=""if (confirm('删除此类将同时删除下属所有子类及产品相关信息，确实要删除吗？')==true) {del_category('" & ShopPath & "ashx/del_category.ashx'," & ds_category.Tables(0).Rows(i)("id") & ")}""><img src=""" & ImgPath & "img/b05.gif"" title=""删除此分类""></a></div>" & vbCr)
             strtmp.Append("<div class=""ll_area01"">" & vbCr)
             strtmp.Append("	<ul class=""list01"" id=""ul_category_" & ds_category.Tables(0).Rows(i)("id") & """>" & vbCr)
             ' Only the direct children are listed under each top-level box.
@@ -202,8 +205,9 @@ Partial Class Aspx_1_Get_List
                     Case 3
                         ' A grid row ends on every trnums-th slot, on the last slot of the page,
                         ' or on the last row of the result. The same three tests must stay
-                        ' identical to the ones that emit the closing </ul> further down.
-                        If (j + 1) Mod trnums = 0 Or j = PageSize - 1 Or i = ds.Tables(0).Rows.Count - 1 Then
+                        ' identical to the ones that emit the closing </ul> further down; a slot
+                        ' that starts a row still opens it.
+                        If ((j + 1) Mod trnums = 0 Or j = PageSize - 1 Or i = ds.Tables(0).Rows.Count - 1) And (j + 1) Mod trnums <> 1 Then
                             strtmp.Append("<li id=""li_" & ds.Tables(0).Rows(i)("proid") & """ style=""float:left;padding-bottom:10px;"">" & vbCr)
                         ElseIf (j + 1) Mod trnums = 1 Then
                             strtmp.Append("<ul>" & vbCr)
@@ -228,7 +232,7 @@ Partial Class Aspx_1_Get_List
                             strtmp.Append("<div class=""clear""></div>")
                         End If
                     Case 5
-                        If (j + 1) Mod trnums = 0 Or j = PageSize - 1 Or i = ds.Tables(0).Rows.Count - 1 Then
+                        If ((j + 1) Mod trnums = 0 Or j = PageSize - 1 Or i = ds.Tables(0).Rows.Count - 1) And (j + 1) Mod trnums <> 1 Then
                             strtmp.Append("<li id=""li_" & ds.Tables(0).Rows(i)("proid") & """ style=""float:left;padding-bottom:10px;"">" & vbCr)
                         ElseIf (j + 1) Mod trnums = 1 Then
                             strtmp.Append("<ul>" & vbCr)
@@ -313,7 +317,7 @@ Partial Class Aspx_1_Get_List
 
             Select Case trnums
                 Case 3
-                    If (j + 1) Mod trnums = 0 Or j = PageSize - 1 Or i = ds.Tables(0).Rows.Count - 1 Then
+                    If ((j + 1) Mod trnums = 0 Or j = PageSize - 1 Or i = ds.Tables(0).Rows.Count - 1) And (j + 1) Mod trnums <> 1 Then
                         strtmp.Append("<li id=""li_" & ds.Tables(0).Rows(i)("proid") & """ style=""float:left;padding-bottom:10px;"">" & vbCr)
                     ElseIf (j + 1) Mod trnums = 1 Then
                         strtmp.Append("<ul>" & vbCr)
@@ -344,7 +348,7 @@ Partial Class Aspx_1_Get_List
                         strtmp.Append("<div style=""width:550px; height:1px;""></div>")
                     End If
                 Case 5
-                    If (j + 1) Mod trnums = 0 Or j = PageSize - 1 Or i = ds.Tables(0).Rows.Count - 1 Then
+                    If ((j + 1) Mod trnums = 0 Or j = PageSize - 1 Or i = ds.Tables(0).Rows.Count - 1) And (j + 1) Mod trnums <> 1 Then
                         strtmp.Append("<li id=""li_" & ds.Tables(0).Rows(i)("proid") & """ style=""float:left;padding-bottom:10px;"">" & vbCr)
                     ElseIf (j + 1) Mod trnums = 1 Then
                         strtmp.Append("<ul>" & vbCr)
@@ -399,7 +403,7 @@ Partial Class Aspx_1_Get_List
         Dim i As Integer = 0
         Dim ds As DataSet = Bll_Category.GetList(" fid=" & fid & " order by sort")
         For i = 0 To ds.Tables(0).Rows.Count - 1
-            strtmp.Append(vbTab & vbTab & "<li id=""li_category_" & ds.Tables(0).Rows(i)("id") & """><a href=""Get_List.aspx?Cid=" & ds.Tables(0).Rows(i)("id") & """><div id=""div_category_" & ds.Tables(0).Rows(i)("id") & """>" & ds.Tables(0).Rows(i)("Name") & "</div></a></li>" & vbCr)
+            strtmp.Append(vbTab & vbTab & "<li id=""li_category_" & ds.Tables(0).Rows(i)("id") & """><a href=""Get_List.aspx?Cid=" & ds.Tables(0).Rows(i)("id") & """><div id=""div_category_" & ds.Tables(0).Rows(i)("id") & """>" & Server.HtmlEncode(Convert.ToString(ds.Tables(0).Rows(i)("Name"))) & "</div></a></li>" & vbCr)
 
         Next
         Return strtmp.ToString
@@ -420,12 +424,14 @@ Partial Class Aspx_1_Get_List
                 ' them when deciding first and last.
                 If Bll_Category.Exists(Integer.Parse(cids(i))) Then
                     Model_Category = Bll_Category.GetModel(Integer.Parse(cids(i)))
-                    If i = 0 Then
-                        strtmp.Append(Model_Category.Name & " <span class=""fontSet00"">")
+                    If i = 0 And cids.Length <= 1 Then
+                        strtmp.Append(Server.HtmlEncode(Model_Category.Name))
+                    ElseIf i = 0 Then
+                        strtmp.Append(Server.HtmlEncode(Model_Category.Name) & " <span class=""fontSet00"">")
                     ElseIf i = cids.Length - 1 Then
-                        strtmp.Append("> <span id=""span_category_" & Integer.Parse(cids(i)) & """>" & Model_Category.Name & "</span> </span>")
+                        strtmp.Append("> <span id=""span_category_" & Integer.Parse(cids(i)) & """>" & Server.HtmlEncode(Model_Category.Name) & "</span> </span>")
                     Else
-                        strtmp.Append("> <span id=""span_category_" & Integer.Parse(cids(i)) & """>" & Model_Category.Name & "</span>" & vbTab)
+                        strtmp.Append("> <span id=""span_category_" & Integer.Parse(cids(i)) & """>" & Server.HtmlEncode(Model_Category.Name) & "</span>" & vbTab)
                     End If
 
                 End If

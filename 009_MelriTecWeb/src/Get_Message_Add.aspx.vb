@@ -46,9 +46,9 @@ Partial Class Aspx_1_Get_Message_Add
 
                 Txt_Re_Content.Enabled = False
             End If
-            Lit_Name.Text = Model_Message.nickname
-            Lit_Title.Text = Model_Message.title
-            Lit_Content.Text = Model_Message.Content
+            Lit_Name.Text = Server.HtmlEncode(Model_Message.nickname)
+            Lit_Title.Text = Server.HtmlEncode(Model_Message.title)
+            Lit_Content.Text = Server.HtmlEncode(Model_Message.Content)
             Lit_time.Text = Model_Message.dateandtime
             Txt_Re_Content.Text = Model_Message.Re_Content
         End If
@@ -64,8 +64,10 @@ Partial Class Aspx_1_Get_Message_Add
             Model_Message = Bll_Message.GetModel(_Id)
             Model_Message.Re_Content = Txt_Re_Content.Text
             Bll_Message.Update(Model_Message)
+            Response.Write("<script>alert('回复成功！');history.go(-1);</script>")
+        Else
+            Response.Write("<script>alert('留言已不存在！');history.go(-1);</script>")
         End If
-        Response.Write("<script>alert('回复成功！');history.go(-1);</script>")
         Response.End()
     End Sub
 End Class

@@ -25,6 +25,7 @@ Public Class Aspx_1_Get_Pay
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim [lib] As New PubLib()
+        [lib].IsAdmin()
 
         ' Falls back to page 1 when the query string does not give one.
         PageNow = GSRequest.GetInt("PageNow", 1)

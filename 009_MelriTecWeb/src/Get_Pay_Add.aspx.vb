@@ -58,6 +58,7 @@ Partial Class Aspx_1_Get_Pay_Add
 #Region "Button1_Click"
 
     Protected Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
+        If Not IsValid Then Exit Sub
         ' Exists decides between update and add. An unknown id adds a new record instead of
         ' failing.
         If Bll_Pay.Exists(_id) Then

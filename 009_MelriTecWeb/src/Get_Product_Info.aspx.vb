@@ -71,6 +71,9 @@ Public Class Aspx_1_Get_Product_Info
         Proid = GSRequest.GetInt("Proid", 0)
         If IsPostBack = False Then
             main()
+            ViewState("DisBrand") = DisBrand
+        Else
+            DisBrand = ViewState("DisBrand")
         End If
     End Sub
 
@@ -108,11 +111,12 @@ Public Class Aspx_1_Get_Product_Info
                     str.Append("<tr>")
                 End If
                 str.Append("<td height=""24""><a href=""" & ds.Tables(0).Rows(i)("url") & """><img src=""" & ShopPath & "." & Model_Img.imgurl & """ height=""24px"" width=""108px""></a></td>")
-                If j Mod 7 = 0 Or i = ds.Tables(0).Rows.Count - 1 Then
+                If j Mod 7 = 0 Then
                     str.Append("</tr>")
                 End If
             End If
         Next
+        If j Mod 7 <> 0 Then str.Append("</tr>")
         Lit_Brand.Text = str.ToString
         str.Remove(0, str.Length)
         ds.Clear()
@@ -259,7 +263,9 @@ Public Class Aspx_1_Get_Product_Info
             For i = 0 To cidarr.Length - 1
                 If Bll_Category.Exists(Integer.Parse(cidarr(i))) = True Then
                     Model_Category = Bll_Category.GetModel(Integer.Parse(cidarr(i)))
-                    If i = 0 Then
+                    If i = 0 And cidarr.Length <= 1 Then
+                        str.Append(Server.HtmlEncode(Model_Category.Name))
+                    ElseIf i = 0 Then
                         str.Append(Server.HtmlEncode(Model_Category.Name) & " <span class=""fontSet00"">")
                     ElseIf i = cidarr.Length - 1 Then
                         str.Append("> " & Server.HtmlEncode(Model_Category.Name) & " </span>")

@@ -63,6 +63,7 @@ Partial Class Aspx_1_User_Orders_New
             Lit_Cu.Text = Currency
             Lit_Sumprice.Text = Currency & " " & Model_Orders.sumprice
             Txt_Actualprice.Text = Model_Orders.Actualprice
+            Txt_Actualprice.ReadOnly = (Model_Orders.uid = Config.Uid)
             Lit_Dateandtime.Text = Model_Orders.dateandtime
 
 
@@ -140,7 +141,8 @@ Partial Class Aspx_1_User_Orders_New
             Model_Orders.isPay = Dro_IsPay.SelectedValue
             Model_Orders.issend = Dro_IsSend.SelectedValue
 
-            Model_Orders.Actualprice = Txt_Actualprice.Text
+            ' 实际价格只由管理员改，用户自己的订单保留原价
+            If Model_Orders.uid <> Config.Uid Then Model_Orders.Actualprice = Txt_Actualprice.Text
 
             Select Case Dro_IsPay.SelectedValue  '更新时间
                 Case 0  '未付款

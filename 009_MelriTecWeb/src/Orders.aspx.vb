@@ -36,6 +36,7 @@ Partial Class Aspx_1_User_Orders
         ' the unpaid list.
         PageNow = GSRequest.GetInt("PageNow", 1)
         _Sty = GSRequest.GetInt("Sty", 1)
+        If _Sty < 0 Or _Sty > 5 Then _Sty = 1
         ' The list is bound only on the first request; postbacks do not rebuild it.
         If Not IsPostBack Then
 

@@ -30,6 +30,9 @@ Partial Class Aspx_1_Product_Info
         ' were.
         If Not IsPostBack Then
             main()
+            ViewState("DisBrand") = DisBrand
+        Else
+            DisBrand = ViewState("DisBrand")
         End If
     End Sub
 
@@ -79,13 +82,14 @@ Partial Class Aspx_1_Product_Info
                     s.Append("<tr>")
                 End If
                 s.Append("<td height=""24""><a href=""" & ds_Brand.Tables(0).Rows(i)("url") & """><img src=""" & ShopPath & "." & Model_Img.imgurl & """ height=""24px"" width=""108px""></a></td>")
-                ' A row closes after every seventh logo or at the last brand row. For example, 9
-                ' logos give one row of 7 and one of 2.
-                If colNo Mod 7 = 0 Or i = ds_Brand.Tables(0).Rows.Count - 1 Then
+                ' A row closes after every seventh logo; a short last row closes after the loop.
+                ' For example, 9 logos give one row of 7 and one of 2.
+                If colNo Mod 7 = 0 Then
                     s.Append("</tr>")
                 End If
             End If
         Next
+        If colNo Mod 7 <> 0 Then s.Append("</tr>")
         Lit_Brand.Text = s.ToString
         ' The same builder is reused for each section, so it is emptied after each one.
         s.Remove(0, s.Length)
@@ -95,7 +99,7 @@ Partial Class Aspx_1_Product_Info
         Dim ds_category As DataSet = Bll_Category.GetList(" display=1 and sty=0 and fid=0 order by sort")
         For i = 0 To ds_category.Tables(0).Rows.Count - 1
             s.Append("<div id=""div_tree_" & ds_category.Tables(0).Rows(i)("id") & """ class=""ll_box01 mb10"">")
-            s.Append("<div class=""title01 mb7""><div id=""div_category_" & ds_category.Tables(0).Rows(i)("id") & """><a href=""Product_List.aspx?Cid=" & ds_category.Tables(0).Rows(i)("id") & """  style=""color:#000000"">" & ds_category.Tables(0).Rows(i)("Name") & "</a></div></div>" & vbCr)
+            s.Append("<div class=""title01 mb7""><div id=""div_category_" & ds_category.Tables(0).Rows(i)("id") & """><a href=""Product_List.aspx?Cid=" & ds_category.Tables(0).Rows(i)("id") & """  style=""color:#000000"">" & Server.HtmlEncode(Convert.ToString(ds_category.Tables(0).Rows(i)("Name"))) & "</a></div></div>" & vbCr)
             s.Append("<div class=""ll_area01"">" & vbCr)
             s.Append("	<ul class=""list01"" id=""ul_category_" & ds_category.Tables(0).Rows(i)("id") & """>" & vbCr)
             s.Append(distree(ds_category.Tables(0).Rows(i)("id")))
@@ -117,12 +121,14 @@ Partial Class Aspx_1_Product_Info
                 ' span opens and closes.
                 If Bll_Category.Exists(Integer.Parse(Path(i))) Then
                     Model_Category = Bll_Category.GetModel(Integer.Parse(Path(i)))
-                    If i = 0 Then
-                        s.Append(Model_Category.Name & " <span class=""fontSet00"">")
+                    If i = 0 And Path.Length <= 1 Then
+                        s.Append(Server.HtmlEncode(Model_Category.Name))
+                    ElseIf i = 0 Then
+                        s.Append(Server.HtmlEncode(Model_Category.Name) & " <span class=""fontSet00"">")
                     ElseIf i = Path.Length - 1 Then
-                        s.Append("> " & Model_Category.Name & " </span>")
+                        s.Append("> " & Server.HtmlEncode(Model_Category.Name) & " </span>")
                     Else
-                        s.Append("> " & Model_Category.Name & "	")
+                        s.Append("> " & Server.HtmlEncode(Model_Category.Name) & "	")
                     End If
                 End If
             Next
@@ -222,7 +228,7 @@ Partial Class Aspx_1_Product_Info
 
         ' This reads Lit_Name1.Text, so it must run after that label is filled. It is empty when
         ' the product does not exist.
-        Lit_Fav.Text = "<a href=javascript:window.external.AddFavorite(location.href,'" & Config.SiteName & ":::(商品：" & Lit_Name1.Text & ")')>收 藏</a>"
+        Lit_Fav.Text = "<a href=""" & Server.HtmlEncode("javascript:window.external.AddFavorite(location.href,'" & System.Web.HttpUtility.JavaScriptStringEncode(Config.SiteName & ":::(商品：" & Lit_Name1.Text & ")") & "')") & """>收 藏</a>"
     End Sub
 
     ''' <summary>
@@ -233,7 +239,7 @@ Partial Class Aspx_1_Product_Info
         Dim i As Integer = 0
         Dim ds_category As DataSet = Bll_Category.GetList(" display=1 and fid=" & fid & " order by sort")
         For i = 0 To ds_category.Tables(0).Rows.Count - 1
-            s.Append("		<li id=""li_category_" & ds_category.Tables(0).Rows(i)("id") & """><a href=""Product_List.aspx?Cid=" & ds_category.Tables(0).Rows(i)("id") & """><div id=""div_category_" & ds_category.Tables(0).Rows(i)("id") & """>" & ds_category.Tables(0).Rows(i)("Name") & "</div></a></li>" & vbCr)
+            s.Append("		<li id=""li_category_" & ds_category.Tables(0).Rows(i)("id") & """><a href=""Product_List.aspx?Cid=" & ds_category.Tables(0).Rows(i)("id") & """><div id=""div_category_" & ds_category.Tables(0).Rows(i)("id") & """>" & Server.HtmlEncode(Convert.ToString(ds_category.Tables(0).Rows(i)("Name"))) & "</div></a></li>" & vbCr)
         Next
         Return s.ToString
     End Function
@@ -250,12 +256,14 @@ Partial Class Aspx_1_Product_Info
             For i = 0 To Path.Length - 1
                 If Bll_Category.Exists(Integer.Parse(Path(i))) Then
                     Model_Category = Bll_Category.GetModel(Integer.Parse(Path(i)))
-                    If i = 0 Then
-                        s.Append(Model_Category.Name & " <span class=""fontSet00"">")
+                    If i = 0 And Path.Length <= 1 Then
+                        s.Append(Server.HtmlEncode(Model_Category.Name))
+                    ElseIf i = 0 Then
+                        s.Append(Server.HtmlEncode(Model_Category.Name) & " <span class=""fontSet00"">")
                     ElseIf i = Path.Length - 1 Then
-                        s.Append("> " & Model_Category.Name & " </span>")
+                        s.Append("> " & Server.HtmlEncode(Model_Category.Name) & " </span>")
                     Else
-                        s.Append("> " & Model_Category.Name & "	")
+                        s.Append("> " & Server.HtmlEncode(Model_Category.Name) & "	")
                     End If
                 End If
             Next

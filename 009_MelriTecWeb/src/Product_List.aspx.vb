@@ -31,8 +31,12 @@ Partial Class Aspx_1_Product_List
         Cid = GSRequest.GetInt("cid", -1)
         keys = GSRequest.GetString("keys")
         PageNow = GSRequest.GetInt("Pagenow", 1)
+        If PageNow < 1 Then PageNow = 1
         If Not Me.IsPostBack Then
             main()
+            ViewState("DisBrand") = DisBrand
+        Else
+            DisBrand = ViewState("DisBrand")
         End If
 
     End Sub
@@ -73,11 +77,12 @@ Partial Class Aspx_1_Product_List
                         strHTML.Append("<tr>")
                     End If
                     strHTML.Append("<td height=""24""><a href=""" & ds_brid.Tables(0).Rows(i).Item("url") & """><img src=""" & ShopPath & "." & Model_Img.imgurl & """ height=""24px"" width=""108px""></a></td>")
-                    If (i_brand Mod 7) = 0 Or i = ds_brid.Tables(0).Rows.Count - 1 Then
+                    If (i_brand Mod 7) = 0 Then
                         strHTML.Append("</tr>")
                     End If
                 End If
             Next
+            If (i_brand Mod 7) <> 0 Then strHTML.Append("</tr>")
             Lit_Brand.Text = strHTML.ToString
             strHTML.Remove(0, strHTML.Length)
             ds_brid.Clear()
@@ -85,7 +90,7 @@ Partial Class Aspx_1_Product_List
             Dim ds_cate As DataSet = Bll_Category.GetList(" display=1 and sty=0 and fid=0 order by sort")
             For i = 0 To ds_cate.Tables(0).Rows.Count - 1
                 strHTML.Append("<div id=""div_tree_" & ds_cate.Tables(0).Rows(i).Item("id") & """ class=""ll_box01 mb10"">")
-                strHTML.Append("<div class=""title01 mb7""><div id=""div_category_" & ds_cate.Tables(0).Rows(i).Item("id") & """><a href=""Product_List.aspx?Cid=" & ds_cate.Tables(0).Rows(i).Item("id") & """  style=""color:#000000"">" & ds_cate.Tables(0).Rows(i).Item("Name") & "</a></div></div>" & Chr(13))
+                strHTML.Append("<div class=""title01 mb7""><div id=""div_category_" & ds_cate.Tables(0).Rows(i).Item("id") & """><a href=""Product_List.aspx?Cid=" & ds_cate.Tables(0).Rows(i).Item("id") & """  style=""color:#000000"">" & Server.HtmlEncode(Convert.ToString(ds_cate.Tables(0).Rows(i).Item("Name"))) & "</a></div></div>" & Chr(13))
                 strHTML.Append("<div class=""ll_area01"">" & Chr(13))
                 strHTML.Append("	<ul class=""list01"" id=""ul_category_" & ds_cate.Tables(0).Rows(i).Item("id") & """>" & Chr(13))
                 strHTML.Append(distree(ds_cate.Tables(0).Rows(i).Item("id")))
@@ -160,7 +165,7 @@ Partial Class Aspx_1_Product_List
                 Model_Product = Bll_Product.GetModel(ds.Tables(0).Rows(i).Item("proid"))
                 Select Case trnums
                     Case 3
-                        If (tdnum + 1) Mod trnums = 0 Or i = ds.Tables(0).Rows.Count - 1 Then
+                        If ((tdnum + 1) Mod trnums = 0 Or i = ds.Tables(0).Rows.Count - 1) And (tdnum + 1) Mod trnums <> 1 Then
                             strHtml.Append("<li id=""li_" & ds.Tables(0).Rows(i).Item("proid") & """ style=""float:left;padding-bottom:10px;"">" & Chr(13))
                         ElseIf (tdnum + 1) Mod trnums = 1 Then
                             strHtml.Append("<ul>" & Chr(13))
@@ -187,7 +192,7 @@ Partial Class Aspx_1_Product_List
                             strHtml.Append("<div class=""clear""></div>" & Chr(13))
                         End If
                     Case 5
-                        If (tdnum + 1) Mod trnums = 0 Or i = ds.Tables(0).Rows.Count - 1 Then
+                        If ((tdnum + 1) Mod trnums = 0 Or i = ds.Tables(0).Rows.Count - 1) And (tdnum + 1) Mod trnums <> 1 Then
                             strHtml.Append("<li id=""li_" & ds.Tables(0).Rows(i).Item("proid") & """ style=""float:left;padding-bottom:10px;"">" & Chr(13))
                         ElseIf (tdnum + 1) Mod trnums = 1 Then
                             strHtml.Append("<ul>" & Chr(13))
@@ -265,7 +270,7 @@ Partial Class Aspx_1_Product_List
                 Model_Product = Bll_Product.GetModel(ds.Tables(0).Rows(i).Item("proid"))
                 Select Case trnums
                     Case 3
-                        If (tdnum + 1) Mod trnums = 0 Or i = ds.Tables(0).Rows.Count - 1 Then
+                        If ((tdnum + 1) Mod trnums = 0 Or i = ds.Tables(0).Rows.Count - 1) And (tdnum + 1) Mod trnums <> 1 Then
                             strHtml.Append("<li id=""li_" & ds.Tables(0).Rows(i).Item("proid") & """ style=""float:left;padding-bottom:10px;"">" & Chr(13))
                         ElseIf (tdnum + 1) Mod trnums = 1 Then
                             strHtml.Append("<ul>" & Chr(13))
@@ -292,7 +297,7 @@ Partial Class Aspx_1_Product_List
                             strHtml.Append("<div style=""width:550px; height:1px;""></div>")
                         End If
                     Case 5
-                        If (tdnum + 1) Mod trnums = 0 Or i = ds.Tables(0).Rows.Count - 1 Then
+                        If ((tdnum + 1) Mod trnums = 0 Or i = ds.Tables(0).Rows.Count - 1) And (tdnum + 1) Mod trnums <> 1 Then
                             strHtml.Append("<li id=""li_" & ds.Tables(0).Rows(i).Item("proid") & """ style=""float:left;padding-bottom:10px;"">" & Chr(13))
                         ElseIf (tdnum + 1) Mod trnums = 1 Then
                             strHtml.Append("<ul>" & Chr(13))
@@ -340,7 +345,7 @@ Partial Class Aspx_1_Product_List
         Dim i As Integer = 0
         Dim ds As DataSet = Bll_Category.GetList(" display=1 and fid=" & fid & " order by sort")
         For i = 0 To ds.Tables(0).Rows.Count - 1
-            strHtml.Append("		<li id=""li_category_" & ds.Tables(0).Rows(i).Item("id") & """><a href=""Product_List.aspx?Cid=" & ds.Tables(0).Rows(i).Item("id") & """><div id=""div_category_" & ds.Tables(0).Rows(i).Item("id") & """>" & ds.Tables(0).Rows(i).Item("Name") & "</div></a></li>" & Chr(13))
+            strHtml.Append("		<li id=""li_category_" & ds.Tables(0).Rows(i).Item("id") & """><a href=""Product_List.aspx?Cid=" & ds.Tables(0).Rows(i).Item("id") & """><div id=""div_category_" & ds.Tables(0).Rows(i).Item("id") & """>" & Server.HtmlEncode(Convert.ToString(ds.Tables(0).Rows(i).Item("Name"))) & "</div></a></li>" & Chr(13))
         Next
         Return strHtml.ToString
     End Function
@@ -355,12 +360,14 @@ Partial Class Aspx_1_Product_List
             For i = 0 To CateArry.Length - 1
                 If Bll_Category.Exists(Int32.Parse(CateArry(i))) Then
                     Model_Category = Bll_Category.GetModel(Int32.Parse(CateArry(i)))
-                    If i = 0 Then
-                        strHtml.Append(Model_Category.Name & " <span class=""fontSet00"">")
+                    If i = 0 And CateArry.Length <= 1 Then
+                        strHtml.Append(Server.HtmlEncode(Model_Category.Name))
+                    ElseIf i = 0 Then
+                        strHtml.Append(Server.HtmlEncode(Model_Category.Name) & " <span class=""fontSet00"">")
                     ElseIf i = CateArry.Length - 1 Then
-                        strHtml.Append("> " & Model_Category.Name & " </span>")
+                        strHtml.Append("> " & Server.HtmlEncode(Model_Category.Name) & " </span>")
                     Else
-                        strHtml.Append("> " & Model_Category.Name & "	")
+                        strHtml.Append("> " & Server.HtmlEncode(Model_Category.Name) & "	")
                     End If
                 End If
             Next
