@@ -83,11 +83,12 @@ Public Class DataLayerTests
 		For i As Integer = 1 To 12
 			bll.Add(New MelriTec.Model.MelriTec_Pay() With {.pay = "pay" & i, .sort = i})
 		Next
-		Dim pager As New MelriTec.Web.PageController() With {.tblname = "MelriTec_Pay", .tlfname = "id", .order_str = " sort,id desc", .wheresql = "pay like 'pay%'", .pagesize = 10, .pagenow = 2}
+		Dim pager As New MelriTec.Web.PageController() With {.tblname = "MelriTec_Pay", .tlfname = "id", .order_str = " sort,id desc", .wheresql = "pay like 'pay%'", .pagesize = 10, .pagenow = 2, .Field = "id,pay"}
 		Dim rep As New Repeater()
 		pager.PageBindRep(rep)
 		Dim rows As DataTable = CType(rep.DataSource, DataSet).Tables(0)
 		Assert.Equal(2, rows.Rows.Count)
+		Assert.Equal(2, rows.Columns.Count)
 		Assert.Equal("pay11", rows.Rows(0)("pay"))
 		Assert.Equal("pay12", rows.Rows(1)("pay"))
 	End Sub

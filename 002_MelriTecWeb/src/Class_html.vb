@@ -86,11 +86,9 @@ Public Class Class_html
 			url = Server.MapPath(url)
 			If Right(url, 1) <> "\" Then url = url & "\"
 			If File.Exists(url & file_name) Then jsconfirm("原文件已存在，是否覆盖？")
-			Dim fs As FileStream = File.Open(url & file_name, FileMode.Create, FileAccess.ReadWrite, FileShare.ReadWrite)
-			Dim sw As New StreamWriter(fs, System.Text.Encoding.GetEncoding("utf-8"))
-			sw.WriteLine(content.ToString())
-			sw.Close()
-			fs.Close()
+			Using fs As FileStream = File.Open(url & file_name, FileMode.Create, FileAccess.ReadWrite, FileShare.ReadWrite), sw As New StreamWriter(fs, System.Text.Encoding.GetEncoding("utf-8"))
+				sw.WriteLine(content.ToString())
+			End Using
 		Catch ex As Exception
 			Return False
 		End Try
@@ -133,11 +131,9 @@ Public Class Class_html
 			If Not Directory.Exists(folderpath) Then
 				Directory.CreateDirectory(folderpath)
 			End If
-			Dim fs As FileStream = File.Open(sfile, FileMode.Create, FileAccess.ReadWrite, FileShare.ReadWrite)
-			Dim sw As New StreamWriter(fs, System.Text.Encoding.GetEncoding("utf-8"))
-			sw.WriteLine(ts.ToString())
-			sw.Close()
-			fs.Close()
+			Using fs As FileStream = File.Open(sfile, FileMode.Create, FileAccess.ReadWrite, FileShare.ReadWrite), sw As New StreamWriter(fs, System.Text.Encoding.GetEncoding("utf-8"))
+				sw.WriteLine(ts.ToString())
+			End Using
 			Return True
 		Catch
 			Return False
@@ -147,64 +143,65 @@ Public Class Class_html
 	'生成缩略图   
     Public Sub MakeThumbnail(ByVal originalImagePath As String, ByVal thumbnailPath As String, ByVal width As Integer, ByVal height As Integer, ByVal mode As String)
         Dim originalImage As System.Drawing.Image = System.Drawing.Image.FromFile(originalImagePath)
-
-        Dim towidth As Integer = width
-        Dim toheight As Integer = height
-
-        Dim x As Integer = 0
-        Dim y As Integer = 0
-        Dim ow As Integer = originalImage.Width
-        Dim oh As Integer = originalImage.Height
-
-        Select Case mode
-            Case "HW"
-                '指定高宽缩放（可能变形）                
-                Exit Select
-            Case "W"
-                '指定宽，高按比例                    
-                toheight = CInt(originalImage.Height * width / originalImage.Width)
-                Exit Select
-            Case "H"
-                '指定高，宽按比例
-                towidth = CInt(originalImage.Width * height / originalImage.Height)
-                Exit Select
-            Case "Cut"
-                '指定高宽裁减（不变形）                
-                If CDbl(originalImage.Width) / CDbl(originalImage.Height) > CDbl(towidth) / CDbl(toheight) Then
-                    oh = originalImage.Height
-                    ow = CInt(originalImage.Height * towidth / toheight)
-                    y = 0
-                    x = CInt((originalImage.Width - ow) / 2)
-                Else
-                    ow = originalImage.Width
-                    oh = CInt(originalImage.Width * height / towidth)
-                    x = 0
-                    y = CInt((originalImage.Height - oh) / 2)
-                End If
-                Exit Select
-            Case Else
-                Exit Select
-        End Select
-
-        '新建一个bmp图片
-        Dim bitmap As New System.Drawing.Bitmap(towidth, toheight)
-
-        '新建一个画板
-        Dim g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(bitmap)
-
-        '设置高质量插值法
-        g.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.High
-
-        '设置高质量,低速度呈现平滑程度
-        g.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.HighQuality
-
-        '清空画布并以透明背景色填充
-        g.Clear(System.Drawing.Color.Transparent)
-
-        '在指定位置并且按指定大小绘制原图片的指定部分
-        g.DrawImage(originalImage, New System.Drawing.Rectangle(0, 0, towidth, toheight), New System.Drawing.Rectangle(x, y, ow, oh), System.Drawing.GraphicsUnit.Pixel)
-
+        Dim bitmap As System.Drawing.Bitmap = Nothing
+        Dim g As System.Drawing.Graphics = Nothing
         Try
+            Dim towidth As Integer = width
+            Dim toheight As Integer = height
+
+            Dim x As Integer = 0
+            Dim y As Integer = 0
+            Dim ow As Integer = originalImage.Width
+            Dim oh As Integer = originalImage.Height
+
+            Select Case mode
+                Case "HW"
+                    '指定高宽缩放（可能变形）                
+                    Exit Select
+                Case "W"
+                    '指定宽，高按比例                    
+                    toheight = CInt(originalImage.Height * width / originalImage.Width)
+                    Exit Select
+                Case "H"
+                    '指定高，宽按比例
+                    towidth = CInt(originalImage.Width * height / originalImage.Height)
+                    Exit Select
+                Case "Cut"
+                    '指定高宽裁减（不变形）                
+                    If CDbl(originalImage.Width) / CDbl(originalImage.Height) > CDbl(towidth) / CDbl(toheight) Then
+                        oh = originalImage.Height
+                        ow = CInt(originalImage.Height * towidth / toheight)
+                        y = 0
+                        x = CInt((originalImage.Width - ow) / 2)
+                    Else
+                        ow = originalImage.Width
+                        oh = CInt(originalImage.Width * height / towidth)
+                        x = 0
+                        y = CInt((originalImage.Height - oh) / 2)
+                    End If
+                    Exit Select
+                Case Else
+                    Exit Select
+            End Select
+
+            '新建一个bmp图片
+            bitmap = New System.Drawing.Bitmap(towidth, toheight)
+
+            '新建一个画板
+            g = System.Drawing.Graphics.FromImage(bitmap)
+
+            '设置高质量插值法
+            g.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.High
+
+            '设置高质量,低速度呈现平滑程度
+            g.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.HighQuality
+
+            '清空画布并以透明背景色填充
+            g.Clear(System.Drawing.Color.Transparent)
+
+            '在指定位置并且按指定大小绘制原图片的指定部分
+            g.DrawImage(originalImage, New System.Drawing.Rectangle(0, 0, towidth, toheight), New System.Drawing.Rectangle(x, y, ow, oh), System.Drawing.GraphicsUnit.Pixel)
+
             '保存缩略图
             Select Case LCase(System.IO.Path.GetExtension(originalImagePath))
                 Case ".jpg"
@@ -224,8 +221,8 @@ Public Class Class_html
             Throw (e)
         Finally
             originalImage.Dispose()
-            bitmap.Dispose()
-            g.Dispose()
+            If bitmap IsNot Nothing Then bitmap.Dispose()
+            If g IsNot Nothing Then g.Dispose()
         End Try
     End Sub 'MakeThumbnail
 

@@ -49,7 +49,7 @@ Public Class Config
 	End Function
 
 	Public Function Currency() As String
-		If Model_Style Is Nothing Then
+		If Model_Config Is Nothing Then
 			Return "￥"
 		End If
 		Return Model_Config.Currency.ToString

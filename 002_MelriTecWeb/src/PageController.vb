@@ -31,8 +31,8 @@ Public Class PageController
         End Set
     End Property
     Private Fields As String = "*"
-    Public WriteOnly Property Field As Integer
-        Set(value As Integer)
+    Public WriteOnly Property Field As String
+        Set(value As String)
             Fields = value
         End Set
     End Property
