@@ -32,7 +32,7 @@ Public Class MelriTec_Config
 	Public Sub Add(ByVal model As Model.MelriTec_Config) Implements IMelriTec_Config.Add
 		Dim strSql As New StringBuilder()
 		strSql.Append("insert into MelriTec_Config(")
-		strSql.Append("Author,icp,fooder,Currency,sitename,url,isclose,closetips,keywords,copyright,Title,Description,StyleID")
+		strSql.Append("Author,icp,fooder,[Currency],sitename,url,isclose,closetips,keywords,copyright,Title,Description,StyleID")
 		strSql.Append(")")
 		strSql.Append(" values (")
 		strSql.Append("'" & SqlText(model.Author) & "',")

@@ -145,7 +145,7 @@ Public Class MelriTec_Orders
 
 	Public Function GetList(ByVal strWhere As String) As DataSet Implements MelriTec.IDAL.IMelriTec_Orders.GetList
 		Dim strSql As New StringBuilder()
-		strSql.Append("select id,receivedtime,orders,uid,pay,sumprice,dateandtime,issend,sendtime,isPay,Actualprice,Arrivaltime,Paytime,deleted,Message,Message,name,tel,address,zip,Ip ")
+		strSql.Append("select id,receivedtime,orders,uid,pay,sumprice,dateandtime,issend,sendtime,isPay,Actualprice,Arrivaltime,Paytime,deleted,Message,name,tel,address,zip,Ip ")
 		strSql.Append(" FROM MelriTec_Orders ")
 		If strWhere.Trim() <> "" Then
 			strSql.Append(" where " & strWhere)
