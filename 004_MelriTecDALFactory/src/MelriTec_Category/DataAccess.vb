@@ -14,6 +14,7 @@ Namespace MelriTec_Category
                     objType = Assembly.Load(path).CreateInstance(CacheKey)
                     DataCache.SetCache(CacheKey, objType)
                 Catch
+                    Throw
                 End Try
             End If
             Return objType
@@ -22,7 +23,7 @@ Namespace MelriTec_Category
             ' With DAL set to "ShopDAL", this gives "ShopDAL.MelriTec_Category".
             Dim ClassNamespace As String = path + ".MelriTec_Category"
             Dim objType As Object = CreateObject(path, ClassNamespace)
-            ' Any load failure leaves Nothing, which passes through this cast unchanged.
+            ' A load failure has already been thrown by CreateObject.
             Return DirectCast(objType, IMelriTec_Category)
         End Function
     End Class

@@ -9,17 +9,17 @@ Namespace MelriTec_Guestbook
 			Dim objType As Object = DataCache.GetCache(CacheKey)
 			If objType Is Nothing Then
 				Try
-					' Any exception is swallowed, and objType stays Nothing so the caller receives
-					' Nothing.
+					' Any exception is thrown on to the caller.
 					objType = Assembly.Load(path).CreateInstance(CacheKey)
 					DataCache.SetCache(CacheKey, objType)
 				Catch
+					Throw
 				End Try
 			End If
             Return objType
 		End Function
 		''' <summary>
-		''' Returns one instance shared through the web cache, and Nothing when loading fails.
+		''' Returns one instance shared through the web cache; a load failure is thrown.
 		''' </summary>
 		Public Shared Function CreateMelriTec_Guestbook() As IMelriTec_Guestbook
 			Dim ClassNamespace As String = path + ".MelriTec_Guestbook"

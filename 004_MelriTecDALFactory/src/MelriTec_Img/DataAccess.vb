@@ -15,6 +15,7 @@ Namespace MelriTec_Img
 					objType = Assembly.Load(path).CreateInstance(CacheKey)
 					DataCache.SetCache(CacheKey, objType)
 				Catch
+					Throw
 				End Try
 			End If
             Return objType

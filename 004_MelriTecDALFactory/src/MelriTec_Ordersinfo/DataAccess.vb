@@ -9,11 +9,11 @@ Namespace MelriTec_Ordersinfo
 			Dim objType As Object = DataCache.GetCache(CacheKey)
 			If objType Is Nothing Then
 				Try
-					' Any failure here is caught, so a load problem shows up only as a Nothing
-					' result.
+					' Any failure here is thrown on to the caller with its cause.
 					objType = Assembly.Load(path).CreateInstance(CacheKey)
 					DataCache.SetCache(CacheKey, objType)
                 Catch
+					Throw
 				End Try
 			End If
             Return objType

@@ -14,6 +14,7 @@ Namespace MelriTec_Pay
 					objType = Assembly.Load(path).CreateInstance(CacheKey)
 					DataCache.SetCache(CacheKey, objType)
                 Catch
+					Throw
 				End Try
 			End If
             Return objType

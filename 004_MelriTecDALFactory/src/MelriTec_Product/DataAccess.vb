@@ -13,6 +13,7 @@ Namespace MelriTec_Product
 					objType = Assembly.Load(path).CreateInstance(CacheKey)
 					DataCache.SetCache(CacheKey, objType)
                 Catch
+					Throw
 				End Try
 			End If
             Return objType

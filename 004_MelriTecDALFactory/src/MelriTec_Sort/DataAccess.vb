@@ -9,10 +9,11 @@ Namespace MelriTec_Sort
 			Dim objType As Object = DataCache.GetCache(CacheKey)
 			If objType Is Nothing Then
 				Try
-					' Errors are swallowed, and objType stays Nothing on failure.
+					' Errors are thrown on to the caller.
 					objType = Assembly.Load(path).CreateInstance(CacheKey)
 					DataCache.SetCache(CacheKey, objType)
 				Catch
+					Throw
 				End Try
 			End If
             Return objType

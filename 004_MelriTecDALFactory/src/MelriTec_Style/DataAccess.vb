@@ -14,13 +14,14 @@ Namespace MelriTec_Style
 					objType = Assembly.Load(path).CreateInstance(CacheKey)
 					DataCache.SetCache(CacheKey, objType)
                 Catch
+					Throw
 				End Try
 			End If
             Return objType
 		End Function
 		Public Shared Function CreateMelriTec_Style() As IMelriTec_Style
 			Dim ClassNamespace As String = path + ".MelriTec_Style"
-			' A load failure leaves Nothing, and the cast keeps it as Nothing.
+			' A load failure has already been thrown by CreateObject.
 			Dim objType As Object = CreateObject(path, ClassNamespace)
 			Return DirectCast(objType, IMelriTec_Style)
 		End Function

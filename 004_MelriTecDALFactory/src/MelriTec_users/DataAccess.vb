@@ -9,10 +9,11 @@ Namespace MelriTec_users
 			Dim objType As Object = DataCache.GetCache(CacheKey)
 			If objType Is Nothing Then
 				Try
-					' Any exception is discarded, and the caller receives Nothing.
+					' Any exception is thrown on to the caller.
 					objType = Assembly.Load(path).CreateInstance(CacheKey)
 					DataCache.SetCache(CacheKey, objType)
                 Catch
+					Throw
 				End Try
 			End If
             Return objType

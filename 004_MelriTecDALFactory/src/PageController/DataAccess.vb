@@ -15,8 +15,8 @@ Namespace PageController
                     DataCache.SetCache(CacheKey, objType)
                     Return objType
                 Catch
-                    ' Any failure during load, creation or caching ends here as Nothing.
-                    Return Nothing
+                    ' Any failure during load, creation or caching is thrown on to the caller.
+                    Throw
                 End Try
             Else
                 Return objType

@@ -14,13 +14,14 @@ Namespace View_Product
                     objType = Assembly.Load(path).CreateInstance(CacheKey)
                     DataCache.SetCache(CacheKey, objType)
                 Catch
+                    Throw
                 End Try
             End If
             Return objType
         End Function
         Public Shared Function CreateView_Product() As IView_Product
             Dim ClassNamespace As String = path + ".View_Product"
-            ' One shared cached instance is returned, or Nothing if loading failed.
+            ' One shared cached instance is returned; a load failure is thrown.
             Dim objType As Object = CreateObject(path, ClassNamespace)
             Return DirectCast(objType, IView_Product)
         End Function
