@@ -60,8 +60,8 @@ Public Class MelriTec_users
 		Dim CacheKey As String = "MelriTec_usersModel-" & id
 		Dim objModel As Object = DataCache.GetCache(CacheKey)
 	If (objModel Is Nothing) Then
-			' Any failure in the lookup or the caching is swallowed, so the caller gets
-			' Nothing just as if the record did not exist.
+			' Any failure in the lookup or the caching is thrown on to the caller; only a
+			' missing record gives Nothing.
 			Try
 				objModel = dal.GetModel(id)
 				' Only non-null results are cached, so a missing id goes back to the data
@@ -73,6 +73,7 @@ Public Class MelriTec_users
 					DataCache.SetCache(CacheKey, objModel , DateTime.Now.AddMinutes(ModelCache), TimeSpan.Zero)
 				End If
 			Catch
+				Throw
 			End Try
 	End If
 	Return CType(objModel, MelriTec.Model.MelriTec_users)

@@ -54,8 +54,8 @@ Public Function GetModelByCache(ByVal id As Integer) As MelriTec.Model.View_Prod
 Dim CacheKey As String = "View_ProductModel-" & id
 Dim objModel As Object = DataCache.GetCache(CacheKey)
 If (objModel Is Nothing) Then
-' Any failure in the lookup or the caching is swallowed, so the caller gets
-' Nothing as though the record did not exist.
+' Any failure in the lookup or the caching is thrown on to the caller; only a
+' missing record gives Nothing.
 Try
 	objmodel = dal.GetModel(id)
 	' Only non-null results are cached, so a missing id goes back to the data
@@ -67,6 +67,7 @@ Try
 		DataCache.SetCache(CacheKey, objModel , DateTime.Now.AddMinutes(ModelCache), TimeSpan.Zero)
 	End If
 Catch
+	Throw
 End Try
 End If
 Return CType(objModel, MelriTec.Model.View_Product)
