@@ -60,6 +60,8 @@ Public Class CatalogueTests
 		Dim name As String = Unique("Cat")
 		Assert.DoesNotContain("txt_category", visitor.Get("Get.aspx"))
 		Assert.DoesNotContain("Get.aspx", visitor.LastUrl)
+		visitor.Get("Get_Product.aspx")
+		Assert.Equal(site.BaseUrl, visitor.LastUrl)
 		visitor.Post("ashx/add_category.ashx", "fid", "0", "name", name)
 		Assert.Equal(0, Id("select count(*) from MelriTec_Category where Name='" & name & "'"))
 	End Sub

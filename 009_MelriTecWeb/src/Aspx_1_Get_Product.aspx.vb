@@ -19,6 +19,8 @@ Partial Class Aspx_1_Get_Product
     Dim PageSize As Integer = 15
     Dim keys As String = ""
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        Dim PubLib As New PubLib
+        PubLib.IsAdmin()
         Cid = MelriTec.Common.GSRequest.GetInt("cid", -1)
         keys = MelriTec.Common.GSRequest.GetString("keys")
         PageNow = MelriTec.Common.GSRequest.GetInt("Pagenow", 1)
