@@ -8,19 +8,15 @@ Namespace MelriTec_Category
         Public Shared Function CreateObject(path As String, CacheKey As String) As Object
             Dim objType As Object = DataCache.GetCache(CacheKey)
             If objType Is Nothing Then
-                Try
-                    ' The cache key is also the full type name, so the class must sit in a
-                    ' namespace named like the assembly.
-                    objType = Assembly.Load(path).CreateInstance(CacheKey)
-                    DataCache.SetCache(CacheKey, objType)
-                Catch
-                    Throw
-                End Try
+                ' The cache key is also the full type name, so the class must sit in a
+                ' namespace named like the assembly.
+                objType = Assembly.Load(path).CreateInstance(CacheKey)
+                DataCache.SetCache(CacheKey, objType)
             End If
             Return objType
         End Function
         Public Shared Function CreateMelriTec_Category() As IMelriTec_Category
-            ' With DAL set to "ShopDAL", this gives "ShopDAL.MelriTec_Category".
+            ' With DAL set to "MelriTec.OleDbDAL", this gives "MelriTec.OleDbDAL.MelriTec_Category".
             Dim ClassNamespace As String = path + ".MelriTec_Category"
             Dim objType As Object = CreateObject(path, ClassNamespace)
             ' A load failure has already been thrown by CreateObject.

@@ -8,13 +8,9 @@ Namespace MelriTec_Guestbook
 		Public Shared Function CreateObject(path As String, CacheKey As String) As Object
 			Dim objType As Object = DataCache.GetCache(CacheKey)
 			If objType Is Nothing Then
-				Try
-					' Any exception is thrown on to the caller.
-					objType = Assembly.Load(path).CreateInstance(CacheKey)
-					DataCache.SetCache(CacheKey, objType)
-				Catch
-					Throw
-				End Try
+				' Any exception is thrown on to the caller.
+				objType = Assembly.Load(path).CreateInstance(CacheKey)
+				DataCache.SetCache(CacheKey, objType)
 			End If
             Return objType
 		End Function

@@ -11,12 +11,8 @@ Namespace MelriTec_Img
 		Public Shared Function CreateObject(path As String, CacheKey As String) As Object
 			Dim objType As Object = DataCache.GetCache(CacheKey)
 			If objType Is Nothing Then
-				Try
-					objType = Assembly.Load(path).CreateInstance(CacheKey)
-					DataCache.SetCache(CacheKey, objType)
-				Catch
-					Throw
-				End Try
+				objType = Assembly.Load(path).CreateInstance(CacheKey)
+				DataCache.SetCache(CacheKey, objType)
 			End If
             Return objType
 		End Function

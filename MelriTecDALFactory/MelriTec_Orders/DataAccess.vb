@@ -8,14 +8,10 @@ Namespace MelriTec_Orders
 		Public Shared Function CreateObject(path As String, CacheKey As String) As Object
 			Dim objType As Object = DataCache.GetCache(CacheKey)
 			If objType Is Nothing Then
-				Try
-					' Two requests that miss at once may both create an instance; the later Insert
-					' replaces the earlier.
-					objType = Assembly.Load(path).CreateInstance(CacheKey)
-					DataCache.SetCache(CacheKey, objType)
-                Catch
-					Throw
-				End Try
+				' Two requests that miss at once may both create an instance; the later Insert
+				' replaces the earlier.
+				objType = Assembly.Load(path).CreateInstance(CacheKey)
+				DataCache.SetCache(CacheKey, objType)
 			End If
             Return objType
 		End Function

@@ -8,14 +8,10 @@ Namespace MelriTec_Other
 		Public Shared Function CreateObject(path As String, CacheKey As String) As Object
 			Dim objType As Object = DataCache.GetCache(CacheKey)
 			If objType Is Nothing Then
-				Try
-					' The class must have a public parameterless constructor for CreateInstance to
-					' build it.
-					objType = Assembly.Load(path).CreateInstance(CacheKey)
-					DataCache.SetCache(CacheKey, objType)
-                Catch
-					Throw
-				End Try
+				' The class must have a public parameterless constructor for CreateInstance to
+				' build it.
+				objType = Assembly.Load(path).CreateInstance(CacheKey)
+				DataCache.SetCache(CacheKey, objType)
 			End If
             Return objType
 		End Function

@@ -8,14 +8,10 @@ Namespace MelriTec_Pay
 		Public Shared Function CreateObject(path As String, CacheKey As String) As Object
 			Dim objType As Object = DataCache.GetCache(CacheKey)
 			If objType Is Nothing Then
-				Try
-					' A failure leaves nothing in the cache, so the next call tries the load
-					' again.
-					objType = Assembly.Load(path).CreateInstance(CacheKey)
-					DataCache.SetCache(CacheKey, objType)
-                Catch
-					Throw
-				End Try
+				' A failure leaves nothing in the cache, so the next call tries the load
+				' again.
+				objType = Assembly.Load(path).CreateInstance(CacheKey)
+				DataCache.SetCache(CacheKey, objType)
 			End If
             Return objType
 		End Function

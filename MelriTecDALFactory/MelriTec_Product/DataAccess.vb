@@ -8,18 +8,14 @@ Namespace MelriTec_Product
 		Public Shared Function CreateObject(path As String, CacheKey As String) As Object
 			Dim objType As Object = DataCache.GetCache(CacheKey)
 			If objType Is Nothing Then
-				Try
-					' The cache key and the type name are the same string.
-					objType = Assembly.Load(path).CreateInstance(CacheKey)
-					DataCache.SetCache(CacheKey, objType)
-                Catch
-					Throw
-				End Try
+				' The cache key and the type name are the same string.
+				objType = Assembly.Load(path).CreateInstance(CacheKey)
+				DataCache.SetCache(CacheKey, objType)
 			End If
             Return objType
 		End Function
 		Public Shared Function CreateMelriTec_Product() As IMelriTec_Product
-			' With DAL set to "ShopDAL", this loads "ShopDAL.MelriTec_Product".
+			' With DAL set to "MelriTec.OleDbDAL", this loads "MelriTec.OleDbDAL.MelriTec_Product".
 			Dim ClassNamespace As String = path + ".MelriTec_Product"
 			Dim objType As Object = CreateObject(path, ClassNamespace)
 			Return DirectCast(objType, IMelriTec_Product)

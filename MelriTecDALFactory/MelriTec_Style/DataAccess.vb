@@ -8,14 +8,10 @@ Namespace MelriTec_Style
 		Public Shared Function CreateObject(path As String, CacheKey As String) As Object
 			Dim objType As Object = DataCache.GetCache(CacheKey)
 			If objType Is Nothing Then
-				Try
-					' After eviction from the web cache, a new instance is created on the next
-					' call.
-					objType = Assembly.Load(path).CreateInstance(CacheKey)
-					DataCache.SetCache(CacheKey, objType)
-                Catch
-					Throw
-				End Try
+				' After eviction from the web cache, a new instance is created on the next
+				' call.
+				objType = Assembly.Load(path).CreateInstance(CacheKey)
+				DataCache.SetCache(CacheKey, objType)
 			End If
             Return objType
 		End Function

@@ -10,14 +10,10 @@ Namespace PageController
 			' the same.
 			Dim objType As Object = DataCache.GetCache(CacheKey)
             If objType Is Nothing Then
-                Try
-                    objType = Assembly.Load(path).CreateInstance(CacheKey)
-                    DataCache.SetCache(CacheKey, objType)
-                    Return objType
-                Catch
-                    ' Any failure during load, creation or caching is thrown on to the caller.
-                    Throw
-                End Try
+                ' Any failure during load, creation or caching is thrown on to the caller.
+                objType = Assembly.Load(path).CreateInstance(CacheKey)
+                DataCache.SetCache(CacheKey, objType)
+                Return objType
             Else
                 Return objType
             End If

@@ -8,14 +8,10 @@ Namespace View_Product
         Public Shared Function CreateObject(path As String, CacheKey As String) As Object
             Dim objType As Object = DataCache.GetCache(CacheKey)
             If objType Is Nothing Then
-                Try
-                    ' The key is the full type name, which must match a public class with a
-                    ' parameterless constructor.
-                    objType = Assembly.Load(path).CreateInstance(CacheKey)
-                    DataCache.SetCache(CacheKey, objType)
-                Catch
-                    Throw
-                End Try
+                ' The key is the full type name, which must match a public class with a
+                ' parameterless constructor.
+                objType = Assembly.Load(path).CreateInstance(CacheKey)
+                DataCache.SetCache(CacheKey, objType)
             End If
             Return objType
         End Function
