@@ -56,19 +56,15 @@ Dim objModel As Object = DataCache.GetCache(CacheKey)
 If (objModel Is Nothing) Then
 ' Any failure in the lookup or the caching is thrown on to the caller; only a
 ' missing record gives Nothing.
-Try
-	objmodel = dal.GetModel(id)
-	' Only non-null results are cached, so a missing id goes back to the data
-	' layer on every call.
-	If Not(objModel Is Nothing) Then
-		Dim ModelCache As Integer = ConfigHelper.GetConfigInt("ModelCache")
-		' Expiry is counted from insertion: with ModelCache set to 10, the entry
-		' expires ten minutes after it is cached.
-		DataCache.SetCache(CacheKey, objModel , DateTime.Now.AddMinutes(ModelCache), TimeSpan.Zero)
-	End If
-Catch
-	Throw
-End Try
+objModel = dal.GetModel(id)
+' Only non-null results are cached, so a missing id goes back to the data
+' layer on every call.
+If Not(objModel Is Nothing) Then
+	Dim ModelCache As Integer = ConfigHelper.GetConfigInt("ModelCache")
+	' Expiry is counted from insertion: with ModelCache set to 10, the entry
+	' expires ten minutes after it is cached.
+	DataCache.SetCache(CacheKey, objModel , DateTime.Now.AddMinutes(ModelCache), TimeSpan.Zero)
+End If
 End If
 Return CType(objModel, MelriTec.Model.View_Product)
 End Function
