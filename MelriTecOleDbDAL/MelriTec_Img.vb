@@ -95,7 +95,7 @@ Public Class MelriTec_Img
 		strSql.Append("select ")
 		strSql.Append(" id,Cid,proid,sty,Sort,imgurl,dateandtime ")
 		strSql.Append(" from MelriTec_Img ")
-		If str.ToString().Trim() <> "" Then
+		If str.Trim() <> "" Then
 			strSql.Append(" where " & str & " ")
 		End If
         Dim model As New MelriTec.Model.MelriTec_Img()

@@ -158,9 +158,9 @@ Public Class MelriTec_Product
     ''' </summary>
     Public Function GetList(ByVal PageSize As Integer, ByVal PageIndex As Integer, ByVal strOrder As String, ByVal strWhere As String) As DataSet Implements MelriTec.IDAL.IMelriTec_Product.GetList
         Dim tableName As String = "MelriTec_Product"
-        Dim filedOrder As String = "id"
+        Dim fieldOrder As String = "id"
         Dim strGetFields As String = "* "
-        Return AccessDb.DbHelperSQL.GetRecordByPage(tableName, filedOrder, strGetFields, PageSize, PageIndex, strOrder, strWhere)
+        Return AccessDb.DbHelperSQL.GetRecordByPage(tableName, fieldOrder, strGetFields, PageSize, PageIndex, strOrder, strWhere)
     End Function
 
 #End Region

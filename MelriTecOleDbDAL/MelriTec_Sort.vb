@@ -55,12 +55,12 @@ Public Class MelriTec_Sort
         AccessDb.DbHelperSQL.ExecuteSql(strSql.ToString())
     End Sub
     Public Sub Delete(ByVal str As String) Implements MelriTec.IDAL.IMelriTec_Sort.Delete
-        If str.ToString().Trim() = "" Then
+        If str.Trim() = "" Then
 
         Else
             Dim strSql As New StringBuilder()
             strSql.Append("delete from MelriTec_Sort ")
-            strSql.Append(" where " & str.ToString() & " ")
+            strSql.Append(" where " & str & " ")
             AccessDb.DbHelperSQL.ExecuteSql(strSql.ToString())
         End If
     End Sub
@@ -116,9 +116,9 @@ Public Class MelriTec_Sort
     ''' </summary>
     Public Function GetList(ByVal PageSize As Integer, ByVal PageIndex As Integer, ByVal strOrder As String, ByVal strWhere As String) As DataSet Implements MelriTec.IDAL.IMelriTec_Sort.GetList
         Dim tableName As String = "MelriTec_Sort"
-        Dim filedOrder As String = "id"
+        Dim fieldOrder As String = "id"
         Dim strGetFields As String = "* "
-        Return AccessDb.DbHelperSQL.GetRecordByPage(tableName, filedOrder, strGetFields, PageSize, PageIndex, strOrder, strWhere)
+        Return AccessDb.DbHelperSQL.GetRecordByPage(tableName, fieldOrder, strGetFields, PageSize, PageIndex, strOrder, strWhere)
     End Function
 
 #End Region

@@ -20,7 +20,7 @@ Public Class PageController
     Public Function GetRowsNum(ByVal sql As String) As Integer Implements MelriTec.IDAL.IPageController.GetRowsNum
         Dim sl As Integer
         Try
-            If sql.ToString.Trim <> "" Then
+            If sql.Trim <> "" Then
                 Dim dsl As DataSet = DbHelperSQL.Query(sql)
                 sl = dsl.Tables(0).Rows.Count
             Else
@@ -52,7 +52,6 @@ Public Class PageController
                 sql = "select top " + CStr(pageSize) + " " + mainfldName + " from [" + TableName + "] " + strOrder
             End If
         End If
-        Dim dss As DataSet = DbHelperSQL.Query(sql)
-        Return dss
+        Return DbHelperSQL.Query(sql)
     End Function
 End Class
