@@ -17,7 +17,7 @@ Public Class Class_html
 	Private file_name As String
 	Public WriteOnly Property filename() As String
 		Set(ByVal value As String)
-			file_name = Convert.ToString(value)
+			file_name = value
 		End Set
 	End Property
 
@@ -57,7 +57,7 @@ Public Class Class_html
 	'判断文件是否存在
 	Public Function Exists(ByVal url As String) As Boolean
 		url = url & ""
-		If url.ToString().Trim() = "" Then
+		If url.Trim() = "" Then
 			Return False
 		Else
 			url = Server.MapPath(url)
@@ -71,7 +71,7 @@ Public Class Class_html
 	'删除文件
 	Public Sub Delete(ByVal url As String)
 		url = url & ""
-		If url.ToString().Trim() = "" Then
+		If url.Trim() = "" Then
 		Else
 			url = Server.MapPath(url)
 			If File.Exists(url) Then
@@ -157,15 +157,12 @@ Public Class Class_html
             Select Case mode
                 Case "HW"
                     '指定高宽缩放（可能变形）                
-                    Exit Select
                 Case "W"
                     '指定宽，高按比例                    
                     toheight = CInt(originalImage.Height * width / originalImage.Width)
-                    Exit Select
                 Case "H"
                     '指定高，宽按比例
                     towidth = CInt(originalImage.Width * height / originalImage.Height)
-                    Exit Select
                 Case "Cut"
                     '指定高宽裁减（不变形）                
                     If CDbl(originalImage.Width) / CDbl(originalImage.Height) > CDbl(towidth) / CDbl(toheight) Then
@@ -179,9 +176,7 @@ Public Class Class_html
                         x = 0
                         y = CInt((originalImage.Height - oh) / 2)
                     End If
-                    Exit Select
                 Case Else
-                    Exit Select
             End Select
 
             '新建一个bmp图片
@@ -206,19 +201,13 @@ Public Class Class_html
             Select Case LCase(System.IO.Path.GetExtension(originalImagePath))
                 Case ".jpg"
                     bitmap.Save(thumbnailPath, System.Drawing.Imaging.ImageFormat.Jpeg)
-                    Exit Select
                 Case ".jpeg"
                     bitmap.Save(thumbnailPath, System.Drawing.Imaging.ImageFormat.Jpeg)
-                    Exit Select
                 Case ".gif"
                     bitmap.Save(thumbnailPath, System.Drawing.Imaging.ImageFormat.Gif)
-                    Exit Select
                 Case Else
                     bitmap.Save(thumbnailPath, System.Drawing.Imaging.ImageFormat.Jpeg)
-                    Exit Select
             End Select
-        Catch e As Exception
-            Throw (e)
         Finally
             originalImage.Dispose()
             If bitmap IsNot Nothing Then bitmap.Dispose()

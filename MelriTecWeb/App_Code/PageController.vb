@@ -98,10 +98,6 @@ Public Class PageController
         If pages = 0 Then
             pages = 1
         End If
-
-        If sortby = 0 Then
-            sortby = 0
-        End If
         InBox.DataSource = obj.GetRecordByPage(tbl, Fields, tlf, pagesizes, pages, order_strs, where_sql)
         InBox.DataBind()
     End Sub
