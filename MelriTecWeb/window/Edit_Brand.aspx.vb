@@ -20,11 +20,11 @@ Partial Class Aspx_1_Window_Edit_Brand
     Dim Bll_Img As New MelriTec.BLL.MelriTec_Img
     Dim Model_Img As New MelriTec.Model.MelriTec_Img
     Dim Config As New Config
-    Public ImgPath As String = Config.ImgPath.ToString()
+    Public ImgPath As String = Config.ImgPath
     Public ShopPath As String = Config.ShopPath.ToString()
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        Dim ss As New PubLib
-        ss.IsAdmin()
+        Dim pub As New PubLib
+        pub.IsAdmin()
         ' The list is built only on the first load; postbacks leave Lab_img as it was rendered.
         If Not IsPostBack Then
 

@@ -42,7 +42,7 @@ Public Class Aspx_1_Window_Edit_Category
     private sub main()
 	    dim str as new StringBuilder()
         dim i as Integer = 0
-        dim rd_str as DataSet
+        dim ds as DataSet
 
         if Bll_Category.Exists (cid)
             Model_Category = Bll_Category.GetModel(cid)
@@ -53,16 +53,16 @@ Public Class Aspx_1_Window_Edit_Category
         end if
         ' cid is an Integer, so only digits go into this filter. Rows come in sort order, which up
         ' and down move through.
-        rd_str = Bll_Category.GetList(" fid=" & cid & " order by sort")
+        ds = Bll_Category.GetList(" fid=" & cid & " order by sort")
         '循环调取获取子类别信息
-        for i = 0 to rd_str.Tables(0).Rows.Count-1
+        for i = 0 to ds.Tables(0).Rows.Count-1
         ' Each child's id ties together its li, text box and buttons; the edit button passes its
         ' text box id so the handler can read the new name. Names are HTML-encoded because they
         ' land inside a value attribute.
-        str.Append("<li id=""li_" & rd_str.Tables(0).Rows(i)("id") & """>" & _
-        "<input name=""txt_title_ " & rd_str.Tables(0).Rows(i)("id") & " "" id=""txt_title_" & rd_str.Tables(0).Rows(i)("id") & """ type=""text"" class=""input_15"" style=""width:258px"" value=""" & Server.HtmlEncode(Convert.ToString(rd_str.Tables(0).Rows(i)("name"))) & """ />" & _
-        vbTab & "<input name=""button_" & rd_str.Tables(0).Rows(i)("id") & """ id=""button_" & rd_str.Tables(0).Rows(i)("id") & """ type=""button"" class=""button01"" value=""修改"" onclick=""javascript:edit_category('" & ShopPath & "./ashx/edit_category.ashx','txt_title_" & rd_str.Tables(0).Rows(i)("id") & "'," & rd_str.Tables(0).Rows(i)("id") & ")"" />" & _
-        vbTab & "<a href=""javascript:"" onclick=""sort_category_son('" & ShopPath & "ashx/up_category.ashx'," & rd_str.Tables(0).Rows(i)("id") & ",'up')""><img src=""" & ImgPath & "img/b03.gif""></a><a href=""javascript:"" onclick=""sort_category_son('" & ShopPath & "ashx/down_category.ashx'," & rd_str.Tables(0).Rows(i)("id") & ",'down')""><img src=""" & ImgPath & "img/b04.gif""></a><a href=""javascript:"" onclick=""if (confirm('删除此类将同时删除下属所有子类及产品相关信息，确实要删除吗？')==true) {del_category_son('" & ShopPath & "ashx/del_category.ashx'," & rd_str.Tables(0).Rows(i)("id") & ")}""><img src=""" & ImgPath & "img/b05.gif""></a></li>")
+        str.Append("<li id=""li_" & ds.Tables(0).Rows(i)("id") & """>" & _
+        "<input name=""txt_title_ " & ds.Tables(0).Rows(i)("id") & " "" id=""txt_title_" & ds.Tables(0).Rows(i)("id") & """ type=""text"" class=""input_15"" style=""width:258px"" value=""" & Server.HtmlEncode(Convert.ToString(ds.Tables(0).Rows(i)("name"))) & """ />" & _
+        vbTab & "<input name=""button_" & ds.Tables(0).Rows(i)("id") & """ id=""button_" & ds.Tables(0).Rows(i)("id") & """ type=""button"" class=""button01"" value=""修改"" onclick=""javascript:edit_category('" & ShopPath & "./ashx/edit_category.ashx','txt_title_" & ds.Tables(0).Rows(i)("id") & "'," & ds.Tables(0).Rows(i)("id") & ")"" />" & _
+        vbTab & "<a href=""javascript:"" onclick=""sort_category_son('" & ShopPath & "ashx/up_category.ashx'," & ds.Tables(0).Rows(i)("id") & ",'up')""><img src=""" & ImgPath & "img/b03.gif""></a><a href=""javascript:"" onclick=""sort_category_son('" & ShopPath & "ashx/down_category.ashx'," & ds.Tables(0).Rows(i)("id") & ",'down')""><img src=""" & ImgPath & "img/b04.gif""></a><a href=""javascript:"" onclick=""if (confirm('删除此类将同时删除下属所有子类及产品相关信息，确实要删除吗？')==true) {del_category_son('" & ShopPath & "ashx/del_category.ashx'," & ds.Tables(0).Rows(i)("id") & ")}""><img src=""" & ImgPath & "img/b05.gif""></a></li>")
         next
         ' No children leaves the list empty.
         Lit_Main.Text = str.ToString()

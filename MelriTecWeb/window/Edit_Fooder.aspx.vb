@@ -14,9 +14,9 @@ Partial Class Aspx_1_Window_Edit_Fooder
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
-        Dim isAdmin As New PubLib
+        Dim pub As New PubLib
         ' Requires an administrator before anything loads.
-        isAdmin.IsAdmin()
+        pub.IsAdmin()
         If Not IsPostBack Then
             main()
         End If

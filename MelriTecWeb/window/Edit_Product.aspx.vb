@@ -23,9 +23,9 @@ Partial Class Aspx_1_Window_Edit_Product
     Public style_img As String = ""
     Public PageNow As Integer = -1
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        Dim isAdmin As New PubLib
+        Dim pub As New PubLib
         ' Runs before any query value is read, so every load requires an administrator.
-        isAdmin.IsAdmin()
+        pub.IsAdmin()
         ' Missing or non-numeric values fall back to -1, and -1 matches no stored record in
         ' the Exists checks.
         cid = MelriTec.Common.GSRequest.GetInt("cid", -1)
@@ -49,7 +49,7 @@ Partial Class Aspx_1_Window_Edit_Product
             Model_Category = Bll_Category.GetModel(cid)
             Path = Model_Category.Path.ToString()
         End If
-        If Path.ToString.Trim() <> "" Then
+        If Path.Trim() <> "" Then
             ' Path holds "|"-separated category ids. For "1|4|9" this gives name(1), an
             ' opening span, "> name(4)", and the closing span, so the last id adds only the
             ' closing tag. A non-numeric segment makes Int32.Parse throw here, and nothing
@@ -93,12 +93,12 @@ Partial Class Aspx_1_Window_Edit_Product
             txt3_value.Value = Model_Product.Field3_value
 
             txt_message.Value = Model_Product.Content
-            If Model_Product.Cid.ToString().Trim <> "" Then
+            If Model_Product.Cid.Trim <> "" Then
                 Try
                     ' Cid is a comma-separated list of category ids. Each id that still exists
                     ' gets its own select row, numbered by its list position, so a skipped id
                     ' leaves a gap in the tr_ numbers.
-                    sArray_td = Split(Model_Product.Cid.ToString.Trim(), ",")
+                    sArray_td = Split(Model_Product.Cid.Trim(), ",")
                     For i = 0 To sArray_td.Length - 1
                         If Bll_Category.Exists(Int32.Parse(sArray_td(i))) Then
                             Model_Category = Bll_Category.GetModel(Int32.Parse(sArray_td(i)))

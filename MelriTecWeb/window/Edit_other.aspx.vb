@@ -12,7 +12,7 @@ Public Class Aspx_1_Window_Edit_Other
     ''' Field initializers run in declaration order, so Config must stay declared above these lines
     ''' or it is Nothing here.
     ''' </summary>
-    Public ImgPath As String = Config.ImgPath().ToString
+    Public ImgPath As String = Config.ImgPath()
     Public ShopPath As String = Config.ShopPath.ToString
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load

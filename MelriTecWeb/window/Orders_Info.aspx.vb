@@ -25,7 +25,7 @@ Partial Class Aspx_1_Window_Orders_Info
     ''产品列表
     Private Bll_Orders_Info As New BLL.MelriTec_Ordersinfo
     Private Config As New Config()
-    Public ImgPath As String = Config.ImgPath.ToString
+    Public ImgPath As String = Config.ImgPath
     Public ShopPath As String = Config.ShopPath.ToString
     Private Currency As String = Config.Currency
     Private _Id As Integer = 0

@@ -57,7 +57,7 @@ Public Class Aspx_1_Window_Edit_Shelf
         Dim patharr As Array
         ' Path is a "|"-separated list of category ids. It stays empty when cid matches no
         ' category, so no breadcrumb is written.
-        If path.ToString.Trim <> "" Then
+        If path.Trim <> "" Then
             patharr = Split(path, "|")
 
             ' For path "3|7|12": name(3) is written, then the opening span, then "> name(7)", then
@@ -92,7 +92,7 @@ Public Class Aspx_1_Window_Edit_Shelf
             Model_Product = Bll_Product.GetModel(proid)
             ' The selector is written only when the product exists. Otherwise Lit_Sel keeps its
             ' markup text.
-            If Model_Product.Cid.ToString.Trim <> "" Then
+            If Model_Product.Cid.Trim <> "" Then
 
                 sb.Append("<tr id=""tr_0"">")
                 sb.Append(vbTab & "<td>")

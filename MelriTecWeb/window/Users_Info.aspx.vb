@@ -9,7 +9,7 @@ Partial Class Aspx_1_Window_Users_Info
     Private Model_Product As New MelriTec.Model.MelriTec_Product()
     Private Bll_Orders_Info As New MelriTec.BLL.MelriTec_Ordersinfo()
     Private Config As New Config()
-    Public ImgPath As String = Config.ImgPath.ToString()
+    Public ImgPath As String = Config.ImgPath
     Public ShopPath As String = Config.ShopPath.ToString()
     Private Currency As String = Config.Currency()
     Private _Id As Int32 = 0

@@ -25,8 +25,8 @@ Partial Class Aspx_1_Window_Edit_Category_List
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
-        Dim a As New PubLib
-        a.IsAdmin()
+        Dim pub As New PubLib
+        pub.IsAdmin()
         ' A missing cid becomes -1, which no category matches, so main puts that number itself
         ' into the title box.
         cid = GSRequest.GetInt("cid", -1)
@@ -53,12 +53,12 @@ Partial Class Aspx_1_Window_Edit_Category_List
     Private Sub main()
         Dim Builder As New StringBuilder
         Dim i As Integer = 0
-        Dim k As String = ""
+        Dim path As String = ""
 
         If Bll_Category.Exists(cid) Then
             Model_Category = Bll_Category.GetModel(cid)
             Me.txt_title.Value = Model_Category.Name.ToString
-            k = Model_Category.Path.ToString
+            path = Model_Category.Path.ToString
             Me.columnnum = Model_Category.ColumnNums
             ' nums counts the sort entries whose cid equals this category.
             Me.nums = Bll_Sort.GetList("cid=" & cid).Tables(0).Rows.Count
@@ -70,20 +70,20 @@ Partial Class Aspx_1_Window_Edit_Category_List
 
     End Sub
     Private Function Category_Name(ByVal id As Integer) As String
-        Dim k As String
+        Dim name As String
         If Bll_Category.Exists(id) Then
             Model_Category = Bll_Category.GetModel(id)
-            k = Model_Category.Name.ToString
+            name = Model_Category.Name.ToString
 
         Else
-            k = ""
+            name = ""
         End If
-        Return k
+        Return name
     End Function
     Public Function Option_Tree(ByVal id As Integer) As String
         Dim i As Integer = 0
         Dim Builder As New StringBuilder
-        Dim k As String = ""
+        Dim selected As String = ""
 
         ' Value 0 stands for no category chosen.
         Builder.Append("<option value='0'>请选择所属类别</option>")
@@ -91,25 +91,25 @@ Partial Class Aspx_1_Window_Edit_Category_List
         Dim dtCategory As DataSet = Bll_Category.GetList(" display=1 order by sort")
         For i = 0 To dtCategory.Tables(0).Rows.Count - 1
             If dtCategory.Tables(0).Rows(i).Item("id") = id Then
-                k = "selected"
+                selected = "selected"
             End If
             ' Only depths 1 to 3 produce an option; rows of any other depth are left out of the
             ' list.
             Select Case dtCategory.Tables(0).Rows(i).Item("Depth").ToString
 
                 Case "1"
-                    Builder.Append("<option value='" & dtCategory.Tables(0).Rows(i).Item("id") & "' " & k & ">" & Server.HtmlEncode(dtCategory.Tables(0).Rows(i).Item("name").ToString) & "</option>")
+                    Builder.Append("<option value='" & dtCategory.Tables(0).Rows(i).Item("id") & "' " & selected & ">" & Server.HtmlEncode(dtCategory.Tables(0).Rows(i).Item("name").ToString) & "</option>")
 
                 Case "2"
-                    Builder.Append("<option value='" & dtCategory.Tables(0).Rows(i).Item("id") & "' " & k & ">├" & Server.HtmlEncode(dtCategory.Tables(0).Rows(i).Item("name").ToString) & "</option>")
+                    Builder.Append("<option value='" & dtCategory.Tables(0).Rows(i).Item("id") & "' " & selected & ">├" & Server.HtmlEncode(dtCategory.Tables(0).Rows(i).Item("name").ToString) & "</option>")
 
                 Case "3"
-                    Builder.Append("<option value='" & dtCategory.Tables(0).Rows(i).Item("id") & "' " & k & ">│    ├" & Server.HtmlEncode(dtCategory.Tables(0).Rows(i).Item("name").ToString) & "</option>")
+                    Builder.Append("<option value='" & dtCategory.Tables(0).Rows(i).Item("id") & "' " & selected & ">│    ├" & Server.HtmlEncode(dtCategory.Tables(0).Rows(i).Item("name").ToString) & "</option>")
 
             End Select
 
             ' Cleared after each row so only the row whose id matches is marked selected.
-            k = ""
+            selected = ""
         Next
 
         Return Builder.ToString

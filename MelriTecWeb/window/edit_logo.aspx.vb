@@ -15,8 +15,8 @@ Partial Class Aspx_1_Window_Edit_Logo
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
-        Dim a As New PubLib
-        a.IsAdmin()
+        Dim pub As New PubLib
+        pub.IsAdmin()
         If Not IsPostBack Then
             main()
         End If
