@@ -46,8 +46,8 @@ Partial Public Class PublicAscx_Header
 
         XtKeyWords.Name = "Keywords"
         ' A non-blank Keys replaces the configured keywords, and the untrimmed text is used.
-        If _Keys.ToString().Trim() <> "" Then
-            XtKeyWords.Content = _Keys.ToString()
+        If _Keys.Trim() <> "" Then
+            XtKeyWords.Content = _Keys
         Else
             XtKeyWords.Content = Model.keywords.ToString()
         End If
@@ -112,7 +112,7 @@ Partial Public Class PublicAscx_Header
         CssLink2.Dispose()
 
         ' As with Keys, a non-blank Title wins over Model.Title.
-        If _Title.ToString().Trim() <> "" Then
+        If _Title.Trim() <> "" Then
             XtMenus.Title = _Title
         Else
             XtMenus.Title = Model.Title

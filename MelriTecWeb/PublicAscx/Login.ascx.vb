@@ -1,7 +1,7 @@
 Partial Class Aspx_1_PublicAscx_Login
     Inherits System.Web.UI.UserControl
     Dim config As New Config
-    Public ShopPath As String = config.ShopPath.ToString().Trim()
+    Public ShopPath As String = config.ShopPath.Trim()
     Dim Bll_User As New MelriTec.BLL.MelriTec_users
     Dim Model_User As New MelriTec.Model.MelriTec_users
     Dim uid As Integer = config.Uid
