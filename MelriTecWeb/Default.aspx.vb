@@ -63,20 +63,19 @@ Public Class Aspx_1_Default
             Model_Style = Bll_Style.GetModel(StyleId)
             ' Angle brackets are escaped before line feeds become "<br />", so the inserted tags
             ' stay live markup while stored text cannot open tags.
-            Lab_Title_Notice.Text = Model_Style.Title_Notice.ToString().Replace("<", "&lt;").Replace(">", "&gt;").Replace(Chr(10), "<br />")
+            Lab_Title_Notice.Text = Model_Style.Title_Notice.Replace("<", "&lt;").Replace(">", "&gt;").Replace(Chr(10), "<br />")
             ' Both LF and CR become a double break here, so text saved with CRLF ends up with four
             ' "<br />" per line end.
-            Lab_Notice.Text = Model_Style.Notice.ToString().Replace("<", "&lt;").Replace(">", "&gt;").Replace(Chr(10), "<br /><br />").Replace(Chr(13), "<br /><br />")
-            Lab_Title_Tips.Text = Model_Style.Title_Tips.ToString().Replace("<", "&lt;").Replace(">", "&gt;").Replace(Chr(10), "<br />")
-            Lab_Tips.Text = Model_Style.Tips.ToString().Replace("<", "&lt;").Replace(">", "&gt;").Replace(Chr(10), "<br /><br />").Replace(Chr(13), "<br /><br />")
-            Lab_Brand.Text = Model_Style.Title_brannd.ToString().Replace("<", "&lt;").Replace(">", "&gt;").Replace(Chr(10), "<br />")
+            Lab_Notice.Text = Model_Style.Notice.Replace("<", "&lt;").Replace(">", "&gt;").Replace(Chr(10), "<br /><br />").Replace(Chr(13), "<br /><br />")
+            Lab_Title_Tips.Text = Model_Style.Title_Tips.Replace("<", "&lt;").Replace(">", "&gt;").Replace(Chr(10), "<br />")
+            Lab_Tips.Text = Model_Style.Tips.Replace("<", "&lt;").Replace(">", "&gt;").Replace(Chr(10), "<br /><br />").Replace(Chr(13), "<br /><br />")
+            Lab_Brand.Text = Model_Style.Title_brannd.Replace("<", "&lt;").Replace(">", "&gt;").Replace(Chr(10), "<br />")
             ' Only a value of 0 hides the brand strip. If the style row is missing, DisBrand stays
             ' empty and the strip shows.
             If Model_Style.DisBrand = 0 Then
                 DisBrand = "style=""display:none;"""
             End If
         End If
-        num = 0
         ' sty=2 products are brand entries. Their "url" column is the link target, ordered by
         ' sort, then newest id first.
         Dim dsProduct As DataSet = Bll_Product.GetList("sty=2 order by sort,id desc")
@@ -146,8 +145,6 @@ Public Class Aspx_1_Default
         Dim sbHtml As New StringBuilder
         Dim i As Integer = 0
         Dim num As Integer = 0
-        Dim fid As String = ""
-        Dim fanwei As String = ""
         ' A category with no sort rows yields no shelf content.
         Dim dsSort As DataSet = Bll_Sort.GetList(" cid=" & cid & " order by sort")
         If dsSort.Tables(0).Rows.Count < 1 Then
@@ -193,7 +190,7 @@ Public Class Aspx_1_Default
                         sbHtml.Append("</td></tr>" & Chr(13))
                         ' Products whose trimmed name equals this marker keep their image cell but
                         ' show no name, price or buy link.
-                        If Not Model_Product.name.ToString().Trim() = "货架空位" Then
+                        If Not Model_Product.name.Trim() = "货架空位" Then
                             ' price is shown in the money style and zprice after it. The buy link
                             ' passes the handler URL, product id and shop path to add_ordersinfo.
                             sbHtml.Append("<tr><td align=""center"" class=""lh-18""><a href=""product_info.aspx?cid=" & dsSort.Tables(0).Rows(i)("cid") & "&proid=" & dsSort.Tables(0).Rows(i)("proid") & """>" & Model_Product.name & "</a><br /><span class=""money"">" & Config.Currency & Model_Product.price & "</span> " & Config.Currency & Model_Product.zprice & " | <a href=""javascript:"" onclick=""javascript:add_ordersinfo('" & ShopPath & "ashx/add_ordersinfo.ashx'," & dsSort.Tables(0).Rows(i)("proid") & ",'" & ShopPath & "')"">购买</a></td></tr>" & Chr(13))
@@ -223,7 +220,7 @@ Public Class Aspx_1_Default
                             sbHtml.Append("<img id=""img_pro_" & Model_Img.id & """ src=""" & ImgPath & "img/bg01.gif"" class=""bd1"" width=""93px"">")
                         End If
                         sbHtml.Append("</td></tr>" & Chr(13))
-                        If Not Model_Product.name.ToString().Trim() = "货架空位" Then
+                        If Not Model_Product.name.Trim() = "货架空位" Then
                             sbHtml.Append("<tr><td align=""center"" class=""lh-18"" width=""93px"" style=""table-layout:fixed; word-break: all""><a href=""product_info.aspx?cid=" & dsSort.Tables(0).Rows(i)("cid") & "&proid=" & dsSort.Tables(0).Rows(i)("proid") & """>" & Model_Product.name & "</a> | <a href=""javascript:"" onclick=""javascript:add_ordersinfo('" & ShopPath & "ashx/add_ordersinfo.ashx'," & dsSort.Tables(0).Rows(i)("proid") & ",'" & ShopPath & "')"">购买</a><br /><span class=""money"">" & Config.Currency & Model_Product.price & "</span> " & Config.Currency & Model_Product.zprice & "</td></tr>" & Chr(13))
                         End If
                         sbHtml.Append(vbTab & vbTab & vbTab & vbTab & vbTab & "</table>" & Chr(13))

@@ -37,24 +37,24 @@ Partial Class Aspx_1_Get
         If Not Bll_Config.Exists() Then
             Exit Sub
         End If
-        Dim id As Integer = config.StyleId()
+        Dim StyleId As Integer = config.StyleId()
         Dim i As Integer = 0
         Dim sb As New StringBuilder
         Model_Config = Bll_Config.GetModel()
         ' If the configured style row is missing, the notice and tips labels stay blank and
         ' DisBrand keeps its default of 1.
-        If Bll_Style.Exists(id) Then
-            Model_Style = Bll_Style.GetModel(id)
+        If Bll_Style.Exists(StyleId) Then
+            Model_Style = Bll_Style.GetModel(StyleId)
             ' Angle brackets are escaped before the breaks are added, so the inserted <br /> tags
             ' stay live markup. Reversing the order would escape them too. This title only
             ' converts LF.
-            Lab_Title_Notice.Text = Model_Style.Title_Notice.ToString.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
+            Lab_Title_Notice.Text = Model_Style.Title_Notice.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
             ' LF and CR are replaced separately, so a CRLF pair gives four breaks: "a" CR LF "b"
             ' becomes "a<br /><br /><br /><br />b".
-            Lab_Notice.Text = Model_Style.Notice.ToString.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br /><br />").Replace(vbCr, "<br /><br />")
-            Lab_Title_Tips.Text = Model_Style.Title_Tips.ToString.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />").Replace(vbCr, "<br />")
-            Lab_Tips.Text = Model_Style.Tips.ToString.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br /><br />").Replace(vbCr, "<br /><br />")
-            Lab_Brand.Text = Model_Style.Title_brannd.ToString.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />").Replace(vbCr, "<br />")
+            Lab_Notice.Text = Model_Style.Notice.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br /><br />").Replace(vbCr, "<br /><br />")
+            Lab_Title_Tips.Text = Model_Style.Title_Tips.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />").Replace(vbCr, "<br />")
+            Lab_Tips.Text = Model_Style.Tips.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br /><br />").Replace(vbCr, "<br /><br />")
+            Lab_Brand.Text = Model_Style.Title_brannd.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />").Replace(vbCr, "<br />")
             If Model_Style.DisBrand = 0 Then
                 DisBrand = 0
             End If
@@ -124,8 +124,6 @@ Partial Class Aspx_1_Get
         Dim sb As New StringBuilder
         Dim i As Integer = 0
         Dim n As Integer = 0
-        Dim str As String = ""
-        Dim li_con As String = ""
         Dim ds As DataSet = Bll_Sort.GetList(" cid=" & cid & " order by sort")
         ' A category with no sort rows gets an empty string and shows no shelf.
         If ds.Tables(0).Rows.Count < 1 Then

@@ -28,7 +28,7 @@ Partial Class Aspx_1_Get_Config
             txt_url.Value = Model_Config.url
             ' The stored currency must match an option value, or FindByValue returns Nothing and
             ' this line throws. The same holds for isclose below.
-            sel_currency.Items.FindByValue(Model_Config.Currency.ToString.Trim).Selected = True
+            sel_currency.Items.FindByValue(Model_Config.Currency.Trim).Selected = True
             txt_keywords.Value = Model_Config.keywords
             txt_copyright.Value = Model_Config.copyright
             txt_title.Value = Model_Config.Title

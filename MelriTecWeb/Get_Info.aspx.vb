@@ -32,8 +32,7 @@ Partial Public Class Aspx_1_Get_Info
     ''' Nothing on the page is filled when no config record exists.
     ''' </summary>
     Private Sub main()
-        If Bll_Config.Exists = False Then
-        Else
+        If Bll_Config.Exists Then
             Dim i As Integer = 0
             Dim j As Integer = 0
             Dim sb As New StringBuilder
@@ -108,18 +107,18 @@ Partial Public Class Aspx_1_Get_Info
                 Lit_Hits.Text = Model_Product.hits
                 Lit_No.Text = Model_Product.ProNo
                 ' A row is shown when either the name or the value is non-blank.
-                If (Model_Product.Field1.ToString.Trim <> "") Or (Model_Product.Field1_value.ToString.Trim <> "") Then
+                If (Model_Product.Field1.Trim <> "") Or (Model_Product.Field1_value.Trim <> "") Then
                     sb.Append("<tr><td>" & Model_Product.Field1 & "</td><td>" & Model_Product.Field1_value & "</td></tr>")
                 End If
-                If (Model_Product.Field2.ToString.Trim <> "") Or (Model_Product.Field2_value.ToString.Trim <> "") Then
+                If (Model_Product.Field2.Trim <> "") Or (Model_Product.Field2_value.Trim <> "") Then
                     sb.Append("<tr><td>" & Model_Product.Field2 & "</td><td>" & Model_Product.Field2_value & "</td></tr>")
                 End If
-                If (Model_Product.Field3.ToString.Trim <> "") Or (Model_Product.Field3_value.ToString.Trim <> "") Then
+                If (Model_Product.Field3.Trim <> "") Or (Model_Product.Field3_value.Trim <> "") Then
                     sb.Append("<tr><td>" & Model_Product.Field3 & "</td><td>" & Model_Product.Field3_value & "</td></tr>")
                 End If
                 Lit_Additional.Text = sb.ToString
                 sb.Remove(0, sb.Length)
-                If Model_Product.Cid.ToString.Trim <> "" Then '类别
+                If Model_Product.Cid.Trim <> "" Then '类别
                     Dim Array_Cid As Array
                     ' Cid holds the product's category ids separated by commas.
                     Array_Cid = Split(Model_Product.Cid, ",")

@@ -55,11 +55,11 @@ Partial Class Aspx_1_Get_List
             Model_Style = Bll_Style.GetModel(StyleId)
             ' Angle brackets are escaped before newlines become <br />. Swapping the order would
             ' escape the inserted tags too.
-            Lab_Title_Notice.Text = Model_Style.Title_Notice.ToString.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
-            Lab_Notice.Text = Model_Style.Notice.ToString.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
-            Lab_Title_Tips.Text = Model_Style.Title_Tips.ToString.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
-            Lab_Tips.Text = Model_Style.Tips.ToString.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
-            Lab_Brand.Text = Model_Style.Title_brannd.ToString.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
+            Lab_Title_Notice.Text = Model_Style.Title_Notice.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
+            Lab_Notice.Text = Model_Style.Notice.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
+            Lab_Title_Tips.Text = Model_Style.Title_Tips.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
+            Lab_Tips.Text = Model_Style.Tips.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
+            Lab_Brand.Text = Model_Style.Title_brannd.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
             ' A zero here makes JSload fade the brand box on page load.
             If Model_Style.DisBrand = 0 Then
                 DisBrand = 0
@@ -69,19 +69,19 @@ Partial Class Aspx_1_Get_List
 
         Dim m As Integer = 0
 
-        Dim ds_img As DataSet = Bll_Product.GetList("sty=2 order by sort,id desc")
-        For i = 0 To ds_img.Tables(0).Rows.Count - 1
+        Dim ds_product As DataSet = Bll_Product.GetList("sty=2 order by sort,id desc")
+        For i = 0 To ds_product.Tables(0).Rows.Count - 1
             ' Only products with sty=2 that also have an image with sty=2 appear as logos.
             ' Products without such an image take no cell.
-            If Bll_Img.GetList("sty=2 and proid=" & ds_img.Tables(0).Rows(i)("id") & "").Tables(0).Rows.Count > 0 Then
-                Model_Img = Bll_Img.GetModel("sty=2 and proid=" & ds_img.Tables(0).Rows(i)("id") & "")
+            If Bll_Img.GetList("sty=2 and proid=" & ds_product.Tables(0).Rows(i)("id") & "").Tables(0).Rows.Count > 0 Then
+                Model_Img = Bll_Img.GetModel("sty=2 and proid=" & ds_product.Tables(0).Rows(i)("id") & "")
                 m = m + 1
                 ' m counts only logos actually shown, so rows hold 7 logos. For example, m = 8
                 ' opens the second row.
                 If (m Mod 7) = 1 Then
                     strtmp.Append("<tr>")
                 End If
-                strtmp.Append("<td height=""24""><a href=""" & ds_img.Tables(0).Rows(i)("url") & """><img src=""" & ShopPath & "." & Model_Img.imgurl & """ height=""24px"" width=""108px""></a></td>")
+                strtmp.Append("<td height=""24""><a href=""" & ds_product.Tables(0).Rows(i)("url") & """><img src=""" & ShopPath & "." & Model_Img.imgurl & """ height=""24px"" width=""108px""></a></td>")
                 ' A partial final row is terminated after the loop.
                 If (m Mod 7) = 0 Then
                     strtmp.Append("</tr>")
@@ -92,7 +92,7 @@ Partial Class Aspx_1_Get_List
         Lit_Brand.Text = strtmp.ToString
         ' The builder is reused for each section, so it is emptied after each Literal is filled.
         strtmp.Remove(0, strtmp.Length)
-        ds_img.Clear()
+        ds_product.Clear()
 
         ' Only top-level categories (fid=0) get a box. Their div_tree_ ids are the ones JSload
         ' targets to fade hidden categories.
@@ -147,8 +147,6 @@ Partial Class Aspx_1_Get_List
         Dim strtmp As New StringBuilder()
         Dim i As Integer = 0
         Dim j As Integer = 0
-        Dim ProIds As String = ""
-        Dim CsIds As String = ""
         ' ColumnNums picks the page size: three columns give 15 items (five rows of 3) and five
         ' columns give 25 (five rows of 5). Any other value keeps the current PageSize, and the
         ' Select below emits no items for it.
@@ -176,7 +174,7 @@ Partial Class Aspx_1_Get_List
         If cid > 0 Then
             str = str & " and cid in (" & cidstr & ")"
         End If
-        If keys.ToString.Trim <> "" Then
+        If keys.Trim <> "" Then
             ' Single quotes are doubled so the keyword stays inside the SQL string literal.
             ' Percent and underscore typed by the user still act as LIKE wildcards.
             Dim safeKeys As String = keys.Replace("'", "''")
@@ -284,8 +282,6 @@ Partial Class Aspx_1_Get_List
         Dim strtmp As New StringBuilder()
         Dim i As Integer = 0
         Dim j As Integer = 0
-        Dim ProIds As String = ""
-        Dim CsIds As String = ""
         Select Case trnums
             Case 3
                 ' These sizes are two rows of 3 and two rows of 5.
@@ -298,7 +294,7 @@ Partial Class Aspx_1_Get_List
         If cid > 0 Then
             str = str & " and sty=0 and cid=" & cid
         End If
-        If keys.ToString.Trim <> "" Then
+        If keys.Trim <> "" Then
             Dim safeKeys As String = keys.Replace("'", "''")
             str = str & " and (name like'%" & safeKeys & "%' or brand like'%" & safeKeys & "%' or prono like '%" & safeKeys & "%')"
         End If

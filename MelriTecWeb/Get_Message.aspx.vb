@@ -44,12 +44,12 @@ Partial Class Aspx_1_Get_Message
         ' one page.
         Dim num As Integer = ds.Tables(0).Rows.Count
 
-        If Convert.ToInt32(num) > 0 Then
+        If num > 0 Then
 
             ''绑定到控件上
             Dim pagectrl As New PageController
             pagectrl.pagesize = PageSize
-            pagectrl.tblname = tbl.ToString
+            pagectrl.tblname = tbl
             pagectrl.pagenow = PageNow
             pagectrl.wheresql = where_str.ToString
             pagectrl.tlfname = "id"
@@ -110,7 +110,7 @@ Partial Class Aspx_1_Get_Message
 
         ' A reply that is only whitespace counts as unreplied. The same test decides below whether
         ' the reply text is shown.
-        If Re_Content.ToString.Trim <> "" Then
+        If Re_Content.Trim <> "" Then
             body.Append("<td>已回复</td>")
         Else
             body.Append("<td><font color='red'>未回复</font></td>")
@@ -124,7 +124,7 @@ Partial Class Aspx_1_Get_Message
         ' This hidden row's id must match the '#tr_re_' selector in the cell onclick handlers
         ' above, or clicking the cells will not toggle the reply.
         body.Append("<tr id='tr_re_" & id & "' style='display:none;'><td colspan=""8""><p  align=""left"">")
-        If Re_Content.ToString.Trim <> "" Then
+        If Re_Content.Trim <> "" Then
             body.Append("&nbsp;回复：" & Re_Content)
         End If
         body.Append("</p></td></tr>")

@@ -13,7 +13,7 @@ Public Class Aspx_1_Get_Orders_Add
     Dim Bll_Orders_Info As New MelriTec.BLL.MelriTec_Ordersinfo
 
     Dim Config As New Config
-    Public ImgPath As String = Config.ImgPath.ToString
+    Public ImgPath As String = Config.ImgPath
     Public ShopPath As String = Config.ShopPath.ToString
 
     Dim Currency As String = Config.Currency
@@ -51,7 +51,7 @@ Public Class Aspx_1_Get_Orders_Add
             Lit_Sumprice.Text = Currency & " " & Model_Orders.sumprice
             Txt_Actualprice.Text = Model_Orders.Actualprice
             Lit_Dateandtime.Text = Model_Orders.dateandtime
-            Lit_Pay.Text = Server.HtmlEncode(Convert.ToString(Model_Orders.pay))
+            Lit_Pay.Text = Server.HtmlEncode(Model_Orders.pay)
             ' Paid (1) or received (2) drops the first item so staff cannot move the order back,
             ' while unpaid (0) locks the list.
             Select Case Model_Orders.isPay
@@ -82,7 +82,7 @@ Public Class Aspx_1_Get_Orders_Add
             Lit_Sendtime.Text = Model_Orders.sendtime
             Lit_Receivedtime.Text = Model_Orders.receivedtime
             Lit_Arrivaltime.Text = Model_Orders.Arrivaltime
-            Lit_Message.Text = Server.HtmlEncode(Convert.ToString(Model_Orders.Message))
+            Lit_Message.Text = Server.HtmlEncode(Model_Orders.Message)
 
             Txt_name.Text = Model_Orders.name
             Txt_tel.Text = Model_Orders.tel

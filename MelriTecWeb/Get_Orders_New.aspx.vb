@@ -79,10 +79,10 @@ Partial Class Aspx_1_Get_Orders_New
         ' then binds only the current page.
         Dim recordCount As Integer = DS.Tables(0).Rows.Count
         '总记录数 
-        If Convert.ToInt32(recordCount) > 0 Then
+        If recordCount > 0 Then
             Dim pagination As PageController = New PageController '创建分页实体
             pagination.pagesize = PageSize
-            pagination.tblname = tbl.ToString
+            pagination.tblname = tbl
             pagination.pagenow = PageNow
             pagination.wheresql = strTemp.ToString
             pagination.tlfname = "id" '主键，主要是决定下面的排序。

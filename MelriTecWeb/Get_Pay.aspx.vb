@@ -18,7 +18,7 @@ Public Class Aspx_1_Get_Pay
 
     Private tbl As String = "MelriTec_Pay"
 
-    Private localurl As [String] = "Get_Pay.aspx"
+    Private localurl As String = "Get_Pay.aspx"
     Private PageNow As Integer = 1
     Private Const PageSize As Integer = 10
 
@@ -44,11 +44,11 @@ Public Class Aspx_1_Get_Pay
         dset = Bll_Pay.GetList(strWhere.ToString.Replace("''", "'"))
         Dim total As Integer = dset.Tables(0).Rows.Count()
 
-        If Convert.ToInt32(total) > 0 Then
+        If total > 0 Then
 
             Dim pagecontroller As New PageController
             pagecontroller.pagesize = PageSize
-            pagecontroller.tblname = tbl.ToString
+            pagecontroller.tblname = tbl
             pagecontroller.pagenow = PageNow
             ' The pager must use the same filter as the count query, or the page total will not
             ' match the rows shown.

@@ -51,7 +51,7 @@ Partial Public Class Aspx_1_Get_Product
     '''</remarks>
     Protected Shadows ReadOnly Property ApplicationInstance() As Global.System.Web.HttpApplication
         Get
-            Return CType(Context.ApplicationInstance, Global.System.Web.HttpApplication)
+            Return Context.ApplicationInstance
         End Get
     End Property
 End Class

@@ -29,7 +29,6 @@ Partial Class Aspx_1_Get_Product
         End If
     End Sub
     Private Sub main()
-        Dim i As Integer = 0
         Dim Sb As New StringBuilder()
         Dim ds_category As DataSet = Bll_Category.GetList("id=" & Cid & " order by sort")
         If ds_category.Tables(0).Rows.Count > 0 Then
@@ -63,8 +62,6 @@ Partial Class Aspx_1_Get_Product
         Dim sb As New StringBuilder()
         Dim j As Integer = 0
         Dim i As Integer = 0
-        Dim column As String = ""
-        Dim columnvalue As String = ""
         Select Case trnums
             Case 3
                 PageSize = 15
@@ -81,7 +78,7 @@ Partial Class Aspx_1_Get_Product
         If cid > 0 Then
             where += " and cid in (" + str + ")"
         End If
-        If keys.ToString.Trim <> "" Then
+        If keys.Trim <> "" Then
             Dim safekeys As String = keys.Replace("'", "''")
             where = where & " and (name like'%" & safekeys & "%' or brand like'%" & safekeys & "%' or prono like '%" & safekeys & "%')"
         End If
@@ -177,8 +174,6 @@ Partial Class Aspx_1_Get_Product
         Dim sb As New StringBuilder()
         Dim j As Integer = 0
         Dim i As Integer = 0
-        Dim column As String = ""
-        Dim columnvalue As String = ""
         Select Case trnums
             Case 3
                 PageSize = 6
@@ -189,7 +184,7 @@ Partial Class Aspx_1_Get_Product
         If cid > 0 Then
             where += " and cid=" & cid
         End If
-        If keys.ToString.Trim <> "" Then
+        If keys.Trim <> "" Then
             Dim safekeys As String = keys.Replace("'", "''")
             where = where & " and (name like'%" & safekeys & "%' or brand like'%" & safekeys & "%' or prono like '%" & safekeys & "%')"
         End If

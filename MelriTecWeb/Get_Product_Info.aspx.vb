@@ -61,7 +61,7 @@ Public Class Aspx_1_Get_Product_Info
 
     Protected Shadows ReadOnly Property ApplicationInstance() As System.Web.HttpApplication
         Get
-            Return CType(Me.Context.ApplicationInstance, System.Web.HttpApplication)
+            Return Me.Context.ApplicationInstance
         End Get
     End Property
 
@@ -90,11 +90,11 @@ Public Class Aspx_1_Get_Product_Info
         '*******************读取风格设置********************************
         If Bll_Style.Exists(nowstyle) Then
             Model_Style = Bll_Style.GetModel(nowstyle)
-            Lab_Title_Notice.Text = Model_Style.Title_Notice.ToString.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
-            Lab_Notice.Text = Model_Style.Notice.ToString.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
-            Lab_Title_Tips.Text = Model_Style.Title_Tips.ToString.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
-            Lab_Tips.Text = Model_Style.Tips.ToString.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
-            Lab_Brand.Text = Model_Style.Title_brannd.ToString.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
+            Lab_Title_Notice.Text = Model_Style.Title_Notice.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
+            Lab_Notice.Text = Model_Style.Notice.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
+            Lab_Title_Tips.Text = Model_Style.Title_Tips.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
+            Lab_Tips.Text = Model_Style.Tips.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
+            Lab_Brand.Text = Model_Style.Title_brannd.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
             If Model_Style.DisBrand = 0 Then
                 DisBrand = 0
             End If
@@ -191,19 +191,19 @@ Public Class Aspx_1_Get_Product_Info
             Lit_ProBrand.Text = Server.HtmlEncode(Model_Product.Brand)
             Lit_Hits.Text = Model_Product.hits
             Lit_No.Text = Server.HtmlEncode(Model_Product.ProNo)
-            If Model_Product.Field1.ToString.Trim <> "" Or Model_Product.Field1_value.ToString.Trim <> "" Then
-                str.Append("<tr><td>" & Server.HtmlEncode(Model_Product.Field1.ToString) & "</td><td>" & Server.HtmlEncode(Model_Product.Field1_value.ToString) & "</td></tr>")
+            If Model_Product.Field1.Trim <> "" Or Model_Product.Field1_value.Trim <> "" Then
+                str.Append("<tr><td>" & Server.HtmlEncode(Model_Product.Field1) & "</td><td>" & Server.HtmlEncode(Model_Product.Field1_value) & "</td></tr>")
             End If
-            If Model_Product.Field2.ToString.Trim <> "" Or Model_Product.Field2_value.ToString.Trim <> "" Then
-                str.Append("<tr><td>" & Server.HtmlEncode(Model_Product.Field2.ToString) & "</td><td>" & Server.HtmlEncode(Model_Product.Field2_value.ToString) & "</td></tr>")
+            If Model_Product.Field2.Trim <> "" Or Model_Product.Field2_value.Trim <> "" Then
+                str.Append("<tr><td>" & Server.HtmlEncode(Model_Product.Field2) & "</td><td>" & Server.HtmlEncode(Model_Product.Field2_value) & "</td></tr>")
             End If
-            If Model_Product.Field3.ToString.Trim <> "" Or Model_Product.Field3_value.ToString.Trim <> "" Then
-                str.Append("<tr><td>" & Server.HtmlEncode(Model_Product.Field3.ToString) & "</td><td>" & Server.HtmlEncode(Model_Product.Field3_value.ToString) & "</td></tr>")
+            If Model_Product.Field3.Trim <> "" Or Model_Product.Field3_value.Trim <> "" Then
+                str.Append("<tr><td>" & Server.HtmlEncode(Model_Product.Field3) & "</td><td>" & Server.HtmlEncode(Model_Product.Field3_value) & "</td></tr>")
             End If
             Lit_Additional.Text = str.ToString
             str.Remove(0, str.Length)
             '*******************产品所在分类********************************
-            If Model_Product.Cid.ToString.Trim <> "" Then
+            If Model_Product.Cid.Trim <> "" Then
                 Dim cidarr() As String = Split(Model_Product.Cid, ",")
                 j = 0
                 For i = 0 To cidarr.Length - 1

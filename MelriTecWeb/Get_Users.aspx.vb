@@ -32,11 +32,11 @@ Partial Class Aspx_1_Get_Users
         Dim ds As DataSet = Bll_Users.GetList(strWhere.ToString.Replace("''", "'"))
         Dim totalCount As Integer = ds.Tables(0).Rows.Count
 
-        If Convert.ToInt32(totalCount) > 0 Then
+        If totalCount > 0 Then
             '/绑定到重复器/
             Dim pagec As New PageController
             pagec.pagesize = PageSize '每页数量
-            pagec.tblname = tbl.ToString '数据表
+            pagec.tblname = tbl '数据表
             pagec.pagenow = PageNow '当前页码
             pagec.wheresql = strWhere.ToString '查询语句
             pagec.tlfname = "id" '主键字段

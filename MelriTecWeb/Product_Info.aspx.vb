@@ -55,11 +55,11 @@ Partial Class Aspx_1_Product_Info
 
             ' Angle brackets are escaped so the text shows as written, and line feeds become line
             ' breaks.
-            Lab_Title_Notice.Text = Model_Style.Title_Notice.ToString.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
-            Lab_Notice.Text = Model_Style.Notice.ToString.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
-            Lab_Title_Tips.Text = Model_Style.Title_Tips.ToString.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
-            Lab_Tips.Text = Model_Style.Tips.ToString.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
-            Lab_Brand.Text = Model_Style.Title_brannd.ToString.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
+            Lab_Title_Notice.Text = Model_Style.Title_Notice.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
+            Lab_Notice.Text = Model_Style.Notice.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
+            Lab_Title_Tips.Text = Model_Style.Title_Tips.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
+            Lab_Tips.Text = Model_Style.Tips.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
+            Lab_Brand.Text = Model_Style.Title_brannd.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
             ' DisBrand stays empty unless the style turns the brand strip off. Then it holds a
             ' hidden style attribute.
             If Model_Style.DisBrand = 0 Then
@@ -187,21 +187,21 @@ Partial Class Aspx_1_Product_Info
 
 
             ' A row is shown when either the label or the value is non-blank.
-            If model_product.Field1.ToString.Trim <> "" Or model_product.Field1_value.ToString.Trim <> "" Then
+            If model_product.Field1.Trim <> "" Or model_product.Field1_value.Trim <> "" Then
                 s.Append("<tr><td>" & model_product.Field1 & "</td><td>" & model_product.Field1_value & "</td></tr>")
             End If
 
-            If model_product.Field2.ToString.Trim <> "" Or model_product.Field2_value.ToString.Trim <> "" Then
+            If model_product.Field2.Trim <> "" Or model_product.Field2_value.Trim <> "" Then
                 s.Append("<tr><td>" & model_product.Field2 & "</td><td>" & model_product.Field2_value & "</td></tr>")
             End If
-            If model_product.Field3.ToString.Trim <> "" Or model_product.Field3_value.ToString.Trim <> "" Then
+            If model_product.Field3.Trim <> "" Or model_product.Field3_value.Trim <> "" Then
                 s.Append("<tr><td>" & model_product.Field3 & "</td><td>" & model_product.Field3_value & "</td></tr>")
             End If
             Lit_Additional.Text = s.ToString
             s.Remove(0, s.Length)
 
 
-            If Model_Product.Cid.ToString.Trim <> "" Then
+            If Model_Product.Cid.Trim <> "" Then
                 ' Cid holds category ids separated by commas, and each must parse as an integer.
                 ' The numbering counts only categories that still exist.
                 Dim cateString() As String = Split(Model_Product.Cid, ",")

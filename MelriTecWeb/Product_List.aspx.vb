@@ -56,11 +56,11 @@ Partial Class Aspx_1_Product_List
             Lit_Banner.Text = "<img alt=""" & Model_Config.sitename & """  src=""" & ImgPath & "img/flash01.jpg"" id=""img_banner"" />"
             If Bll_Style.Exists(StyleId) Then
                 Model_Style = Bll_Style.GetModel(StyleId)
-                Lab_Title_Notice.Text = Model_Style.Title_Notice.ToString.Replace("<", "&lt;").Replace(">", "&gt;").Replace(Chr(10), "<br />")
-                Lab_Notice.Text = Model_Style.Notice.ToString.Replace("<", "&lt;").Replace(">", "&gt;").Replace(Chr(10), "<br />")
-                Lab_Title_Tips.Text = Model_Style.Title_Tips.ToString.Replace("<", "&lt;").Replace(">", "&gt;").Replace(Chr(10), "<br />")
-                Lab_Tips.Text = Model_Style.Tips.ToString.Replace("<", "&lt;").Replace(">", "&gt;").Replace(Chr(10), "<br />")
-                Lab_Brand.Text = Model_Style.Title_brannd.ToString.Replace("<", "&lt;").Replace(">", "&gt;").Replace(Chr(10), "<br />")
+                Lab_Title_Notice.Text = Model_Style.Title_Notice.Replace("<", "&lt;").Replace(">", "&gt;").Replace(Chr(10), "<br />")
+                Lab_Notice.Text = Model_Style.Notice.Replace("<", "&lt;").Replace(">", "&gt;").Replace(Chr(10), "<br />")
+                Lab_Title_Tips.Text = Model_Style.Title_Tips.Replace("<", "&lt;").Replace(">", "&gt;").Replace(Chr(10), "<br />")
+                Lab_Tips.Text = Model_Style.Tips.Replace("<", "&lt;").Replace(">", "&gt;").Replace(Chr(10), "<br />")
+                Lab_Brand.Text = Model_Style.Title_brannd.Replace("<", "&lt;").Replace(">", "&gt;").Replace(Chr(10), "<br />")
                 If Model_Style.DisBrand = 0 Then
                     DisBrand = "style=""display:none;"""
                 End If
@@ -135,7 +135,7 @@ Partial Class Aspx_1_Product_List
     End Sub
 
     Private Function dispro(ByVal cid As Integer, ByVal trnums As Integer) As String
-        Dim Bll_Sort As New MelriTec.BLL.View_Product
+        Dim Bll_View_Product As New MelriTec.BLL.View_Product
         Dim strHtml As New System.Text.StringBuilder
         Dim i As Integer = 0
         Dim tdnum As Integer = 0
@@ -151,11 +151,11 @@ Partial Class Aspx_1_Product_List
             where2str += " and cid in (" + cidstr + ")"
         End If
         '关键字
-        If keys.ToString.Trim <> "" Then
+        If keys.Trim <> "" Then
             keysstr = keys.Replace("'", "''")
             where2str += " and (name like'%" & keysstr & "%' or brand like'%" & keysstr & "%' or prono like '%" & keysstr & "%')"
         End If
-        Dim ds As DataSet = Bll_Sort.GetList(" " & where2str & " order by sort")
+        Dim ds As DataSet = Bll_View_Product.GetList(" " & where2str & " order by sort")
         If ds.Tables(0).Rows.Count < 1 Then
             Return ""
         End If
@@ -182,7 +182,7 @@ Partial Class Aspx_1_Product_List
                             strHtml.Append("<img id=""img_pro_" & Model_Img.id & """ src=""" & ImgPath & "img/bg03.gif"" class=""bd1"" width=""170px"">")
                         End If
                         strHtml.Append("</td></tr>" & Chr(13))
-                        If Model_Product.name.ToString.Trim <> "货架空位" Then
+                        If Model_Product.name.Trim <> "货架空位" Then
                             strHtml.Append("<tr><td align=""center"" class=""lh-18""><a href=""product_info.aspx?cid=" & ds.Tables(0).Rows(i).Item("cid") & "&proid=" & ds.Tables(0).Rows(i).Item("proid") & """>" & Model_Product.name & "</a><br /><span class=""money"">" & config.Currency() & Model_Product.price & "</span> " & config.Currency() & Model_Product.zprice & " | <a href=""javascript:"" onclick=""javascript:add_ordersinfo('" & ShopPath & "ashx/add_ordersinfo.ashx'," & ds.Tables(0).Rows(i).Item("proid") & ",'" & ShopPath & "')"">购买</a></td></tr>" & Chr(13))
                         End If
                         strHtml.Append("					</table>" & Chr(13))
@@ -209,7 +209,7 @@ Partial Class Aspx_1_Product_List
                             strHtml.Append("<img id=""img_pro_" & Model_Img.id & """ src=""" & ImgPath & "img/bg01.gif"" class=""bd1"" width=""93px"">")
                         End If
                         strHtml.Append("</td></tr>" & Chr(13))
-                        If Model_Product.name.ToString.Trim <> "货架空位" Then
+                        If Model_Product.name.Trim <> "货架空位" Then
                             strHtml.Append("<tr><td align=""center"" class=""lh-18"" width=""93px"" style=""table-layout:fixed; word-break: all""><a href=""product_info.aspx?cid=" & ds.Tables(0).Rows(i).Item("cid") & "&proid=" & ds.Tables(0).Rows(i).Item("proid") & """>" & Model_Product.name & "</a> | <a href=""javascript:"" onclick=""javascript:add_ordersinfo('" & ShopPath & "ashx/add_ordersinfo.ashx'," & ds.Tables(0).Rows(i).Item("proid") & ",'" & ShopPath & "')"">购买</a><br /><span class=""money"">" & config.Currency() & Model_Product.price & "</span> " & config.Currency() & Model_Product.zprice & "</td></tr>" & Chr(13))
                         End If
 
@@ -236,7 +236,7 @@ Partial Class Aspx_1_Product_List
     End Function
 
     Private Function dispro_nosort(ByVal cid As Integer, ByVal trnums As Integer) As String
-        Dim Bll_Sort As New MelriTec.BLL.View_Product
+        Dim Bll_View_Product As New MelriTec.BLL.View_Product
         Dim strHtml As New System.Text.StringBuilder
         Dim i As Integer = 0
         Dim tdnum As Integer = 0
@@ -256,11 +256,11 @@ Partial Class Aspx_1_Product_List
             where2str += " and cid in (" + cidstr + ")"
         End If
         '关键字
-        If keys.ToString.Trim <> "" Then
+        If keys.Trim <> "" Then
             keysstr = keys.Replace("'", "''")
             where2str += " and (name like'%" & keysstr & "%' or brand like'%" & keysstr & "%' or prono like '%" & keysstr & "%')"
         End If
-        Dim ds As DataSet = Bll_Sort.GetList(" " & where2str & " order by sort")
+        Dim ds As DataSet = Bll_View_Product.GetList(" " & where2str & " order by sort")
         If ds.Tables(0).Rows.Count < 1 Then
             Return ""
         End If
@@ -287,7 +287,7 @@ Partial Class Aspx_1_Product_List
                             strHtml.Append("<img id=""img_pro_" & Model_Img.id & """ src=""" & ImgPath & "img/bg03.gif"" class=""bd1"" width=""170px"">")
                         End If
                         strHtml.Append("</td></tr>" & Chr(13))
-                        If Model_Product.name.ToString.Trim <> "货架空位" Then
+                        If Model_Product.name.Trim <> "货架空位" Then
                             strHtml.Append("<tr><td align=""center"" class=""lh-18""><a href=""product_info.aspx?cid=" & ds.Tables(0).Rows(i).Item("cid") & "&proid=" & ds.Tables(0).Rows(i).Item("proid") & """>" & Model_Product.name & "</a><br /><span class=""money"">" & config.Currency() & Model_Product.price & "</span> " & config.Currency() & Model_Product.zprice & " | <a href=""javascript:"" onclick=""javascript:add_ordersinfo('" & ShopPath & "ashx/add_ordersinfo.ashx'," & ds.Tables(0).Rows(i).Item("proid") & ",'" & ShopPath & "')"">购买</a></td></tr>" & Chr(13))
                         End If
                         strHtml.Append("					</table>" & Chr(13))
@@ -314,7 +314,7 @@ Partial Class Aspx_1_Product_List
                             strHtml.Append("<img id=""img_pro_" & Model_Img.id & """ src=""" & ImgPath & "img/bg01.gif"" class=""bd1"" width=""93px"">")
                         End If
                         strHtml.Append("</td></tr>" & Chr(13))
-                        If Model_Product.name.ToString.Trim <> "货架空位" Then
+                        If Model_Product.name.Trim <> "货架空位" Then
                             strHtml.Append("<tr><td align=""center"" class=""lh-18"" width=""93px"" style=""table-layout:fixed; word-break: all""><a href=""product_info.aspx?cid=" & ds.Tables(0).Rows(i).Item("cid") & "&proid=" & ds.Tables(0).Rows(i).Item("proid") & """>" & Model_Product.name & "</a> | <a href=""javascript:"" onclick=""javascript:add_ordersinfo('" & ShopPath & "ashx/add_ordersinfo.ashx'," & ds.Tables(0).Rows(i).Item("proid") & ",'" & ShopPath & "')"">购买</a><br /><span class=""money"">" & config.Currency() & Model_Product.price & "</span> " & config.Currency() & Model_Product.zprice & "</td></tr>" & Chr(13))
                         End If
 

@@ -12,8 +12,8 @@ Partial Class Aspx_1_User_Edit
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         '判断是否登录
-        Dim bll As New PubLib
-        bll.IsUser()
+        Dim pub As New PubLib
+        pub.IsUser()
 
         ' Fill the form only on the first request, so on postback the posted edits survive into
         ' Button1_Click.

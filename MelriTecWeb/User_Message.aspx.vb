@@ -23,8 +23,8 @@ Partial Class Aspx_1_User_Message
     Const PageSize As Integer = 10
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        Dim xx As New PubLib
-        xx.IsUser()
+        Dim pub As New PubLib
+        pub.IsUser()
 
         '读取配置
         PageNow = Common.GSRequest.GetInt("PageNow", 1)
@@ -43,10 +43,10 @@ Partial Class Aspx_1_User_Message
         Dim count As Integer = ds.Tables(0).Rows.Count
 
         '显示信息
-        If Convert.ToInt32(count) > 0 Then
+        If count > 0 Then
             Dim pagecontroller As New PageController
             pagecontroller.pagesize = PageSize
-            pagecontroller.tblname = tbl.ToString()
+            pagecontroller.tblname = tbl
             pagecontroller.pagenow = PageNow
             pagecontroller.wheresql = wheresql.ToString()
             pagecontroller.tlfname = "id"
@@ -94,7 +94,7 @@ Partial Class Aspx_1_User_Message
         str.Append("<td onclick=""javascript:$('#tr_re_" & id & "').toggle();"" onmouseleave=""this.bgColor='#ffffff'"" onmouseenter=""this.bgColor='#f5f5f5'"" bgColor=#ffffff style=""cursor: hand"">" & HttpUtility.HtmlEncode(title) & "</td>")
         str.Append("<td onclick=""javascript:$('#tr_re_" & id & "').toggle();"" onmouseleave=""this.bgColor='#ffffff'"" onmouseenter=""this.bgColor='#f5f5f5'"" bgColor=#ffffff style=""cursor: hand"">" & dateandtime & "</td>")
 
-        If Re_Content.ToString().Trim() <> "" Then
+        If Re_Content.Trim() <> "" Then
             str.Append("<td colspan=""4"">已回复</td>")
         Else
             str.Append("<td colspan=""4""><font color='red'>未回复</font></td>")
@@ -102,7 +102,7 @@ Partial Class Aspx_1_User_Message
         str.Append("</tr>")
 
         str.Append("<tr id='tr_re_" & id & "' style='display:none;'><td colspan=""8""><p align=""left"">")
-        If Re_Content.ToString().Trim() <> "" Then
+        If Re_Content.Trim() <> "" Then
             str.Append("&nbsp;回复：" & Re_Content)
         End If
         str.Append("</p></td></tr>")

@@ -81,16 +81,16 @@ Partial Class Aspx_1_User_Orders
         Dim Dt_list As DataSet = Bll_Orders.GetList(strwhere.ToString)  '在这里只为取listcount
         Dim listcount = Dt_list.Tables(0).Rows.Count
 
-        If Convert.ToInt32(listcount) > 0 Then
+        If listcount > 0 Then
             Dim dlst As New PageController
             dlst.pagesize = PageSize
-            dlst.tblname = tbl.ToString
+            dlst.tblname = tbl
             dlst.pagenow = PageNow
             dlst.wheresql = strwhere.ToString
             dlst.tlfname = "id"
             ' Rows are keyed on id and shown newest first.
             dlst.order_str = " id desc"
-            dlst.PageBindRep((Repeater1))
+            dlst.PageBindRep(Repeater1)
             PageEnd1.homepage = ShopPath & localurl
             PageEnd1.num = listcount
             PageEnd1.pagenow = PageNow
@@ -121,7 +121,6 @@ Partial Class Aspx_1_User_Orders
         Dim _orders As String = DataBinder.Eval(e.Item.DataItem, "orders", "")
         Dim _addtime As String = DataBinder.Eval(e.Item.DataItem, "dateandtime", "")
         Dim _uid As Integer = DataBinder.Eval(e.Item.DataItem, "uid")
-        Dim _Currency As String = Currency
         Dim _sumprice As String = DataBinder.Eval(e.Item.DataItem, "sumprice", "")
         Dim _Actualprice As String = DataBinder.Eval(e.Item.DataItem, "Actualprice", "")
         Dim _issend As Integer = DataBinder.Eval(e.Item.DataItem, "issend")
@@ -137,13 +136,13 @@ Partial Class Aspx_1_User_Orders
         ' of a name.
         If Bll_User.Exists(_uid) Then
             Model_User = Bll_User.GetModel(_uid)
-            strHTML.Append("" & Server.HtmlEncode(Model_User.userName) & "")
+            strHTML.Append(Server.HtmlEncode(Model_User.userName))
         Else
             strHTML.Append("不存在")
         End If
         strHTML.Append("</td>")
-        strHTML.Append("<td onclick=""javascript:showWin('url','" & ShopPath & "window/Orders_info.aspx',{id:" & _id & "},700);"" onmouseleave=""this.bgColor='#ffffff'"" onmouseenter=""this.bgColor='#f5f5f5'"" bgColor=#ffffff style=""cursor: hand"">" & _Currency & " " & Server.HtmlEncode(_sumprice) & "</td>")
-        strHTML.Append("<td onclick=""javascript:showWin('url','" & ShopPath & "window/Orders_info.aspx',{id:" & _id & "},700);"" onmouseleave=""this.bgColor='#ffffff'"" onmouseenter=""this.bgColor='#f5f5f5'"" bgColor=#ffffff style=""cursor: hand"">" & _Currency & " " & Server.HtmlEncode(_Actualprice) & "</td>")
+        strHTML.Append("<td onclick=""javascript:showWin('url','" & ShopPath & "window/Orders_info.aspx',{id:" & _id & "},700);"" onmouseleave=""this.bgColor='#ffffff'"" onmouseenter=""this.bgColor='#f5f5f5'"" bgColor=#ffffff style=""cursor: hand"">" & Currency & " " & Server.HtmlEncode(_sumprice) & "</td>")
+        strHTML.Append("<td onclick=""javascript:showWin('url','" & ShopPath & "window/Orders_info.aspx',{id:" & _id & "},700);"" onmouseleave=""this.bgColor='#ffffff'"" onmouseenter=""this.bgColor='#f5f5f5'"" bgColor=#ffffff style=""cursor: hand"">" & Currency & " " & Server.HtmlEncode(_Actualprice) & "</td>")
         strHTML.Append("<td onclick=""javascript:showWin('url','" & ShopPath & "window/Orders_info.aspx',{id:" & _id & "},700);"" onmouseleave=""this.bgColor='#ffffff'"" onmouseenter=""this.bgColor='#f5f5f5'"" bgColor=#ffffff style=""cursor: hand"">")
         ' An ispay value outside 0 to 2 leaves this cell empty.
         Select Case _ispay

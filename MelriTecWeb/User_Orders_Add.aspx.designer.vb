@@ -239,7 +239,7 @@ Partial Public Class Aspx_1_User_Orders_New
     '''</remarks>
     Protected ReadOnly Property ApplicationInstance() As Global.System.Web.HttpApplication
         Get
-            Return CType(Me.Context.ApplicationInstance, Global.System.Web.HttpApplication)
+            Return Me.Context.ApplicationInstance
         End Get
     End Property
 End Class

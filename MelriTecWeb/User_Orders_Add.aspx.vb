@@ -19,7 +19,7 @@ Partial Class Aspx_1_User_Orders_New
 
 
     Dim Config As New Config
-    Public ImgPath As String = Config.ImgPath().ToString
+    Public ImgPath As String = Config.ImgPath()
     Public ShopPath As String = Config.ShopPath.ToString
     Dim Currency As String = Config.Currency()
 
@@ -32,8 +32,7 @@ Partial Class Aspx_1_User_Orders_New
         _Sty = GSRequest.GetInt("Sty", 0)
         If Bll_Orders.Exists(_Id) Then
             Model_Orders = Bll_Orders.GetModel(_Id)
-            If Model_Orders.uid = Config.Uid Then '不是自己的订单
-            Else
+            If Model_Orders.uid <> Config.Uid Then '不是自己的订单
                 PubLib.IsAdmin()
             End If
         Else

@@ -33,8 +33,8 @@ Partial Class Aspx_1_User_Pwd
     End Sub
 
     Public Function JSload() As String
-        Dim L As New System.Text.StringBuilder
-        Return L.ToString()
+        Dim sb As New System.Text.StringBuilder
+        Return sb.ToString()
     End Function
 
     Protected Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
@@ -48,7 +48,7 @@ Partial Class Aspx_1_User_Pwd
             Model_Users = Bll_Users.GetModel(config.Uid)
 
             If obj.CheckUsers(Model_Users.userName, Txt_Pwd0.Text) = config.Uid Then
-                Model_Users.userPwd = System.Web.Security.FormsAuthentication.HashPasswordForStoringInConfigFile(Txt_Pwd1.Text.ToString().Trim, "MD5").ToString.ToLower
+                Model_Users.userPwd = System.Web.Security.FormsAuthentication.HashPasswordForStoringInConfigFile(Txt_Pwd1.Text.Trim, "MD5").ToLower
                 Bll_Users.Update(Model_Users)
                 Response.Write("<script>alert('修改成功!');history.go(-1);</script>")
                 Response.End()
