@@ -3,10 +3,10 @@ Imports MelriTec.Common.AccessDb
 Public Class PageController
     Implements IPageController
     ''' <summary>
-    ''' 把数据表信息绑定到DataReper控件上
+    ''' 把数据表信息绑定到Repeater控件上
     ''' </summary>
     ''' <param name="sqlwhere">查询数据表的SELECT语句,做参数传递</param>
-    ''' <param name="myDBRep">DataReper控件对象,做参数传递</param>
+    ''' <param name="myDBRep">Repeater控件对象,做参数传递</param>
     ''' <remarks></remarks>
     Public Sub BindDBRep(ByVal sqlwhere As String, ByVal myDBRep As Object) Implements MelriTec.IDAL.IPageController.BindDBRep
         Dim ds As DataSet = DbHelperSQL.Query(sqlwhere)
