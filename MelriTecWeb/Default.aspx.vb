@@ -63,13 +63,13 @@ Public Class Aspx_1_Default
             Model_Style = Bll_Style.GetModel(StyleId)
             ' Angle brackets are escaped before line feeds become "<br />", so the inserted tags
             ' stay live markup while stored text cannot open tags.
-            Lab_Title_Notice.Text = Model_Style.Title_Notice.Replace("<", "&lt;").Replace(">", "&gt;").Replace(Chr(10), "<br />")
+            Lab_Title_Notice.Text = Model_Style.Title_Notice.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
             ' Both LF and CR become a double break here, so text saved with CRLF ends up with four
             ' "<br />" per line end.
-            Lab_Notice.Text = Model_Style.Notice.Replace("<", "&lt;").Replace(">", "&gt;").Replace(Chr(10), "<br /><br />").Replace(Chr(13), "<br /><br />")
-            Lab_Title_Tips.Text = Model_Style.Title_Tips.Replace("<", "&lt;").Replace(">", "&gt;").Replace(Chr(10), "<br />")
-            Lab_Tips.Text = Model_Style.Tips.Replace("<", "&lt;").Replace(">", "&gt;").Replace(Chr(10), "<br /><br />").Replace(Chr(13), "<br /><br />")
-            Lab_Brand.Text = Model_Style.Title_brannd.Replace("<", "&lt;").Replace(">", "&gt;").Replace(Chr(10), "<br />")
+            Lab_Notice.Text = Model_Style.Notice.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br /><br />").Replace(vbCr, "<br /><br />")
+            Lab_Title_Tips.Text = Model_Style.Title_Tips.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
+            Lab_Tips.Text = Model_Style.Tips.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br /><br />").Replace(vbCr, "<br /><br />")
+            Lab_Brand.Text = Model_Style.Title_brannd.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
             ' Only a value of 0 hides the brand strip. If the style row is missing, DisBrand stays
             ' empty and the strip shows.
             If Model_Style.DisBrand = 0 Then
@@ -107,31 +107,31 @@ Public Class Aspx_1_Default
         Dim dsCategory As DataSet = Bll_Category.GetList(" display=1 and sty=0 and fid=0 order by sort")
         For i = 0 To dsCategory.Tables(0).Rows.Count - 1
             sbHtml.Append("<div id=""div_tree_" & dsCategory.Tables(0).Rows(i)("id") & """ class=""ll_box01 mb10"">")
-            sbHtml.Append("<div class=""title01 mb7""><div id=""div_category_" & dsCategory.Tables(0).Rows(i)("id") & """><a href=""Product_List.aspx?Cid=" & dsCategory.Tables(0).Rows(i)("id") & """  style=""color:#000000"">" & Server.HtmlEncode(Convert.ToString(dsCategory.Tables(0).Rows(i)("Name"))) & "</a></div></div>" & Chr(13))
-            sbHtml.Append("<div class=""ll_area01"">" & Chr(13))
-            sbHtml.Append(vbTab & "<ul class=""list01"" id=""ul_category_" & dsCategory.Tables(0).Rows(i)("id") & """>" & Chr(13))
+            sbHtml.Append("<div class=""title01 mb7""><div id=""div_category_" & dsCategory.Tables(0).Rows(i)("id") & """><a href=""Product_List.aspx?Cid=" & dsCategory.Tables(0).Rows(i)("id") & """  style=""color:#000000"">" & Server.HtmlEncode(Convert.ToString(dsCategory.Tables(0).Rows(i)("Name"))) & "</a></div></div>" & vbCr)
+            sbHtml.Append("<div class=""ll_area01"">" & vbCr)
+            sbHtml.Append(vbTab & "<ul class=""list01"" id=""ul_category_" & dsCategory.Tables(0).Rows(i)("id") & """>" & vbCr)
             ' Only one level of children is listed under each top category; distree does not
             ' recurse.
             sbHtml.Append(distree(dsCategory.Tables(0).Rows(i)("id")))
-            sbHtml.Append(vbTab & "</ul>" & Chr(13))
-            sbHtml.Append("</div>" & Chr(13))
-            sbHtml.Append("</div>" & Chr(13))
+            sbHtml.Append(vbTab & "</ul>" & vbCr)
+            sbHtml.Append("</div>" & vbCr)
+            sbHtml.Append("</div>" & vbCr)
         Next
         dsCategory.Clear()
         Lit_Tree.Text = sbHtml.ToString()
         sbHtml.Remove(0, sbHtml.Length)
         dsCategory = Bll_Category.GetList(" display=1 and sty=1 and fid=0 order by sort")
         For i = 0 To dsCategory.Tables(0).Rows.Count - 1
-            sbHtml.Append("<!---->" & Chr(13))
-            sbHtml.Append("<div id=""div_tree_" & dsCategory.Tables(0).Rows(i)("id") & """ class=""lr_box01"">" & Chr(13))
-            sbHtml.Append(vbTab & "<div class=""title01 mb7""><div id=""div_category_" & dsCategory.Tables(0).Rows(i)("id") & """>" & Server.HtmlEncode(Convert.ToString(dsCategory.Tables(0).Rows(i)("Name"))) & "</div></div>" & Chr(13))
-            sbHtml.Append(vbTab & "<div class=""lr_text01""  id=""div_tree_content_" & dsCategory.Tables(0).Rows(i)("id") & """>" & Chr(13))
+            sbHtml.Append("<!---->" & vbCr)
+            sbHtml.Append("<div id=""div_tree_" & dsCategory.Tables(0).Rows(i)("id") & """ class=""lr_box01"">" & vbCr)
+            sbHtml.Append(vbTab & "<div class=""title01 mb7""><div id=""div_category_" & dsCategory.Tables(0).Rows(i)("id") & """>" & Server.HtmlEncode(Convert.ToString(dsCategory.Tables(0).Rows(i)("Name"))) & "</div></div>" & vbCr)
+            sbHtml.Append(vbTab & "<div class=""lr_text01""  id=""div_tree_content_" & dsCategory.Tables(0).Rows(i)("id") & """>" & vbCr)
             ' ColumnNums picks the shelf layout, three or five items per row.
             sbHtml.Append(dispro(dsCategory.Tables(0).Rows(i)("id"), dsCategory.Tables(0).Rows(i)("ColumnNums")))
-            sbHtml.Append(vbTab & "</div>" & Chr(13))
-            sbHtml.Append("</div>" & Chr(13))
-            sbHtml.Append("<div class=""clear""></div>" & Chr(13))
-            sbHtml.Append("<!---->" & Chr(13))
+            sbHtml.Append(vbTab & "</div>" & vbCr)
+            sbHtml.Append("</div>" & vbCr)
+            sbHtml.Append("<div class=""clear""></div>" & vbCr)
+            sbHtml.Append("<!---->" & vbCr)
         Next
         dsCategory.Clear()
         Lit_Main.Text = sbHtml.ToString()
@@ -166,15 +166,15 @@ Public Class Aspx_1_Default
                 Select Case trnums
                     Case 3
                         If ((num + 1) Mod trnums = 0 Or i = last) And (num + 1) Mod trnums <> 1 Then
-                            sbHtml.Append("<li id=""li_" & dsSort.Tables(0).Rows(i)("proid") & """ style=""float:left;padding-bottom:10px;"">" & Chr(13))
+                            sbHtml.Append("<li id=""li_" & dsSort.Tables(0).Rows(i)("proid") & """ style=""float:left;padding-bottom:10px;"">" & vbCr)
                         ElseIf (num + 1) Mod trnums = 1 Then
-                            sbHtml.Append("<ul>" & Chr(13))
-                            sbHtml.Append("<li id=""li_" & dsSort.Tables(0).Rows(i)("proid") & """ style=""float:left;padding-right:18px;padding-bottom:10px;"">" & Chr(13))
+                            sbHtml.Append("<ul>" & vbCr)
+                            sbHtml.Append("<li id=""li_" & dsSort.Tables(0).Rows(i)("proid") & """ style=""float:left;padding-right:18px;padding-bottom:10px;"">" & vbCr)
                         Else
-                            sbHtml.Append("<li id=""li_" & dsSort.Tables(0).Rows(i)("proid") & """ style=""float:left;padding-right:18px;padding-bottom:10px;"">" & Chr(13))
+                            sbHtml.Append("<li id=""li_" & dsSort.Tables(0).Rows(i)("proid") & """ style=""float:left;padding-right:18px;padding-bottom:10px;"">" & vbCr)
                         End If
 
-                        sbHtml.Append(vbTab & vbTab & vbTab & vbTab & vbTab & "<table>" & Chr(13))
+                        sbHtml.Append(vbTab & vbTab & vbTab & vbTab & vbTab & "<table>" & vbCr)
                         sbHtml.Append(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<tr><td class=""pb8"">")
                         If Bll_Img.GetList(" proid=" & dsSort.Tables(0).Rows(i)("proid") & "  order by sort").Tables(0).Rows.Count > 0 Then
 
@@ -187,31 +187,31 @@ Public Class Aspx_1_Default
                             ' link.
                             sbHtml.Append("<img id=""img_pro_" & Model_Img.id & """ src=""" & ImgPath & "img/bg03.gif"" class=""bd1"" width=""170px"">")
                         End If
-                        sbHtml.Append("</td></tr>" & Chr(13))
+                        sbHtml.Append("</td></tr>" & vbCr)
                         ' Products whose trimmed name equals this marker keep their image cell but
                         ' show no name, price or buy link.
                         If Not Model_Product.name.Trim() = "货架空位" Then
                             ' price is shown in the money style and zprice after it. The buy link
                             ' passes the handler URL, product id and shop path to add_ordersinfo.
-                            sbHtml.Append("<tr><td align=""center"" class=""lh-18""><a href=""product_info.aspx?cid=" & dsSort.Tables(0).Rows(i)("cid") & "&proid=" & dsSort.Tables(0).Rows(i)("proid") & """>" & Model_Product.name & "</a><br /><span class=""money"">" & Config.Currency & Model_Product.price & "</span> " & Config.Currency & Model_Product.zprice & " | <a href=""javascript:"" onclick=""javascript:add_ordersinfo('" & ShopPath & "ashx/add_ordersinfo.ashx'," & dsSort.Tables(0).Rows(i)("proid") & ",'" & ShopPath & "')"">购买</a></td></tr>" & Chr(13))
+                            sbHtml.Append("<tr><td align=""center"" class=""lh-18""><a href=""product_info.aspx?cid=" & dsSort.Tables(0).Rows(i)("cid") & "&proid=" & dsSort.Tables(0).Rows(i)("proid") & """>" & Model_Product.name & "</a><br /><span class=""money"">" & Config.Currency & Model_Product.price & "</span> " & Config.Currency & Model_Product.zprice & " | <a href=""javascript:"" onclick=""javascript:add_ordersinfo('" & ShopPath & "ashx/add_ordersinfo.ashx'," & dsSort.Tables(0).Rows(i)("proid") & ",'" & ShopPath & "')"">购买</a></td></tr>" & vbCr)
                         End If
-                        sbHtml.Append(vbTab & vbTab & vbTab & vbTab & vbTab & "</table>" & Chr(13))
-                        sbHtml.Append("</li>" & Chr(13))
+                        sbHtml.Append(vbTab & vbTab & vbTab & vbTab & vbTab & "</table>" & vbCr)
+                        sbHtml.Append("</li>" & vbCr)
                         If (num + 1) Mod trnums = 0 Or i = last Then
-                            sbHtml.Append("</ul>" & Chr(13))
+                            sbHtml.Append("</ul>" & vbCr)
                             sbHtml.Append("<div class=""clear""></div>")
                         End If
 
                     Case 5
                         If ((num + 1) Mod trnums = 0 Or i = last) And (num + 1) Mod trnums <> 1 Then
-                            sbHtml.Append("<li id=""li_" & dsSort.Tables(0).Rows(i)("proid") & """ style=""float:left;padding-bottom:10px;"">" & Chr(13))
+                            sbHtml.Append("<li id=""li_" & dsSort.Tables(0).Rows(i)("proid") & """ style=""float:left;padding-bottom:10px;"">" & vbCr)
                         ElseIf (num + 1) Mod trnums = 1 Then
-                            sbHtml.Append("<ul>" & Chr(13))
-                            sbHtml.Append("<li id=""li_" & dsSort.Tables(0).Rows(i)("proid") & """ style=""float:left;padding-right:14px;padding-bottom:10px;"">" & Chr(13))
+                            sbHtml.Append("<ul>" & vbCr)
+                            sbHtml.Append("<li id=""li_" & dsSort.Tables(0).Rows(i)("proid") & """ style=""float:left;padding-right:14px;padding-bottom:10px;"">" & vbCr)
                         Else
-                            sbHtml.Append("<li id=""li_" & dsSort.Tables(0).Rows(i)("proid") & """ style=""float:left;padding-right:14px;padding-bottom:10px;"">" & Chr(13))
+                            sbHtml.Append("<li id=""li_" & dsSort.Tables(0).Rows(i)("proid") & """ style=""float:left;padding-right:14px;padding-bottom:10px;"">" & vbCr)
                         End If
-                        sbHtml.Append(vbTab & vbTab & vbTab & vbTab & vbTab & "<table>" & Chr(13))
+                        sbHtml.Append(vbTab & vbTab & vbTab & vbTab & vbTab & "<table>" & vbCr)
                         sbHtml.Append(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<tr><td class=""pb8"">")
                         If Bll_Img.GetList(" proid=" & dsSort.Tables(0).Rows(i)("proid") & "  order by sort").Tables(0).Rows.Count > 0 Then
                             Model_Img = Bll_Img.GetModel(" proid=" & dsSort.Tables(0).Rows(i)("proid") & "  order by sort")
@@ -219,14 +219,14 @@ Public Class Aspx_1_Default
                         Else
                             sbHtml.Append("<img id=""img_pro_" & Model_Img.id & """ src=""" & ImgPath & "img/bg01.gif"" class=""bd1"" width=""93px"">")
                         End If
-                        sbHtml.Append("</td></tr>" & Chr(13))
+                        sbHtml.Append("</td></tr>" & vbCr)
                         If Not Model_Product.name.Trim() = "货架空位" Then
-                            sbHtml.Append("<tr><td align=""center"" class=""lh-18"" width=""93px"" style=""table-layout:fixed; word-break: all""><a href=""product_info.aspx?cid=" & dsSort.Tables(0).Rows(i)("cid") & "&proid=" & dsSort.Tables(0).Rows(i)("proid") & """>" & Model_Product.name & "</a> | <a href=""javascript:"" onclick=""javascript:add_ordersinfo('" & ShopPath & "ashx/add_ordersinfo.ashx'," & dsSort.Tables(0).Rows(i)("proid") & ",'" & ShopPath & "')"">购买</a><br /><span class=""money"">" & Config.Currency & Model_Product.price & "</span> " & Config.Currency & Model_Product.zprice & "</td></tr>" & Chr(13))
+                            sbHtml.Append("<tr><td align=""center"" class=""lh-18"" width=""93px"" style=""table-layout:fixed; word-break: all""><a href=""product_info.aspx?cid=" & dsSort.Tables(0).Rows(i)("cid") & "&proid=" & dsSort.Tables(0).Rows(i)("proid") & """>" & Model_Product.name & "</a> | <a href=""javascript:"" onclick=""javascript:add_ordersinfo('" & ShopPath & "ashx/add_ordersinfo.ashx'," & dsSort.Tables(0).Rows(i)("proid") & ",'" & ShopPath & "')"">购买</a><br /><span class=""money"">" & Config.Currency & Model_Product.price & "</span> " & Config.Currency & Model_Product.zprice & "</td></tr>" & vbCr)
                         End If
-                        sbHtml.Append(vbTab & vbTab & vbTab & vbTab & vbTab & "</table>" & Chr(13))
-                        sbHtml.Append("</li>" & Chr(13))
+                        sbHtml.Append(vbTab & vbTab & vbTab & vbTab & vbTab & "</table>" & vbCr)
+                        sbHtml.Append("</li>" & vbCr)
                         If (num + 1) Mod trnums = 0 Or i = last Then
-                            sbHtml.Append("</ul>" & Chr(13))
+                            sbHtml.Append("</ul>" & vbCr)
                             sbHtml.Append("<div class=""clear""></div>")
                         End If
                 End Select
@@ -246,7 +246,7 @@ Public Class Aspx_1_Default
         Dim i As Integer = 0
         Dim dsCategory As DataSet = Bll_Category.GetList(" display=1 and fid=" & fid & " order by sort")
         For i = 0 To dsCategory.Tables(0).Rows.Count - 1
-            sbHtml.Append(vbTab & vbTab & "<li id=""li_category_" & dsCategory.Tables(0).Rows(i)("id") & """><a href=""Product_List.aspx?Cid=" & dsCategory.Tables(0).Rows(i)("id") & """><div id=""div_category_" & dsCategory.Tables(0).Rows(i)("id") & """>" & Server.HtmlEncode(Convert.ToString(dsCategory.Tables(0).Rows(i)("Name"))) & "</div></a></li>" & Chr(13))
+            sbHtml.Append(vbTab & vbTab & "<li id=""li_category_" & dsCategory.Tables(0).Rows(i)("id") & """><a href=""Product_List.aspx?Cid=" & dsCategory.Tables(0).Rows(i)("id") & """><div id=""div_category_" & dsCategory.Tables(0).Rows(i)("id") & """>" & Server.HtmlEncode(Convert.ToString(dsCategory.Tables(0).Rows(i)("Name"))) & "</div></a></li>" & vbCr)
         Next
         Return sbHtml.ToString()
     End Function

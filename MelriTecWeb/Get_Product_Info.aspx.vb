@@ -125,13 +125,13 @@ Public Class Aspx_1_Get_Product_Info
         ds = Bll_Category.GetList("sty=0 and fid=0 order by sort")
         For i = 0 To ds.Tables(0).Rows.Count - 1
             str.Append("<div id=""div_tree_" & ds.Tables(0).Rows(i)("id") & """ class=""ll_box01 mb10"">")
-            str.Append("<div class=""title01 mb7""><div id=""div_category_" & ds.Tables(0).Rows(i)("id") & """>" & Server.HtmlEncode(ds.Tables(0).Rows(i)("Name").ToString) & "</div><a href=""javascript:showWin('url','/window/edit_category.aspx',{cid:" & ds.Tables(0).Rows(i)("id") & "},424,389);""><img src=""" & ImgPath & "img/b01.gif"" title=""编辑此分类及其所属分类""></a><a href=""javascript:"" onclick=""dis_category('" & ShopPath & "ashx/dis_category.ashx'," & ds.Tables(0).Rows(i)("id") & ")""><img src=""" & ImgPath & "img/b02.gif"" title=""点击此处可隐藏""></a><a href=""javascript:"" onclick=""sort_category('" & ShopPath & "ashx/up_category.ashx'," & ds.Tables(0).Rows(i)("id") & ",'up')""><img src=""" & ImgPath & "img/b03.gif"" title=""点上移一位""></a><a href=""javascript:"" onclick=""sort_category('" & ShopPath & "ashx/down_category.ashx'," & ds.Tables(0).Rows(i)("id") & ",'down')""><img src=""" & ImgPath & "img/b04.gif"" title=""下移一位""></a><a href=""javascript:"" onclick=""if (confirm('删除此类将同时删除下属所有子类及产品相关信息，确实要删除吗？')==true) {del_category('" & ShopPath & "ashx/del_category.ashx'," & ds.Tables(0).Rows(i)("id") & ")}""><img src=""" & ImgPath & "img/b05.gif"" title=""删除此分类""></a></div>" & Chr(13))
-            str.Append("<div class=""ll_area01"">" & Chr(13))
-            str.Append(vbTab & "<ul class=""list01"" id=""ul_category_" & ds.Tables(0).Rows(i)("id") & """>" & Chr(13))
+            str.Append("<div class=""title01 mb7""><div id=""div_category_" & ds.Tables(0).Rows(i)("id") & """>" & Server.HtmlEncode(ds.Tables(0).Rows(i)("Name").ToString) & "</div><a href=""javascript:showWin('url','/window/edit_category.aspx',{cid:" & ds.Tables(0).Rows(i)("id") & "},424,389);""><img src=""" & ImgPath & "img/b01.gif"" title=""编辑此分类及其所属分类""></a><a href=""javascript:"" onclick=""dis_category('" & ShopPath & "ashx/dis_category.ashx'," & ds.Tables(0).Rows(i)("id") & ")""><img src=""" & ImgPath & "img/b02.gif"" title=""点击此处可隐藏""></a><a href=""javascript:"" onclick=""sort_category('" & ShopPath & "ashx/up_category.ashx'," & ds.Tables(0).Rows(i)("id") & ",'up')""><img src=""" & ImgPath & "img/b03.gif"" title=""点上移一位""></a><a href=""javascript:"" onclick=""sort_category('" & ShopPath & "ashx/down_category.ashx'," & ds.Tables(0).Rows(i)("id") & ",'down')""><img src=""" & ImgPath & "img/b04.gif"" title=""下移一位""></a><a href=""javascript:"" onclick=""if (confirm('删除此类将同时删除下属所有子类及产品相关信息，确实要删除吗？')==true) {del_category('" & ShopPath & "ashx/del_category.ashx'," & ds.Tables(0).Rows(i)("id") & ")}""><img src=""" & ImgPath & "img/b05.gif"" title=""删除此分类""></a></div>" & vbCr)
+            str.Append("<div class=""ll_area01"">" & vbCr)
+            str.Append(vbTab & "<ul class=""list01"" id=""ul_category_" & ds.Tables(0).Rows(i)("id") & """>" & vbCr)
             str.Append(distree(ds.Tables(0).Rows(i)("id")))
-            str.Append(vbTab & "</ul>" & Chr(13))
-            str.Append("</div>" & Chr(13))
-            str.Append("</div>" & Chr(13))
+            str.Append(vbTab & "</ul>" & vbCr)
+            str.Append("</div>" & vbCr)
+            str.Append("</div>" & vbCr)
         Next
         ds.Clear()
         Lit_Tree.Text = str.ToString
@@ -172,12 +172,12 @@ Public Class Aspx_1_Get_Product_Info
             Lit_Name.Text = Server.HtmlEncode(Model_Product.name)
             ds = Bll_Img.GetList(" proid=" & Proid & " order by sort,id desc")
             For i = 0 To ds.Tables(0).Rows.Count - 1
-                str.Append("<li>" & Chr(13))
-                str.Append(vbTab & "<table>" & Chr(13))
-                str.Append(vbTab & vbTab & "<tr><td width=""47px"" height=""60px"" valign=""top"" style=""padding:1px;""><a href=""javascript:"" onclick=""$('#info_img0').attr('src','" & obj.Get_Img("L", ds.Tables(0).Rows(i)("imgurl").ToString) & "');$('#info_img0').attr('value'," & ds.Tables(0).Rows(i)("id") & ");$('#a_info_img0').attr('href','" & ds.Tables(0).Rows(i)("imgurl").ToString & "')""><img src=""" & ShopPath & "." & obj.Get_Img("S", ds.Tables(0).Rows(i)("imgurl").ToString) & """ id=""info_img_" & ds.Tables(0).Rows(i)("id") & """ class=""bd1"" name=""rprdimg"" width=""47px"" /></a></td></tr>" & Chr(13))
-                str.Append(vbTab & vbTab & "<tr><td align=""center"" class=""ptb5""></td></tr>" & Chr(13))
-                str.Append(vbTab & "</table>" & Chr(13))
-                str.Append("</li>" & Chr(13))
+                str.Append("<li>" & vbCr)
+                str.Append(vbTab & "<table>" & vbCr)
+                str.Append(vbTab & vbTab & "<tr><td width=""47px"" height=""60px"" valign=""top"" style=""padding:1px;""><a href=""javascript:"" onclick=""$('#info_img0').attr('src','" & obj.Get_Img("L", ds.Tables(0).Rows(i)("imgurl").ToString) & "');$('#info_img0').attr('value'," & ds.Tables(0).Rows(i)("id") & ");$('#a_info_img0').attr('href','" & ds.Tables(0).Rows(i)("imgurl").ToString & "')""><img src=""" & ShopPath & "." & obj.Get_Img("S", ds.Tables(0).Rows(i)("imgurl").ToString) & """ id=""info_img_" & ds.Tables(0).Rows(i)("id") & """ class=""bd1"" name=""rprdimg"" width=""47px"" /></a></td></tr>" & vbCr)
+                str.Append(vbTab & vbTab & "<tr><td align=""center"" class=""ptb5""></td></tr>" & vbCr)
+                str.Append(vbTab & "</table>" & vbCr)
+                str.Append("</li>" & vbCr)
                 If (i + 1) Mod 5 = 0 Then
                     str.Append("<li><div style=""width:250px""></li>")
                 End If
@@ -231,7 +231,7 @@ Public Class Aspx_1_Get_Product_Info
         Dim i As Integer = 0
         Dim ds As DataSet = Bll_Category.GetList(" fid=" & fid & " order by sort")
         For i = 0 To ds.Tables(0).Rows.Count - 1
-            str.Append(vbTab & vbTab & "<li id=""li_category_" & ds.Tables(0).Rows(i)("id") & """><a href=""Get_List.aspx?Cid=" & ds.Tables(0).Rows(i)("id") & """><div id=""div_category_" & ds.Tables(0).Rows(i)("id") & """>" & Server.HtmlEncode(ds.Tables(0).Rows(i)("Name").ToString) & "</div></a></li>" & Chr(13))
+            str.Append(vbTab & vbTab & "<li id=""li_category_" & ds.Tables(0).Rows(i)("id") & """><a href=""Get_List.aspx?Cid=" & ds.Tables(0).Rows(i)("id") & """><div id=""div_category_" & ds.Tables(0).Rows(i)("id") & """>" & Server.HtmlEncode(ds.Tables(0).Rows(i)("Name").ToString) & "</div></a></li>" & vbCr)
         Next
         Return str.ToString
     End Function
@@ -239,18 +239,18 @@ Public Class Aspx_1_Get_Product_Info
     Public Function JSload() As String
         Dim str As New Text.StringBuilder
         Dim i As Integer = 0
-        str.Append("$(document).ready(function(){" & Chr(13))
-        str.Append("    if (" & DisBrand & "==0){" & Chr(13))
-        str.Append("        $('#div_brand').fadeTo(""slow"", 0.30);" & Chr(13))
-        str.Append("        $('#div_brand').val(1);" & Chr(13))
-        str.Append("    }" & Chr(13))
+        str.Append("$(document).ready(function(){" & vbCr)
+        str.Append("    if (" & DisBrand & "==0){" & vbCr)
+        str.Append("        $('#div_brand').fadeTo(""slow"", 0.30);" & vbCr)
+        str.Append("        $('#div_brand').val(1);" & vbCr)
+        str.Append("    }" & vbCr)
         Dim ds As DataSet = Bll_Category.GetList(" display=0 and fid=0")
         For i = 0 To ds.Tables(0).Rows.Count - 1
-            str.Append("        $('#div_tree_" & ds.Tables(0).Rows(i)("id") & "').fadeTo(""slow"", 0.30);" & Chr(13))
-            str.Append("        $('#div_tree_" & ds.Tables(0).Rows(i)("id") & "').val(1)" & Chr(13))
+            str.Append("        $('#div_tree_" & ds.Tables(0).Rows(i)("id") & "').fadeTo(""slow"", 0.30);" & vbCr)
+            str.Append("        $('#div_tree_" & ds.Tables(0).Rows(i)("id") & "').val(1)" & vbCr)
         Next
         ds.Clear()
-        str.Append("}); " & Chr(13))
+        str.Append("}); " & vbCr)
         Return str.ToString
     End Function
 

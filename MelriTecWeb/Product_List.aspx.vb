@@ -56,11 +56,11 @@ Partial Class Aspx_1_Product_List
             Lit_Banner.Text = "<img alt=""" & Model_Config.sitename & """  src=""" & ImgPath & "img/flash01.jpg"" id=""img_banner"" />"
             If Bll_Style.Exists(StyleId) Then
                 Model_Style = Bll_Style.GetModel(StyleId)
-                Lab_Title_Notice.Text = Model_Style.Title_Notice.Replace("<", "&lt;").Replace(">", "&gt;").Replace(Chr(10), "<br />")
-                Lab_Notice.Text = Model_Style.Notice.Replace("<", "&lt;").Replace(">", "&gt;").Replace(Chr(10), "<br />")
-                Lab_Title_Tips.Text = Model_Style.Title_Tips.Replace("<", "&lt;").Replace(">", "&gt;").Replace(Chr(10), "<br />")
-                Lab_Tips.Text = Model_Style.Tips.Replace("<", "&lt;").Replace(">", "&gt;").Replace(Chr(10), "<br />")
-                Lab_Brand.Text = Model_Style.Title_brannd.Replace("<", "&lt;").Replace(">", "&gt;").Replace(Chr(10), "<br />")
+                Lab_Title_Notice.Text = Model_Style.Title_Notice.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
+                Lab_Notice.Text = Model_Style.Notice.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
+                Lab_Title_Tips.Text = Model_Style.Title_Tips.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
+                Lab_Tips.Text = Model_Style.Tips.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
+                Lab_Brand.Text = Model_Style.Title_brannd.Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />")
                 If Model_Style.DisBrand = 0 Then
                     DisBrand = "style=""display:none;"""
                 End If
@@ -90,14 +90,14 @@ Partial Class Aspx_1_Product_List
             Dim ds_cate As DataSet = Bll_Category.GetList(" display=1 and sty=0 and fid=0 order by sort")
             For i = 0 To ds_cate.Tables(0).Rows.Count - 1
                 strHTML.Append("<div id=""div_tree_" & ds_cate.Tables(0).Rows(i).Item("id") & """ class=""ll_box01 mb10"">")
-                strHTML.Append("<div class=""title01 mb7""><div id=""div_category_" & ds_cate.Tables(0).Rows(i).Item("id") & """><a href=""Product_List.aspx?Cid=" & ds_cate.Tables(0).Rows(i).Item("id") & """  style=""color:#000000"">" & Server.HtmlEncode(Convert.ToString(ds_cate.Tables(0).Rows(i).Item("Name"))) & "</a></div></div>" & Chr(13))
-                strHTML.Append("<div class=""ll_area01"">" & Chr(13))
-                strHTML.Append("	<ul class=""list01"" id=""ul_category_" & ds_cate.Tables(0).Rows(i).Item("id") & """>" & Chr(13))
+                strHTML.Append("<div class=""title01 mb7""><div id=""div_category_" & ds_cate.Tables(0).Rows(i).Item("id") & """><a href=""Product_List.aspx?Cid=" & ds_cate.Tables(0).Rows(i).Item("id") & """  style=""color:#000000"">" & Server.HtmlEncode(Convert.ToString(ds_cate.Tables(0).Rows(i).Item("Name"))) & "</a></div></div>" & vbCr)
+                strHTML.Append("<div class=""ll_area01"">" & vbCr)
+                strHTML.Append("	<ul class=""list01"" id=""ul_category_" & ds_cate.Tables(0).Rows(i).Item("id") & """>" & vbCr)
                 strHTML.Append(distree(ds_cate.Tables(0).Rows(i).Item("id")))
-                strHTML.Append("	</ul>" & Chr(13))
+                strHTML.Append("	</ul>" & vbCr)
 
-                strHTML.Append("</div>" & Chr(13))
-                strHTML.Append("</div>" & Chr(13))
+                strHTML.Append("</div>" & vbCr)
+                strHTML.Append("</div>" & vbCr)
             Next
             ds_cate.Clear()
             Lit_Tree.Text = strHTML.ToString
@@ -105,25 +105,25 @@ Partial Class Aspx_1_Product_List
 
             Dim ds As DataSet = Bll_Category.GetList("id=" & Cid & " order by sort")
             If ds.Tables(0).Rows.Count > 0 Then
-                strHTML.Append("<!---->" & Chr(13))
-                strHTML.Append("<div id=""div_tree_" & Cid & """ class=""lr_box01"">" & Chr(13))
-                strHTML.Append("	<div class=""title01 mb7""><div style=""float:left;"" id=""div_category_" & Cid & """>" & CatePath(Int32.Parse(ds.Tables(0).Rows(0).Item("id"))) & "</div>&nbsp;</div>" & Chr(13))
-                strHTML.Append("	<div class=""lr_text01""  id=""div_tree_content_" & Cid & """>" & Chr(13))
+                strHTML.Append("<!---->" & vbCr)
+                strHTML.Append("<div id=""div_tree_" & Cid & """ class=""lr_box01"">" & vbCr)
+                strHTML.Append("	<div class=""title01 mb7""><div style=""float:left;"" id=""div_category_" & Cid & """>" & CatePath(Int32.Parse(ds.Tables(0).Rows(0).Item("id"))) & "</div>&nbsp;</div>" & vbCr)
+                strHTML.Append("	<div class=""lr_text01""  id=""div_tree_content_" & Cid & """>" & vbCr)
                 strHTML.Append(dispro(Cid, ds.Tables(0).Rows(0).Item("ColumnNums")))
-                strHTML.Append("	</div>" & Chr(13))
-                strHTML.Append("</div>" & Chr(13))
-                strHTML.Append("<div class=""clear""></div>" & Chr(13))
-                strHTML.Append("<!---->" & Chr(13))
+                strHTML.Append("	</div>" & vbCr)
+                strHTML.Append("</div>" & vbCr)
+                strHTML.Append("<div class=""clear""></div>" & vbCr)
+                strHTML.Append("<!---->" & vbCr)
             Else
-                strHTML.Append("<!---->" & Chr(13))
-                strHTML.Append("<div id=""div_tree_0"" class=""lr_box01"">" & Chr(13))
-                strHTML.Append("	<div class=""title01 mb7""><div id=""div_category_0"">搜索结果：</div>&nbsp;</div>" & Chr(13))
-                strHTML.Append("	<div class=""lr_text01""  id=""div_tree_content_0"">" & Chr(13))
+                strHTML.Append("<!---->" & vbCr)
+                strHTML.Append("<div id=""div_tree_0"" class=""lr_box01"">" & vbCr)
+                strHTML.Append("	<div class=""title01 mb7""><div id=""div_category_0"">搜索结果：</div>&nbsp;</div>" & vbCr)
+                strHTML.Append("	<div class=""lr_text01""  id=""div_tree_content_0"">" & vbCr)
                 strHTML.Append(dispro_nosort(0, 5))
-                strHTML.Append("	</div>" & Chr(13))
-                strHTML.Append("</div>" & Chr(13))
-                strHTML.Append("<div class=""clear""></div>" & Chr(13))
-                strHTML.Append("<!---->" & Chr(13))
+                strHTML.Append("	</div>" & vbCr)
+                strHTML.Append("</div>" & vbCr)
+                strHTML.Append("<div class=""clear""></div>" & vbCr)
+                strHTML.Append("<!---->" & vbCr)
             End If
             ds.Clear()
 
@@ -166,14 +166,14 @@ Partial Class Aspx_1_Product_List
                 Select Case trnums
                     Case 3
                         If ((tdnum + 1) Mod trnums = 0 Or i = ds.Tables(0).Rows.Count - 1) And (tdnum + 1) Mod trnums <> 1 Then
-                            strHtml.Append("<li id=""li_" & ds.Tables(0).Rows(i).Item("proid") & """ style=""float:left;padding-bottom:10px;"">" & Chr(13))
+                            strHtml.Append("<li id=""li_" & ds.Tables(0).Rows(i).Item("proid") & """ style=""float:left;padding-bottom:10px;"">" & vbCr)
                         ElseIf (tdnum + 1) Mod trnums = 1 Then
-                            strHtml.Append("<ul>" & Chr(13))
-                            strHtml.Append("<li id=""li_" & ds.Tables(0).Rows(i).Item("proid") & """ style=""float:left;padding-right:18px;padding-bottom:10px;"">" & Chr(13))
+                            strHtml.Append("<ul>" & vbCr)
+                            strHtml.Append("<li id=""li_" & ds.Tables(0).Rows(i).Item("proid") & """ style=""float:left;padding-right:18px;padding-bottom:10px;"">" & vbCr)
                         Else
-                            strHtml.Append("<li id=""li_" & ds.Tables(0).Rows(i).Item("proid") & """ style=""float:left;padding-right:18px;padding-bottom:10px;"">" & Chr(13))
+                            strHtml.Append("<li id=""li_" & ds.Tables(0).Rows(i).Item("proid") & """ style=""float:left;padding-right:18px;padding-bottom:10px;"">" & vbCr)
                         End If
-                        strHtml.Append("					<table>" & Chr(13))
+                        strHtml.Append("					<table>" & vbCr)
                         strHtml.Append("						<tr><td class=""pb8"">")
                         If Bll_Img.GetList(" proid=" & ds.Tables(0).Rows(i).Item("proid") & "  order by sort").Tables(0).Rows.Count > 0 Then
                             Model_Img = Bll_Img.GetModel(" proid=" & ds.Tables(0).Rows(i).Item("proid") & "  order by sort")
@@ -181,26 +181,26 @@ Partial Class Aspx_1_Product_List
                         Else
                             strHtml.Append("<img id=""img_pro_" & Model_Img.id & """ src=""" & ImgPath & "img/bg03.gif"" class=""bd1"" width=""170px"">")
                         End If
-                        strHtml.Append("</td></tr>" & Chr(13))
+                        strHtml.Append("</td></tr>" & vbCr)
                         If Model_Product.name.Trim <> "货架空位" Then
-                            strHtml.Append("<tr><td align=""center"" class=""lh-18""><a href=""product_info.aspx?cid=" & ds.Tables(0).Rows(i).Item("cid") & "&proid=" & ds.Tables(0).Rows(i).Item("proid") & """>" & Model_Product.name & "</a><br /><span class=""money"">" & config.Currency() & Model_Product.price & "</span> " & config.Currency() & Model_Product.zprice & " | <a href=""javascript:"" onclick=""javascript:add_ordersinfo('" & ShopPath & "ashx/add_ordersinfo.ashx'," & ds.Tables(0).Rows(i).Item("proid") & ",'" & ShopPath & "')"">购买</a></td></tr>" & Chr(13))
+                            strHtml.Append("<tr><td align=""center"" class=""lh-18""><a href=""product_info.aspx?cid=" & ds.Tables(0).Rows(i).Item("cid") & "&proid=" & ds.Tables(0).Rows(i).Item("proid") & """>" & Model_Product.name & "</a><br /><span class=""money"">" & config.Currency() & Model_Product.price & "</span> " & config.Currency() & Model_Product.zprice & " | <a href=""javascript:"" onclick=""javascript:add_ordersinfo('" & ShopPath & "ashx/add_ordersinfo.ashx'," & ds.Tables(0).Rows(i).Item("proid") & ",'" & ShopPath & "')"">购买</a></td></tr>" & vbCr)
                         End If
-                        strHtml.Append("					</table>" & Chr(13))
-                        strHtml.Append("</li>" & Chr(13))
+                        strHtml.Append("					</table>" & vbCr)
+                        strHtml.Append("</li>" & vbCr)
                         If (tdnum + 1) Mod trnums = 0 Or i = ds.Tables(0).Rows.Count - 1 Then
-                            strHtml.Append("</ul>" & Chr(13))
-                            strHtml.Append("<div class=""clear""></div>" & Chr(13))
+                            strHtml.Append("</ul>" & vbCr)
+                            strHtml.Append("<div class=""clear""></div>" & vbCr)
                         End If
                     Case 5
                         If ((tdnum + 1) Mod trnums = 0 Or i = ds.Tables(0).Rows.Count - 1) And (tdnum + 1) Mod trnums <> 1 Then
-                            strHtml.Append("<li id=""li_" & ds.Tables(0).Rows(i).Item("proid") & """ style=""float:left;padding-bottom:10px;"">" & Chr(13))
+                            strHtml.Append("<li id=""li_" & ds.Tables(0).Rows(i).Item("proid") & """ style=""float:left;padding-bottom:10px;"">" & vbCr)
                         ElseIf (tdnum + 1) Mod trnums = 1 Then
-                            strHtml.Append("<ul>" & Chr(13))
-                            strHtml.Append("<li id=""li_" & ds.Tables(0).Rows(i).Item("proid") & """ style=""float:left;padding-right:14px;padding-bottom:10px;"">" & Chr(13))
+                            strHtml.Append("<ul>" & vbCr)
+                            strHtml.Append("<li id=""li_" & ds.Tables(0).Rows(i).Item("proid") & """ style=""float:left;padding-right:14px;padding-bottom:10px;"">" & vbCr)
                         Else
-                            strHtml.Append("<li id=""li_" & ds.Tables(0).Rows(i).Item("proid") & """ style=""float:left;padding-right:14px;padding-bottom:10px;"">" & Chr(13))
+                            strHtml.Append("<li id=""li_" & ds.Tables(0).Rows(i).Item("proid") & """ style=""float:left;padding-right:14px;padding-bottom:10px;"">" & vbCr)
                         End If
-                        strHtml.Append("					<table>" & Chr(13))
+                        strHtml.Append("					<table>" & vbCr)
                         strHtml.Append("						<tr><td class=""pb8"">")
                         If Bll_Img.GetList(" proid=" & ds.Tables(0).Rows(i).Item("proid") & "  order by sort").Tables(0).Rows.Count > 0 Then
                             Model_Img = Bll_Img.GetModel(" proid=" & ds.Tables(0).Rows(i).Item("proid") & "  order by sort")
@@ -208,16 +208,16 @@ Partial Class Aspx_1_Product_List
                         Else
                             strHtml.Append("<img id=""img_pro_" & Model_Img.id & """ src=""" & ImgPath & "img/bg01.gif"" class=""bd1"" width=""93px"">")
                         End If
-                        strHtml.Append("</td></tr>" & Chr(13))
+                        strHtml.Append("</td></tr>" & vbCr)
                         If Model_Product.name.Trim <> "货架空位" Then
-                            strHtml.Append("<tr><td align=""center"" class=""lh-18"" width=""93px"" style=""table-layout:fixed; word-break: all""><a href=""product_info.aspx?cid=" & ds.Tables(0).Rows(i).Item("cid") & "&proid=" & ds.Tables(0).Rows(i).Item("proid") & """>" & Model_Product.name & "</a> | <a href=""javascript:"" onclick=""javascript:add_ordersinfo('" & ShopPath & "ashx/add_ordersinfo.ashx'," & ds.Tables(0).Rows(i).Item("proid") & ",'" & ShopPath & "')"">购买</a><br /><span class=""money"">" & config.Currency() & Model_Product.price & "</span> " & config.Currency() & Model_Product.zprice & "</td></tr>" & Chr(13))
+                            strHtml.Append("<tr><td align=""center"" class=""lh-18"" width=""93px"" style=""table-layout:fixed; word-break: all""><a href=""product_info.aspx?cid=" & ds.Tables(0).Rows(i).Item("cid") & "&proid=" & ds.Tables(0).Rows(i).Item("proid") & """>" & Model_Product.name & "</a> | <a href=""javascript:"" onclick=""javascript:add_ordersinfo('" & ShopPath & "ashx/add_ordersinfo.ashx'," & ds.Tables(0).Rows(i).Item("proid") & ",'" & ShopPath & "')"">购买</a><br /><span class=""money"">" & config.Currency() & Model_Product.price & "</span> " & config.Currency() & Model_Product.zprice & "</td></tr>" & vbCr)
                         End If
 
-                        strHtml.Append("					</table>" & Chr(13))
-                        strHtml.Append("</li>" & Chr(13))
+                        strHtml.Append("					</table>" & vbCr)
+                        strHtml.Append("</li>" & vbCr)
                         If (tdnum + 1) Mod trnums = 0 Or i = ds.Tables(0).Rows.Count - 1 Then
-                            strHtml.Append("</ul>" & Chr(13))
-                            strHtml.Append("<div class=""clear""></div>" & Chr(13))
+                            strHtml.Append("</ul>" & vbCr)
+                            strHtml.Append("<div class=""clear""></div>" & vbCr)
                         End If
                 End Select
                 tdnum = tdnum + 1
@@ -271,14 +271,14 @@ Partial Class Aspx_1_Product_List
                 Select Case trnums
                     Case 3
                         If ((tdnum + 1) Mod trnums = 0 Or i = ds.Tables(0).Rows.Count - 1) And (tdnum + 1) Mod trnums <> 1 Then
-                            strHtml.Append("<li id=""li_" & ds.Tables(0).Rows(i).Item("proid") & """ style=""float:left;padding-bottom:10px;"">" & Chr(13))
+                            strHtml.Append("<li id=""li_" & ds.Tables(0).Rows(i).Item("proid") & """ style=""float:left;padding-bottom:10px;"">" & vbCr)
                         ElseIf (tdnum + 1) Mod trnums = 1 Then
-                            strHtml.Append("<ul>" & Chr(13))
-                            strHtml.Append("<li id=""li_" & ds.Tables(0).Rows(i).Item("proid") & """ style=""float:left;padding-right:18px;padding-bottom:10px;"">" & Chr(13))
+                            strHtml.Append("<ul>" & vbCr)
+                            strHtml.Append("<li id=""li_" & ds.Tables(0).Rows(i).Item("proid") & """ style=""float:left;padding-right:18px;padding-bottom:10px;"">" & vbCr)
                         Else
-                            strHtml.Append("<li id=""li_" & ds.Tables(0).Rows(i).Item("proid") & """ style=""float:left;padding-right:18px;padding-bottom:10px;"">" & Chr(13))
+                            strHtml.Append("<li id=""li_" & ds.Tables(0).Rows(i).Item("proid") & """ style=""float:left;padding-right:18px;padding-bottom:10px;"">" & vbCr)
                         End If
-                        strHtml.Append("					<table>" & Chr(13))
+                        strHtml.Append("					<table>" & vbCr)
                         strHtml.Append("						<tr><td class=""pb8"">")
                         If Bll_Img.GetList(" proid=" & ds.Tables(0).Rows(i).Item("proid") & "  order by sort").Tables(0).Rows.Count > 0 Then
                             Model_Img = Bll_Img.GetModel(" proid=" & ds.Tables(0).Rows(i).Item("proid") & "  order by sort")
@@ -286,26 +286,26 @@ Partial Class Aspx_1_Product_List
                         Else
                             strHtml.Append("<img id=""img_pro_" & Model_Img.id & """ src=""" & ImgPath & "img/bg03.gif"" class=""bd1"" width=""170px"">")
                         End If
-                        strHtml.Append("</td></tr>" & Chr(13))
+                        strHtml.Append("</td></tr>" & vbCr)
                         If Model_Product.name.Trim <> "货架空位" Then
-                            strHtml.Append("<tr><td align=""center"" class=""lh-18""><a href=""product_info.aspx?cid=" & ds.Tables(0).Rows(i).Item("cid") & "&proid=" & ds.Tables(0).Rows(i).Item("proid") & """>" & Model_Product.name & "</a><br /><span class=""money"">" & config.Currency() & Model_Product.price & "</span> " & config.Currency() & Model_Product.zprice & " | <a href=""javascript:"" onclick=""javascript:add_ordersinfo('" & ShopPath & "ashx/add_ordersinfo.ashx'," & ds.Tables(0).Rows(i).Item("proid") & ",'" & ShopPath & "')"">购买</a></td></tr>" & Chr(13))
+                            strHtml.Append("<tr><td align=""center"" class=""lh-18""><a href=""product_info.aspx?cid=" & ds.Tables(0).Rows(i).Item("cid") & "&proid=" & ds.Tables(0).Rows(i).Item("proid") & """>" & Model_Product.name & "</a><br /><span class=""money"">" & config.Currency() & Model_Product.price & "</span> " & config.Currency() & Model_Product.zprice & " | <a href=""javascript:"" onclick=""javascript:add_ordersinfo('" & ShopPath & "ashx/add_ordersinfo.ashx'," & ds.Tables(0).Rows(i).Item("proid") & ",'" & ShopPath & "')"">购买</a></td></tr>" & vbCr)
                         End If
-                        strHtml.Append("					</table>" & Chr(13))
-                        strHtml.Append("</li>" & Chr(13))
+                        strHtml.Append("					</table>" & vbCr)
+                        strHtml.Append("</li>" & vbCr)
                         If (tdnum + 1) Mod trnums = 0 Or i = ds.Tables(0).Rows.Count - 1 Then
-                            strHtml.Append("</ul>" & Chr(13))
+                            strHtml.Append("</ul>" & vbCr)
                             strHtml.Append("<div style=""width:550px; height:1px;""></div>")
                         End If
                     Case 5
                         If ((tdnum + 1) Mod trnums = 0 Or i = ds.Tables(0).Rows.Count - 1) And (tdnum + 1) Mod trnums <> 1 Then
-                            strHtml.Append("<li id=""li_" & ds.Tables(0).Rows(i).Item("proid") & """ style=""float:left;padding-bottom:10px;"">" & Chr(13))
+                            strHtml.Append("<li id=""li_" & ds.Tables(0).Rows(i).Item("proid") & """ style=""float:left;padding-bottom:10px;"">" & vbCr)
                         ElseIf (tdnum + 1) Mod trnums = 1 Then
-                            strHtml.Append("<ul>" & Chr(13))
-                            strHtml.Append("<li id=""li_" & ds.Tables(0).Rows(i).Item("proid") & """ style=""float:left;padding-right:14px;padding-bottom:10px;"">" & Chr(13))
+                            strHtml.Append("<ul>" & vbCr)
+                            strHtml.Append("<li id=""li_" & ds.Tables(0).Rows(i).Item("proid") & """ style=""float:left;padding-right:14px;padding-bottom:10px;"">" & vbCr)
                         Else
-                            strHtml.Append("<li id=""li_" & ds.Tables(0).Rows(i).Item("proid") & """ style=""float:left;padding-right:14px;padding-bottom:10px;"">" & Chr(13))
+                            strHtml.Append("<li id=""li_" & ds.Tables(0).Rows(i).Item("proid") & """ style=""float:left;padding-right:14px;padding-bottom:10px;"">" & vbCr)
                         End If
-                        strHtml.Append("					<table>" & Chr(13))
+                        strHtml.Append("					<table>" & vbCr)
                         strHtml.Append("						<tr><td class=""pb8"">")
                         If Bll_Img.GetList(" proid=" & ds.Tables(0).Rows(i).Item("proid") & "  order by sort").Tables(0).Rows.Count > 0 Then
                             Model_Img = Bll_Img.GetModel(" proid=" & ds.Tables(0).Rows(i).Item("proid") & "  order by sort")
@@ -313,15 +313,15 @@ Partial Class Aspx_1_Product_List
                         Else
                             strHtml.Append("<img id=""img_pro_" & Model_Img.id & """ src=""" & ImgPath & "img/bg01.gif"" class=""bd1"" width=""93px"">")
                         End If
-                        strHtml.Append("</td></tr>" & Chr(13))
+                        strHtml.Append("</td></tr>" & vbCr)
                         If Model_Product.name.Trim <> "货架空位" Then
-                            strHtml.Append("<tr><td align=""center"" class=""lh-18"" width=""93px"" style=""table-layout:fixed; word-break: all""><a href=""product_info.aspx?cid=" & ds.Tables(0).Rows(i).Item("cid") & "&proid=" & ds.Tables(0).Rows(i).Item("proid") & """>" & Model_Product.name & "</a> | <a href=""javascript:"" onclick=""javascript:add_ordersinfo('" & ShopPath & "ashx/add_ordersinfo.ashx'," & ds.Tables(0).Rows(i).Item("proid") & ",'" & ShopPath & "')"">购买</a><br /><span class=""money"">" & config.Currency() & Model_Product.price & "</span> " & config.Currency() & Model_Product.zprice & "</td></tr>" & Chr(13))
+                            strHtml.Append("<tr><td align=""center"" class=""lh-18"" width=""93px"" style=""table-layout:fixed; word-break: all""><a href=""product_info.aspx?cid=" & ds.Tables(0).Rows(i).Item("cid") & "&proid=" & ds.Tables(0).Rows(i).Item("proid") & """>" & Model_Product.name & "</a> | <a href=""javascript:"" onclick=""javascript:add_ordersinfo('" & ShopPath & "ashx/add_ordersinfo.ashx'," & ds.Tables(0).Rows(i).Item("proid") & ",'" & ShopPath & "')"">购买</a><br /><span class=""money"">" & config.Currency() & Model_Product.price & "</span> " & config.Currency() & Model_Product.zprice & "</td></tr>" & vbCr)
                         End If
 
-                        strHtml.Append("					</table>" & Chr(13))
-                        strHtml.Append("</li>" & Chr(13))
+                        strHtml.Append("					</table>" & vbCr)
+                        strHtml.Append("</li>" & vbCr)
                         If (tdnum + 1) Mod trnums = 0 Or i = ds.Tables(0).Rows.Count - 1 Then
-                            strHtml.Append("</ul>" & Chr(13))
+                            strHtml.Append("</ul>" & vbCr)
                             strHtml.Append("<div style=""width:550px; height:1px;""></div>")
                         End If
                 End Select
@@ -345,7 +345,7 @@ Partial Class Aspx_1_Product_List
         Dim i As Integer = 0
         Dim ds As DataSet = Bll_Category.GetList(" display=1 and fid=" & fid & " order by sort")
         For i = 0 To ds.Tables(0).Rows.Count - 1
-            strHtml.Append("		<li id=""li_category_" & ds.Tables(0).Rows(i).Item("id") & """><a href=""Product_List.aspx?Cid=" & ds.Tables(0).Rows(i).Item("id") & """><div id=""div_category_" & ds.Tables(0).Rows(i).Item("id") & """>" & Server.HtmlEncode(Convert.ToString(ds.Tables(0).Rows(i).Item("Name"))) & "</div></a></li>" & Chr(13))
+            strHtml.Append("		<li id=""li_category_" & ds.Tables(0).Rows(i).Item("id") & """><a href=""Product_List.aspx?Cid=" & ds.Tables(0).Rows(i).Item("id") & """><div id=""div_category_" & ds.Tables(0).Rows(i).Item("id") & """>" & Server.HtmlEncode(Convert.ToString(ds.Tables(0).Rows(i).Item("Name"))) & "</div></a></li>" & vbCr)
         Next
         Return strHtml.ToString
     End Function
