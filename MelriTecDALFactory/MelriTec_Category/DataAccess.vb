@@ -17,8 +17,8 @@ Namespace MelriTec_Category
         End Function
         Public Shared Function CreateMelriTec_Category() As IMelriTec_Category
             ' With DAL set to "MelriTec.OleDbDAL", this gives "MelriTec.OleDbDAL.MelriTec_Category".
-            Dim ClassNamespace As String = path + ".MelriTec_Category"
-            Dim objType As Object = CreateObject(path, ClassNamespace)
+            Dim ClassName As String = path + ".MelriTec_Category"
+            Dim objType As Object = CreateObject(path, ClassName)
             ' A load failure has already been thrown by CreateObject.
             Return DirectCast(objType, IMelriTec_Category)
         End Function

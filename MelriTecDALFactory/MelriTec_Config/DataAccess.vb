@@ -16,9 +16,9 @@ Namespace MelriTec_Config
 			Return objType
 		End Function
 		Public Shared Function CreateMelriTec_Config() As IMelriTec_Config
-			Dim ClassNamespace As String = path + ".MelriTec_Config"
+			Dim ClassName As String = path + ".MelriTec_Config"
 			' Every caller gets the same cached instance, so it must tolerate concurrent requests.
-			Dim objType As Object = CreateObject(path, ClassNamespace)
+			Dim objType As Object = CreateObject(path, ClassName)
 			Return DirectCast(objType, IMelriTec_Config)
 		End Function
 	End Class

@@ -18,8 +18,8 @@ Namespace MelriTec_Guestbook
 		''' Returns one instance shared through the web cache; a load failure is thrown.
 		''' </summary>
 		Public Shared Function CreateMelriTec_Guestbook() As IMelriTec_Guestbook
-			Dim ClassNamespace As String = path + ".MelriTec_Guestbook"
-			Dim objType As Object = CreateObject(path, ClassNamespace)
+			Dim ClassName As String = path + ".MelriTec_Guestbook"
+			Dim objType As Object = CreateObject(path, ClassName)
 			Return DirectCast(objType, IMelriTec_Guestbook)
 		End Function
 	End Class

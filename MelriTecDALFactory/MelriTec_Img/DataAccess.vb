@@ -17,9 +17,9 @@ Namespace MelriTec_Img
             Return objType
 		End Function
 		Public Shared Function CreateMelriTec_Img() As IMelriTec_Img
-			Dim ClassNamespace As String = path + ".MelriTec_Img"
+			Dim ClassName As String = path + ".MelriTec_Img"
 			' The class name appended to path doubles as the cache key.
-			Dim objType As Object = CreateObject(path, ClassNamespace)
+			Dim objType As Object = CreateObject(path, ClassName)
 			Return DirectCast(objType, IMelriTec_Img)
 		End Function
 	End Class

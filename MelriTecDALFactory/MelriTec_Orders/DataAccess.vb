@@ -16,9 +16,9 @@ Namespace MelriTec_Orders
             Return objType
 		End Function
 		Public Shared Function CreateMelriTec_Orders() As IMelriTec_Orders
-			Dim ClassNamespace As String = path + ".MelriTec_Orders"
+			Dim ClassName As String = path + ".MelriTec_Orders"
 			' The DAL setting is read once, when this class is first used.
-			Dim objType As Object = CreateObject(path, ClassNamespace)
+			Dim objType As Object = CreateObject(path, ClassName)
 			Return DirectCast(objType, IMelriTec_Orders)
 		End Function
 	End Class

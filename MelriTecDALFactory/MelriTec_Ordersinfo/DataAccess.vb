@@ -15,8 +15,8 @@ Namespace MelriTec_Ordersinfo
             Return objType
 		End Function
 		Public Shared Function CreateMelriTec_Ordersinfo() As IMelriTec_Ordersinfo
-			Dim ClassNamespace As String = path + ".MelriTec_Ordersinfo"
-			Dim objType As Object = CreateObject(path, ClassNamespace)
+			Dim ClassName As String = path + ".MelriTec_Ordersinfo"
+			Dim objType As Object = CreateObject(path, ClassName)
 			' A loaded object that does not implement IMelriTec_Ordersinfo throws
 			' InvalidCastException here.
 			Return DirectCast(objType, IMelriTec_Ordersinfo)

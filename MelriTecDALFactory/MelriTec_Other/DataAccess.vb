@@ -17,8 +17,8 @@ Namespace MelriTec_Other
 		End Function
 		Public Shared Function CreateMelriTec_Other() As IMelriTec_Other
 			' The DAL setting names both the assembly and the namespace prefix of its classes.
-			Dim ClassNamespace As String = path + ".MelriTec_Other"
-			Dim objType As Object = CreateObject(path, ClassNamespace)
+			Dim ClassName As String = path + ".MelriTec_Other"
+			Dim objType As Object = CreateObject(path, ClassName)
 			Return DirectCast(objType, IMelriTec_Other)
 		End Function
 	End Class

@@ -16,9 +16,9 @@ Namespace MelriTec_Pay
             Return objType
 		End Function
 		Public Shared Function CreateMelriTec_Pay() As IMelriTec_Pay
-			Dim ClassNamespace As String = path + ".MelriTec_Pay"
+			Dim ClassName As String = path + ".MelriTec_Pay"
 			' All requests share the one instance kept in the web cache.
-			Dim objType As Object = CreateObject(path, ClassNamespace)
+			Dim objType As Object = CreateObject(path, ClassName)
 			Return DirectCast(objType, IMelriTec_Pay)
 		End Function
 	End Class

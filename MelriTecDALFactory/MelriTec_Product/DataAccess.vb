@@ -16,8 +16,8 @@ Namespace MelriTec_Product
 		End Function
 		Public Shared Function CreateMelriTec_Product() As IMelriTec_Product
 			' With DAL set to "MelriTec.OleDbDAL", this loads "MelriTec.OleDbDAL.MelriTec_Product".
-			Dim ClassNamespace As String = path + ".MelriTec_Product"
-			Dim objType As Object = CreateObject(path, ClassNamespace)
+			Dim ClassName As String = path + ".MelriTec_Product"
+			Dim objType As Object = CreateObject(path, ClassName)
 			Return DirectCast(objType, IMelriTec_Product)
 		End Function
 	End Class

@@ -15,9 +15,9 @@ Namespace MelriTec_Sort
             Return objType
 		End Function
 		Public Shared Function CreateMelriTec_Sort() As IMelriTec_Sort
-			Dim ClassNamespace As String = path + ".MelriTec_Sort"
+			Dim ClassName As String = path + ".MelriTec_Sort"
 			' The instance is cached, so every caller gets the same object.
-			Dim objType As Object = CreateObject(path, ClassNamespace)
+			Dim objType As Object = CreateObject(path, ClassName)
 			Return DirectCast(objType, IMelriTec_Sort)
 		End Function
 	End Class

@@ -16,9 +16,9 @@ Namespace MelriTec_Style
             Return objType
 		End Function
 		Public Shared Function CreateMelriTec_Style() As IMelriTec_Style
-			Dim ClassNamespace As String = path + ".MelriTec_Style"
+			Dim ClassName As String = path + ".MelriTec_Style"
 			' A load failure has already been thrown by CreateObject.
-			Dim objType As Object = CreateObject(path, ClassNamespace)
+			Dim objType As Object = CreateObject(path, ClassName)
 			Return DirectCast(objType, IMelriTec_Style)
 		End Function
 	End Class

@@ -15,9 +15,9 @@ Namespace MelriTec_users
             Return objType
 		End Function
 		Public Shared Function CreateMelriTec_users() As IMelriTec_users
-			Dim ClassNamespace As String = path + ".MelriTec_users"
+			Dim ClassName As String = path + ".MelriTec_users"
 			' The instance is shared by all requests through the web cache.
-			Dim objType As Object = CreateObject(path, ClassNamespace)
+			Dim objType As Object = CreateObject(path, ClassName)
 			Return DirectCast(objType, IMelriTec_users)
 		End Function
 	End Class

@@ -20,8 +20,8 @@ Namespace PageController
 		End Function
 		Public Shared Function CreatePageController() As IPageController
 			' The DAL setting supplies both the assembly name and the namespace prefix.
-			Dim ClassNamespace As String = path + ".PageController"
-			Dim objType As Object = CreateObject(path, ClassNamespace)
+			Dim ClassName As String = path + ".PageController"
+			Dim objType As Object = CreateObject(path, ClassName)
 			Return DirectCast(objType, IPageController)
 		End Function
 	End Class

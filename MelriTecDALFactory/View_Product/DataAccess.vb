@@ -16,9 +16,9 @@ Namespace View_Product
             Return objType
         End Function
         Public Shared Function CreateView_Product() As IView_Product
-            Dim ClassNamespace As String = path + ".View_Product"
+            Dim ClassName As String = path + ".View_Product"
             ' One shared cached instance is returned; a load failure is thrown.
-            Dim objType As Object = CreateObject(path, ClassNamespace)
+            Dim objType As Object = CreateObject(path, ClassName)
             Return DirectCast(objType, IView_Product)
         End Function
     End Class
